@@ -1,0 +1,2 @@
+-- MariaDB stand-in for the product's SQL Server database (not part of the product): every table,
+-- created once, with the names and columns the code spells. Procedures live in 20_*.sql.
