@@ -1,4 +1,5 @@
-Imports GarviLin.Machine
+' The tests share one database, so they run one at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>The garvilin database that stubs/database/start prepared, as the tests reach it.</summary>
 Public Module TestDatabase
