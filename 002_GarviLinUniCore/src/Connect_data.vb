@@ -6,7 +6,7 @@ Public Class Connect_data
     Public Function ConnectDatabase() As Boolean
         Try
             'Get dang ket noi SQL dung chuan MsSQL
-            Dim strIniFile As String = System.IO.Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath).ToLower & "\UnisoftSetup.ini"
+            Dim strIniFile As String = System.IO.Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath) & "\UnisoftSetup.ini"
             If System.IO.File.Exists(strIniFile) = True Then
                 Dim ini As New IniFile(strIniFile)
                 Dim intDBType As Integer, strDatabaseFile As String, strDatabaseName As String, strHostName As String, strServerName As String, strServerIP As String, strConnect As String, strPort As String

@@ -74,12 +74,12 @@ Public Class frmGiaoVien
             objGiangVien.Ma_cb = txtMaCanBo.Text.Trim
             objGiangVien.Ho_ten = txtHoTen.Text.Trim
             If rdbNam.Checked Then
-                objGiangVien.ID_gioi_tinh = 1
-            Else
                 objGiangVien.ID_gioi_tinh = 0
+            Else
+                objGiangVien.ID_gioi_tinh = 1
             End If
             ' Date keeps only the day part of the picker value.
-            objGiangVien.Ngay_sinh = dtpNgaySinh.Value.Date
+            objGiangVien.Ngay_sinh = IIf(dtpNgaySinh.Checked, dtpNgaySinh.Value.Date, DBNull.Value)
             ' CInt(Nothing) gives 0, so a combo with nothing selected stores 0.
             objGiangVien.ID_khoa = CInt(cmbKhoa.SelectedValue)
             objGiangVien.ID_hoc_ham = CInt(cmbHocHam.SelectedValue)

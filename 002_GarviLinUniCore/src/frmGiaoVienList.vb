@@ -164,6 +164,7 @@ Public Class frmGiaoVienList
             Do While True
                 objfrmGiaoVien.cmbBoMon.Visible = True
                 objfrmGiaoVien.lblBoMon.Visible = True
+                objfrmGiaoVien.cmbBoMon.Enabled = True
                 objfrmGiaoVien.ShowDialog()
                 If Not objfrmGiaoVien.Thoat Then
                     objGiaoVien = objfrmGiaoVien.getValueFromUI

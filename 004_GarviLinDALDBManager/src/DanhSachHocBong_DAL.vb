@@ -12,7 +12,7 @@ Public Class DanhSachHocBong_DAL
     ''' holds. objLop is read without a check, so it must not be Nothing.
     ''' </summary>
     Public Function Load_DanhSachSV_DaXet_HocBong(ByVal Hoc_ky As Integer, ByVal Nam_hoc As String, _
-        ByVal Phuong_an_xet As Integer, ByVal objLop As Entity.Entity.Lop) As DataTable
+        ByVal Phuong_an_xet As Integer, ByVal objLop As MarkCore.Entity.Lop) As DataTable
         Try
             ' Upper bound 6 gives seven slots. Every slot must be filled before the call, so
             ' adding a parameter means raising the bound too.

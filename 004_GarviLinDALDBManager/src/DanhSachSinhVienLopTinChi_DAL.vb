@@ -65,7 +65,7 @@ Public Class DanhSachSinhVienLopTinChi_DAL
     ''' </summary>
     Public Function DanhSachSinhVienMonTinChi_ToChucThi(ByVal Hoc_ky As Integer, ByVal Nam_hoc As String, _
                                                         ByVal Dot_thi As Integer, ByVal ID_mon As Integer, _
-                                                        ByVal objLop As Entity.Entity.Lop) As DataTable
+                                                        ByVal objLop As MarkCore.Entity.Lop) As DataTable
         Try
             Dim params(8) As SqlParameter
 

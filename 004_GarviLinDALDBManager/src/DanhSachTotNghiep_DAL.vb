@@ -41,7 +41,7 @@ Public Class DanhSachTotNghiep_DAL
     ''' <summary>
     ''' From obj only Locked is read. The student and the major come from the separate arguments.
     ''' </summary>
-    Public Function Update_DanhSachTotNghiep_Locked(ByVal obj As GarviLin.Entity.Entity.DanhSachTotNghiep, ByVal ID_sv As Integer, ByVal Nganh As Integer) As Integer
+    Public Function Update_DanhSachTotNghiep_Locked(ByVal obj As GarviLin.MarkCore.Entity.DanhSachTotNghiep, ByVal ID_sv As Integer, ByVal Nganh As Integer) As Integer
         Try
             ' Dim s(2) gives three slots, 0 to 2, because VB takes the upper bound here. Every
             ' slot must be filled before the call, or a Nothing entry is sent. Keep the bound in
@@ -60,7 +60,7 @@ Public Class DanhSachTotNghiep_DAL
 
 #Region " Load "
 
-    Public Function DanhSachTotNghiep(ByVal Lan_thu As Integer, ByVal Nam_hoc As String, ByVal objLop As GarviLin.Entity.Entity.Lop, ByVal Nganh As Integer) As System.Data.DataTable
+    Public Function DanhSachTotNghiep(ByVal Lan_thu As Integer, ByVal Nam_hoc As String, ByVal objLop As GarviLin.MarkCore.Entity.Lop, ByVal Nganh As Integer) As System.Data.DataTable
         Try
             Dim s(6) As SqlClient.SqlParameter
             s(0) = New SqlClient.SqlParameter("@Lan_thu", Lan_thu)
@@ -77,7 +77,7 @@ Public Class DanhSachTotNghiep_DAL
         End Try
     End Function
 
-    Public Function DanhSachTotNghiepNganh2(ByVal Lan_thu As Integer, ByVal Nam_hoc As String, ByVal objLop As GarviLin.Entity.Entity.Lop, ByVal Nganh As Integer) As System.Data.DataTable
+    Public Function DanhSachTotNghiepNganh2(ByVal Lan_thu As Integer, ByVal Nam_hoc As String, ByVal objLop As GarviLin.MarkCore.Entity.Lop, ByVal Nganh As Integer) As System.Data.DataTable
         Try
             Dim s(6) As SqlClient.SqlParameter
             s(0) = New SqlClient.SqlParameter("@Lan_thu", Lan_thu)
@@ -119,7 +119,7 @@ Public Class DanhSachTotNghiep_DAL
         End Try
     End Function
 
-    Public Function DanhSachSinhVienDangKyXetTotNghiep(ByVal objLop As GarviLin.Entity.Entity.Lop, ByVal Nam_hoc As String) As System.Data.DataTable
+    Public Function DanhSachSinhVienDangKyXetTotNghiep(ByVal objLop As GarviLin.MarkCore.Entity.Lop, ByVal Nam_hoc As String) As System.Data.DataTable
         Try
             Dim s(4) As SqlClient.SqlParameter
             s(0) = New SqlClient.SqlParameter("@ID_he", objLop.ID_he)
@@ -133,7 +133,7 @@ Public Class DanhSachTotNghiep_DAL
         End Try
     End Function
 
-    Public Function DanhSachSinhVienChuaTotNghiep(ByVal Nam_hoc As String, ByVal objLop As GarviLin.Entity.Entity.Lop, ByVal Nganh As Integer) As System.Data.DataTable
+    Public Function DanhSachSinhVienChuaTotNghiep(ByVal Nam_hoc As String, ByVal objLop As GarviLin.MarkCore.Entity.Lop, ByVal Nganh As Integer) As System.Data.DataTable
         Try
             Dim s(5) As SqlClient.SqlParameter
             s(0) = New SqlClient.SqlParameter("@Nam_hoc", Nam_hoc)
@@ -148,7 +148,7 @@ Public Class DanhSachTotNghiep_DAL
         End Try
     End Function
 
-    Public Function DanhSachSinhVienChuaTotNghiepNganh2(ByVal Nam_hoc As String, ByVal objLop As GarviLin.Entity.Entity.Lop, ByVal Nganh As Integer) As System.Data.DataTable
+    Public Function DanhSachSinhVienChuaTotNghiepNganh2(ByVal Nam_hoc As String, ByVal objLop As GarviLin.MarkCore.Entity.Lop, ByVal Nganh As Integer) As System.Data.DataTable
         Try
             Dim s(5) As SqlClient.SqlParameter
             s(0) = New SqlClient.SqlParameter("@Nam_hoc", Nam_hoc)

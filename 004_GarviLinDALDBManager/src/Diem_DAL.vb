@@ -1,6 +1,7 @@
 Imports System.Data.SqlClient
 Imports System.Data.OracleClient
 Imports GarviLin.Entity.Entity
+Imports GarviLin.MarkCore.Entity
 Imports GarviLin.Machine
 ''' <summary>
 ''' Thin data-access wrapper over the grade stored procedures. Each method checks gDBType. The SQL

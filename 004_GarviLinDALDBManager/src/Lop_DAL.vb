@@ -159,7 +159,7 @@ Public Class Lop_DAL
 
     End Function
 
-    Public Function Insert_Lop(ByVal obj As GarviLin.Entity.Entity.Lop) As Integer
+    Public Function Insert_Lop(ByVal obj As GarviLin.MarkCore.Entity.Lop) As Integer
 
         Try
             ' VB bounds are inclusive: arParams(7) holds eight parameters. Raise the bound when
@@ -182,7 +182,7 @@ Public Class Lop_DAL
 
     End Function
 
-    Public Function Update_Lop(ByVal obj As GarviLin.Entity.Entity.Lop, ByVal ID_lop As Integer) As Integer
+    Public Function Update_Lop(ByVal obj As GarviLin.MarkCore.Entity.Lop, ByVal ID_lop As Integer) As Integer
 
         Try
             ' @ID_lop selects the row, and the other eight values come from obj. The nine names

@@ -4,6 +4,7 @@ Imports System.Data.OracleClient
 Imports System.Data.SqlClient
 
 Imports GarviLin.Entity.Entity
+Imports GarviLin.MarkCore.Entity
 Imports GarviLin.Machine.UDB
 
 ''' <summary>

@@ -50,7 +50,7 @@ Public Class ThietBiPhongHoc_DAL
 #End Region
 
 #Region "INSERT"
-    Public Function Insert_ThietBiPhongHoc(ByVal obj As Entity.ThietBiPhongHoc) As Integer
+    Public Function Insert_ThietBiPhongHoc(ByVal obj As Entity.Entity.ThietBiPhongHoc) As Integer
         Try
             If gDBType = eDBType.SqlServer Then
                 ' VB array bounds are upper indexes, so (6) holds seven parameters. Adding a
@@ -86,7 +86,7 @@ Public Class ThietBiPhongHoc_DAL
 #End Region
 
 #Region "UPDATE"
-    Public Function Update_ThietBiPhongHoc(ByVal obj As Entity.ThietBiPhongHoc) As Integer
+    Public Function Update_ThietBiPhongHoc(ByVal obj As Entity.Entity.ThietBiPhongHoc) As Integer
         Try
             If gDBType = eDBType.SqlServer Then
                 Dim arrPara(7) As SqlParameter

@@ -1,4 +1,5 @@
 Imports GarviLin.Entity.Entity
+Imports GarviLin.MarkCore.Entity
 Imports GarviLin.Machine
 Imports System.Data.SqlClient
 Imports System.Data.OracleClient

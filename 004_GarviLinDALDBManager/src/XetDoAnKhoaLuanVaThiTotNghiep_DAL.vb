@@ -1,6 +1,7 @@
 Imports System.Data.SqlClient
 Imports GarviLin.Machine
 Imports GarviLin.Entity.Entity
+Imports GarviLin.MarkCore.Entity
 
 
 Public Class XetDoAnKhoaLuanVaThiTotNghiep_DAL

@@ -104,7 +104,7 @@ Public Class UDB
         For Each item As Object In Flatten(p)
             Dim prm As DbParameter = TryCast(item, DbParameter)
             If prm Is Nothing Then Continue For
-            given("p" & prm.ParameterName.TrimStart("@"c, ":"c, "?"c)) = If(prm.Value, DBNull.Value)
+            given("p" & prm.ParameterName.Trim().TrimStart("@"c, ":"c, "?"c)) = If(prm.Value, DBNull.Value)
         Next
         Dim names As List(Of String) = ProcParameters(conn, spName)
         For Each key As String In given.Keys

@@ -507,25 +507,6 @@ Namespace Business
             End Set
         End Property
 
-        ''' <summary>
-        ''' QC is read by Load_DiemMonHoc_TongHop_HocKy to decide whether term 3 is merged.
-        ''' </summary>
-        Public ReadOnly Property QuyChe() As QuyCheDaoTaoCore
-            Get
-                Return QC
-            End Get
-        End Property
-        ''' <summary>
-        ''' TongHopDiemTungHocKy reads this value to decide whether to add the Hoc_lai filter.
-        ''' </summary>
-        Public Property Don_vi_su_dung() As String
-            Get
-                Return mDon_vi_su_dung
-            End Get
-            Set(ByVal Value As String)
-                mDon_vi_su_dung = Value
-            End Set
-        End Property
 
 #Region " Class Do_an_khoa_luan "
 

@@ -365,8 +365,8 @@ Namespace Business
         Private Function XepHangTotNghiepThang4(ByVal TBCHT_Tot_nghiep4 As Double) As XepHangTotNghiep
             XepHangTotNghiepThang4 = New XepHangTotNghiep
             For i As Integer = 0 To dsXepHangTotNghiep.Count - 1
-                If dsXepHangTotNghiep.k(i).Tu_diem <= TBCHT_Tot_nghiep4 And dsXepHangTotNghiep.k(i).Den_diem > TBCHT_Tot_nghiep4 Then
-                    XepHangTotNghiepThang4 = dsXepHangTotNghiep.k(i)
+                If dsXepHangTotNghiep.XepHangTotNghiep(i).Tu_diem <= TBCHT_Tot_nghiep4 And dsXepHangTotNghiep.XepHangTotNghiep(i).Den_diem > TBCHT_Tot_nghiep4 Then
+                    XepHangTotNghiepThang4 = dsXepHangTotNghiep.XepHangTotNghiep(i)
                     Exit For
                 End If
             Next
@@ -379,9 +379,9 @@ Namespace Business
         Private Function XepHangTotNghiepThang4LoaiKha(ByVal TBCHT_Tot_nghiep4 As Double, ByRef objXepHangTotNghiep As XepHangTotNghiep) As XepHangTotNghiep
             XepHangTotNghiepThang4LoaiKha = New XepHangTotNghiep
             For i As Integer = 0 To dsXepHangTotNghiep.Count - 1
-                If dsXepHangTotNghiep.k(i).Ma_xep_hang = "K" Or dsXepHangTotNghiep.k(i).Xep_hang.ToLower.Contains("khá") Then
-                    If dsXepHangTotNghiep.k(i).Tu_diem <= TBCHT_Tot_nghiep4 Then
-                        objXepHangTotNghiep = dsXepHangTotNghiep.k(i)
+                If dsXepHangTotNghiep.XepHangTotNghiep(i).Ma_xep_hang = "K" Or dsXepHangTotNghiep.XepHangTotNghiep(i).Xep_hang.ToLower.Contains("khá") Then
+                    If dsXepHangTotNghiep.XepHangTotNghiep(i).Tu_diem <= TBCHT_Tot_nghiep4 Then
+                        objXepHangTotNghiep = dsXepHangTotNghiep.XepHangTotNghiep(i)
                         Exit For
                     End If
                 End If
@@ -395,9 +395,9 @@ Namespace Business
         Private Function XepHangTotNghiepThang4LoaiTrungBinh(ByVal TBCHT_Tot_nghiep4 As Double, ByRef objXepHangTotNghiep As XepHangTotNghiep) As XepHangTotNghiep
             XepHangTotNghiepThang4LoaiTrungBinh = New XepHangTotNghiep
             For i As Integer = 0 To dsXepHangTotNghiep.Count - 1
-                If dsXepHangTotNghiep.k(i).Ma_xep_hang = "TB" Or dsXepHangTotNghiep.k(i).Xep_hang.ToLower.Contains("bình") Then
-                    If dsXepHangTotNghiep.k(i).Tu_diem <= TBCHT_Tot_nghiep4 Then
-                        objXepHangTotNghiep = dsXepHangTotNghiep.k(i)
+                If dsXepHangTotNghiep.XepHangTotNghiep(i).Ma_xep_hang = "TB" Or dsXepHangTotNghiep.XepHangTotNghiep(i).Xep_hang.ToLower.Contains("bình") Then
+                    If dsXepHangTotNghiep.XepHangTotNghiep(i).Tu_diem <= TBCHT_Tot_nghiep4 Then
+                        objXepHangTotNghiep = dsXepHangTotNghiep.XepHangTotNghiep(i)
                         Exit For
                     End If
                 End If

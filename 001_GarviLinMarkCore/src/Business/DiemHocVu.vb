@@ -157,9 +157,9 @@ Namespace Business
                             End If
 
                             ' The training year used for the warning is replaced here by the
-                            ' result of j. Hoc_ky_hien_tai still comes from the calendar years
+                            ' result of TinhNamDaoTao. Hoc_ky_hien_tai still comes from the calendar years
                             ' above.
-                            Dim idx As Integer = dsXepHangNamDaoTao.j(dsSV.Tong_so_hoc_trinh_tich_luy, mSo_tin_chi_trung_binh_nam, CStr(QuyChe.Quy_che))
+                            Dim idx As Integer = dsXepHangNamDaoTao.TinhNamDaoTao(dsSV.Tong_so_hoc_trinh_tich_luy, mSo_tin_chi_trung_binh_nam, CStr(QuyChe.Quy_che))
                             So_nam_dao_tao = idx
 
                             ' The returned dictionary must hold every key read below. A missing

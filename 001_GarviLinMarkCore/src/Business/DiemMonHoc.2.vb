@@ -2,9 +2,6 @@ Imports GarviLin.CalcEngine
 Imports GarviLin.MarkCore.Entity
 Namespace Business
 Partial Public Class DiemMonHoc
-    Dim dsDiemQuyDoi As New DiemQuyDoi
-    Dim dsDiemQuyDoiHe As New DiemQuyDoi
-    Dim dsThanhPhanDiem As New ThanhPhanDiem
 
     Public Sub New(ByVal ID_he As Integer, ByVal Lan_hoc As Integer, ByVal Hoc_ky As Integer, ByVal Nam_hoc As String, ByVal ID_mon As Integer, ByVal ID_thi As Integer, ByVal ID_phong_thi As Integer, ByVal Trac_nghiem As Boolean, ByVal Trac_nghiem1 As Boolean, ByVal dtDanhSachSinhVien As DataTable)
         mID_he = ID_he

@@ -50,7 +50,7 @@ Partial Public Class DiemMonHoc
             'Save Diem Thanh Phan
             For j As Integer = 0 To diem.dsDiemThanhPhan.Count - 1
                 Dim objDiemThanhPhan As New Entity.DiemThanhPhan
-                objDiemThanhPhan = diem.dsDiemThanhPhan.Item(j)
+                objDiemThanhPhan = diem.dsDiemThanhPhan(j)
                 Diff = Me.ThanhPhanDiem.Tim_idx(objDiemThanhPhan.ID_thanh_phan)
                 If Diff >= 0 Then
                     ' When a component definition was edited, every student's mark for it is

@@ -136,7 +136,7 @@ Namespace Business
                 Data.Status = ResponseBase.StatusID.Success
                 Data.Message = "Load bảng điểm thành phần sinh viên thành công, thời gian truy vấn dữ liệu " & mTotalSeconds_Database.ToString & " , thời gian xử lý nghiệp vụ " & mTotalSeconds_Process.ToString
             Catch ex As Exception
-                Data.Status = ResponseBase.StatusID.Error
+                Data.Status = ResponseBase.StatusID.InternalServer
                 Data.Message = "Lỗi hệ thống như sau: " & ex.Message
             End Try
             ' This runs after the Try block, so it also runs on an error. With Lan_hoc > 1, a

@@ -106,6 +106,17 @@ Friend Class DiemSinhVienDAL
             Throw (ex)
         End Try
     End Function
+    Public Function Load_DiemMonHoc_Transfer_From_Training1_To_Training2_AnhXa_DHNVHN(ByVal ID_sv As Integer, ByVal ID_dt1 As Integer, ByVal ID_dt2 As Integer) As DataTable
+        Try
+            Dim Params(2) As SqlParameter
+            Params(0) = New SqlParameter("@ID_sv", ID_sv)
+            Params(1) = New SqlParameter("@ID_dt1", ID_dt1)
+            Params(2) = New SqlParameter("@ID_dt2", ID_dt2)
+            Return UDB.SelectTableSP("sp_svDiemHocPhan_Transfer_From_Training1_To_Training2_AnhXa_DHNVHN", Params)
+        Catch ex As Exception
+            Throw (ex)
+        End Try
+    End Function
 
     ''' <summary>
     ''' This runs an update through ExecuteSP and reports the outcome as a Boolean.

@@ -129,7 +129,7 @@ Namespace Entity
         End Property
 
 
-        Property ID_sv() As Integer
+        Overrides Property ID_sv() As Integer
             Get
                 Return mID_sv
             End Get

@@ -293,14 +293,6 @@ Namespace Entity
         End Property
 
 
-        Default Property dsDiemThucHanh(ByVal idx As Integer) As DiemThucHanh
-            Get
-                Return mDiemThucHanh
-            End Get
-            Set(ByVal Value As DiemThucHanh)
-                mDiemThucHanh = Value
-            End Set
-        End Property
 
     End Class
 

@@ -8,6 +8,7 @@ Imports GarviLin.Machine
 
 Imports GarviLin.Entity
 Imports GarviLin.Entity.Entity
+Imports GarviLin.MarkCore.Entity
 
 #End Region
 

@@ -5,6 +5,7 @@ Imports GarviLin.Machine
 
 Imports GarviLin.Entity
 Imports GarviLin.Entity.Entity
+Imports GarviLin.MarkCore.Entity
 Imports GarviLin.Entity.DatabaseSchema
 
 

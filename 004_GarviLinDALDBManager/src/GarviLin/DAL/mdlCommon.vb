@@ -1,6 +1,6 @@
 Imports GarviLin.DAL.DBManager
 Namespace Global.GarviLin.DAL
-Module mdlCommon
+Public Module mdlCommon
     Public gDBType As Integer
 
     ''' <summary>
@@ -8,6 +8,9 @@ Module mdlCommon
     ''' </summary>
     Public Enum DatabaseType As Byte
         SQLServer = 0
+        SQL = 0
+        M_SQL = 0
+        MSSQL = 0
         Oracle9i = 1
     End Enum
 End Module

@@ -1,0 +1,62 @@
+Imports GarviLin.MarkCore.Business
+Imports GarviLin.MarkCore.Entity
+Imports Xunit
+
+Public Class BangDiemGiangVienTest
+    <Fact>
+    Public Sub Teacher_LoadsACreditClassSheet_SavesComponentsThenExams()
+        Dim data As New MarkCoreData()
+        Try
+            Dim monTc As Integer = MarkCoreData.NewId("INSERT INTO tkbMonTinChi (ID_mon, ID_he, Hoc_ky, Nam_hoc) VALUES (" & data.ID_mon & ", " & data.ID_he & ", 1, '" & MarkCoreData.Nam_hoc & "')")
+            Dim ltc As Integer = MarkCoreData.NewId("INSERT INTO tkbLopTinChi (ID_mon_tc, Ten_lop_tc) VALUES (" & monTc & ", '" & data.Code & "')")
+            For i As Integer = 0 To 2
+                GarviLin.Machine.UDB.Execute("INSERT INTO svDanhSachLopTinChi (ID_lop_tc, ID_sv) VALUES (" & ltc & ", " & data.ID_sv(i) & ")")
+            Next
+            Dim sheet As ResponseStudentsCreditList = New DiemMonHoc().Load_DanhSachBangDiem_GiangVien(data.ID_mon, ltc, 1, MarkCoreData.Nam_hoc, 1, 1, 1, 0)
+            Assert.Equal(ResponseBase.StatusID.Success, sheet.Status)
+            Assert.Equal(3, sheet.Data.Count)
+            Assert.Equal(2, sheet.Data(0).Diems.Count)
+            Dim marks() As Double = {9, 8, 6, 3, 5, 6}
+            For i As Integer = 0 To 2
+                Dim student As StudentCredit = sheet.Data.First(Function(s) s.ID_sv = data.ID_sv(i))
+                For Each c As DiemThanhPhanGiaoVien In student.Diems
+                    c.Diem = If(c.ID_Diem = data.CC, marks(2 * i), marks(2 * i + 1))
+                Next
+            Next
+            sheet.Data.First(Function(s) s.ID_sv = data.ID_sv(2)).SoTietNghi = 10
+            Dim request As New RequestMarkCreditSave()
+            request.RequestID = ltc : request.ID_mon = data.ID_mon : request.Data = sheet.Data
+            Assert.Equal("Lưu điểm thành công !", New DiemMonHoc().LuuBangDiem_GiangVien(request, 1, 1, "gv", False, 1))
+            Assert.Equal("K", MarkCoreData.Value("SELECT Ky_hieu_khong_thi FROM svDiemKhongThi kt JOIN svDiem d ON d.ID_diem = kt.ID_diem WHERE d.ID_sv = " & data.ID_sv(2)))
+
+            ' The sheet again: it now carries the saved marks; the teacher adds the exam marks.
+            sheet = New DiemMonHoc().Load_DanhSachBangDiem_GiangVien(data.ID_mon, ltc, 1, MarkCoreData.Nam_hoc, 1, 1, 1, 0)
+            Dim first As StudentCredit = sheet.Data.First(Function(s) s.ID_sv = data.ID_sv(0))
+            Assert.Equal(8.3, first.TBCBP)
+            first.Diem_thi = 7
+            request.Data = sheet.Data
+            Assert.Equal("Lưu điểm thành công !", New DiemMonHoc().LuuBangDiem_GiangVien(request, 1, 1, "gv", True, 1))
+            Assert.Equal(7.5, CDbl(data.CourseGrade(0, "TBCHP")))
+            Assert.Equal("B", data.CourseGrade(0, "Diem_chu"))
+            ' The credit class's marks object sees the same grades.
+            Dim students As DataTable = New DiemMonHoc().Load_DanhSachSinhVienLopTinChi_List(monTc, ltc)
+            Dim grid As DataView = New DiemMonHoc(data.ID_he, 1, 1, MarkCoreData.Nam_hoc, data.ID_mon, monTc, ltc, students).Load_DanhSachDiemThi(1)
+            grid.RowFilter = "ID_sv = " & data.ID_sv(0)
+            Assert.Equal("B", grid(0)("Diem_chu").ToString())
+        Finally
+            data.Remove()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnUnknownClassType_IsReportedAsAnError()
+        Dim data As New MarkCoreData()
+        Try
+            Dim sheet As ResponseStudentsCreditList = New DiemMonHoc().Load_DanhSachBangDiem_GiangVien(data.ID_mon, data.ID_lop, 1, MarkCoreData.Nam_hoc, 1, 1, 9, 0)
+            Assert.NotEqual(ResponseBase.StatusID.Success, sheet.Status)
+            Assert.Empty(sheet.Data)
+        Finally
+            data.Remove()
+        End Try
+    End Sub
+End Class
