@@ -100,6 +100,8 @@ Public Class UDB
     ''' <summary>CALL name(...) with the caller's values placed by the procedure's parameter names.</summary>
     Private Shared Function ProcCommand(ByVal conn As MySqlConnection, ByVal spName As String, ByVal p() As Object) As MySqlCommand
         spName = spName.Trim().Trim("["c, "]"c)
+        ' MariaDB names hold at most 64 characters: a longer procedure name stands there cut to 64.
+        If spName.Length > 64 Then spName = spName.Substring(0, 64)
         Dim given As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
         For Each item As Object In Flatten(p)
             Dim prm As DbParameter = TryCast(item, DbParameter)

@@ -2516,3 +2516,82 @@ CREATE TABLE exExamRooms (
     Ten_phong VARCHAR(100) NULL,
     transferMark BOOLEAN NOT NULL DEFAULT 0
 );
+
+-- Rooms, their equipment and the courses a room is kept for (ThietBi_DAL, ThietBiPhongHoc_DAL,
+-- PhongHocGanMon_DAL; the timetable and exam procedures join tkbPhongHoc for Ten_phong)
+CREATE TABLE tkbPhongHoc (
+    ID_phong INT AUTO_INCREMENT PRIMARY KEY,
+    Ten_phong VARCHAR(50) NOT NULL,
+    Suc_chua INT NULL,
+    Suc_chua_thi INT NULL
+);
+CREATE TABLE tkbThietBi (
+    ID_thiet_bi INT AUTO_INCREMENT PRIMARY KEY,
+    Ma_thiet_bi VARCHAR(20) NOT NULL,
+    Ten_thiet_bi VARCHAR(200) NOT NULL,
+    Don_vi_tinh VARCHAR(50) NULL,
+    Hang_san_xuat VARCHAR(200) NULL,
+    Xuat_xu VARCHAR(200) NULL,
+    Chung_loai VARCHAR(200) NULL,
+    CreateDate DATETIME NULL,
+    CreateUserName VARCHAR(50) NULL,
+    ModifyDate DATETIME NULL,
+    ModifyUserName VARCHAR(50) NULL
+);
+CREATE TABLE tkbThietBiPhongHoc (
+    ID_thiet_bi_phong INT AUTO_INCREMENT PRIMARY KEY,
+    ID_phong INT NOT NULL,
+    ID_thiet_bi INT NOT NULL,
+    So_luong INT NOT NULL DEFAULT 0,
+    So_luong_hong INT NOT NULL DEFAULT 0,
+    So_luong_thay_the INT NOT NULL DEFAULT 0,
+    Ghi_chu_thiet_bi VARCHAR(500) NULL,
+    CreateDate DATETIME NULL,
+    CreateUserName VARCHAR(50) NULL,
+    ModifyDate DATETIME NULL,
+    ModifyUserName VARCHAR(50) NULL
+);
+CREATE TABLE tkbPhongHocGanMon (
+    ID_phong INT NOT NULL,
+    ID_mon INT NOT NULL,
+    PRIMARY KEY (ID_phong, ID_mon)
+);
+-- Lecturers' requests to cancel / make up / move a credit-class session (DoiBuGio_DAL) and the
+-- changed sessions themselves (SukiensTinChiDoiBuGio_DAL: a cancelled session, a make-up session
+-- (Day_bu) or a room change (Doi_phong); ID_nghi_bu pairs a cancellation with its make-up)
+CREATE TABLE tkbDoiBuGio (
+    ID_doi_gio INT AUTO_INCREMENT PRIMARY KEY,
+    ID_lop_tc INT NOT NULL,
+    ID_cb INT NULL,
+    Ngay_nghi DATETIME NULL,
+    Tu_tiet INT NULL,
+    Den_tiet INT NULL,
+    Ngay_bu DATETIME NULL,
+    Tu_tiet_bu INT NULL,
+    Den_tiet_bu INT NULL,
+    ID_phong_bu INT NULL,
+    Ly_do VARCHAR(500) NULL,
+    Ngay_de_nghi DATETIME NULL,
+    Duyet INT NOT NULL DEFAULT 0,
+    Ly_do_huy_duyet VARCHAR(500) NULL,
+    User_duyet VARCHAR(50) NULL,
+    Ngay_duyet DATETIME NULL,
+    Da_chuyen_TKB BOOLEAN NOT NULL DEFAULT 0
+);
+CREATE TABLE tkbSukiensTinChiDoiBuGio (
+    ID_doi_bu_gio INT AUTO_INCREMENT PRIMARY KEY,
+    ID_lop_tc INT NOT NULL,
+    ID_phong INT NULL,
+    ID_cb INT NULL,
+    Ngay_doi_bu_gio DATETIME NOT NULL,
+    Ca_hoc INT NULL,
+    Tu_tiet INT NULL,
+    Den_tiet INT NULL,
+    Ghi_chu VARCHAR(500) NULL,
+    ID_nghi_bu INT NULL,
+    DateModify DATETIME NULL,
+    UserName VARCHAR(50) NULL,
+    Day_bu BOOLEAN NOT NULL DEFAULT 0,
+    Doi_phong BOOLEAN NOT NULL DEFAULT 0,
+    ID_hinh_thuc_hoc INT NULL
+);

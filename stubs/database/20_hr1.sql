@@ -693,7 +693,7 @@ BEGIN
         Kiem_nhiem = pKiem_nhiem, So_quyet_dinh_bo_nhiem = pSo_quyet_dinh_bo_nhiem, Ngay_quyet_dinh_bo_nhiem = pNgay_quyet_dinh_bo_nhiem,
         Nguoi_quyet_dinh_bo_nhiem = pNguoi_quyet_dinh_bo_nhiem, Co_quan_quyet_dinh_bo_nhiem = pCo_quan_quyet_dinh_bo_nhiem,
         Ghi_chu_chuc_vu = pGhi_chu_chuc_vu, Trang_thai_hieu_luc = pTrang_thai_hieu_luc,
-        ID_phong_ban_chuc_vu = IFNULL(pID_phong_ban_chuc_vu, ID_phong_ban_chuc_vu),
+        ID_phong_ban_chuc_vu = pID_phong_ban_chuc_vu,
         ModifyUserName = pModifyUserName, ModifyDate = NOW()
     WHERE ID_bo_nhiem_chuc_vu = pID_bo_nhiem_chuc_vu;
 END$$

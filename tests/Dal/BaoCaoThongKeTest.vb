@@ -33,7 +33,7 @@ Public Class BaoCaoThongKeTest
                 AddressOf dal.BaoCao_PhongBan_SoLuong_TiengDanToc_Load_list, AddressOf dal.BaoCao_PhongBan_SoLuong_HangVienChuc_Load_list,
                 AddressOf dal.BaoCao_PhongBan_SoLuong_TheoDanToc_Load_list, AddressOf dal.BaoCao_PhongBan_SoLuong_TheoNgachLuong_Load_list,
                 AddressOf dal.BaoCao_PhongBan_SoLuong_TheoTiengDanToc_Load_list, AddressOf dal.BaoCao_PhongBan_SoLuong_TheoTonGiao_Load_list,
-                AddressOf dal.BaoCao_PhongBan_SoLuong_TheoTrinhDo_QLNN_Load_list}
+                AddressOf dal.BaoCao_PhongBan_SoLuong_TheoTrinhDo_QLNN_Load_list, AddressOf dal.BaoCao_DanhSach_PhongBan_SoLuong_ChatLuong_CongChuc_Load_list}
             Assert.NotNull(report())
         Next
         For Each id As Integer In ids
