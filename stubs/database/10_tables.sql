@@ -137,7 +137,9 @@ CREATE TABLE svHoSoSinhVien (
     Nam_nhap_hoc INT NULL,
     Ngay_nhap_hoc DATETIME NULL,
     ID_ho_so INT NULL,
-    Mat_khau VARCHAR(100) NULL
+    Mat_khau VARCHAR(100) NULL,
+    ID_thanh_phan_xuat_than INT NULL,
+    ID_nhom_doi_tuong INT NULL
 );
 -- Class lists: which class each student is in
 CREATE TABLE svDanhSach (
@@ -309,7 +311,8 @@ CREATE TABLE svChuongTrinhDaoTaoChiTiet (
     Thang_nhap_diem INT NULL,
     Diem_TBCHP_dat INT NULL,
     Diem_thi_dat INT NULL,
-    ID_mon_cha INT NULL
+    ID_mon_cha INT NULL,
+    ID_kien_thuc INT NULL
 );
 
 -- Catalogs of the student office (DanToc_DAL, TruongTHPT_DAL, ChucDanhSinhVien_DAL, CapKhenThuongKyLuat_DAL)
@@ -1179,7 +1182,8 @@ CREATE TABLE tkbMonTinChi (
     ID_mon INT NOT NULL,
     ID_he INT NULL,
     Hoc_ky INT NOT NULL,
-    Nam_hoc VARCHAR(10) NOT NULL
+    Nam_hoc VARCHAR(10) NOT NULL,
+    Ky_dang_ky INT NULL
 );
 CREATE TABLE tkbLopTinChi (
     ID_lop_tc INT AUTO_INCREMENT PRIMARY KEY,
@@ -1198,7 +1202,9 @@ CREATE TABLE tkbSukiensTinChi (
     Den_tiet INT NULL,
     ID_phong INT NULL,
     Tu_ngay_sk DATETIME NULL,
-    Den_ngay_sk DATETIME NULL
+    Den_ngay_sk DATETIME NULL,
+    Ca_hoc INT NULL,
+    ID_hinh_thuc_hoc INT NULL
 );
 CREATE TABLE svDanhSachLopTinChi (
     ID_lop_tc INT NOT NULL,
@@ -2594,4 +2600,415 @@ CREATE TABLE tkbSukiensTinChiDoiBuGio (
     Day_bu BOOLEAN NOT NULL DEFAULT 0,
     Doi_phong BOOLEAN NOT NULL DEFAULT 0,
     ID_hinh_thuc_hoc INT NULL
+);
+
+-- Links of a credit class to the administrative (fixed-cohort) classes that attend it, notes per
+-- class and registration term (LopTinChiNienChe_DAL), and the forecast of credit classes per
+-- term (DuBaoLopTinChi_DAL: how many students of a class will take a course first time, again,
+-- late or as their second major)
+CREATE TABLE tkbLopTinChiNienChe (
+    ID_lop_tc INT NOT NULL,
+    ID_lop_nc INT NOT NULL,
+    PRIMARY KEY (ID_lop_tc, ID_lop_nc)
+);
+CREATE TABLE tkbLopNienCheGhiChu (
+    ID_lop_nc_ghi_chu INT AUTO_INCREMENT PRIMARY KEY,
+    Ky_dang_ky INT NOT NULL,
+    ID_lop INT NOT NULL,
+    Noi_dung_ghi_chu VARCHAR(2000) NULL
+);
+CREATE TABLE tkbDuBaoLopTinChi (
+    Hoc_ky INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    ID_mon INT NOT NULL,
+    So_tin_chi DOUBLE NOT NULL,
+    ID_lop INT NOT NULL,
+    So_sv_hoc_lan1 INT NOT NULL DEFAULT 0,
+    So_sv_hoc_lai INT NOT NULL DEFAULT 0,
+    So_sv_hoc_nganh2 INT NOT NULL DEFAULT 0,
+    So_sv_chua_hoc INT NOT NULL DEFAULT 0,
+    Ly_thuyet INT NULL,
+    Thuc_hanh INT NULL,
+    Bai_tap INT NULL,
+    Bai_tap_lon INT NULL,
+    He_so DOUBLE NULL,
+    PRIMARY KEY (Hoc_ky, Nam_hoc, ID_mon, So_tin_chi, ID_lop)
+);
+-- Term / year / whole-course summaries of a student's marks (DiemTongHopDAL, issue 8)
+CREATE TABLE svDiemHocKy (
+    ID_sv INT NOT NULL,
+    ID_dt INT NOT NULL,
+    Hoc_ky INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    TBCHT10 DOUBLE NULL, TBCHT4 DOUBLE NULL, TBCHT10_tich_luy DOUBLE NULL, TBCHT4_tich_luy DOUBLE NULL,
+    Tong_so_hoc_trinh DOUBLE NULL, Tong_so_hoc_trinh_tich_luy DOUBLE NULL, Tong_so_hoc_trinh_thi_lai DOUBLE NULL,
+    Tong_so_hoc_trinh_hoc_lai DOUBLE NULL, Tong_so_mon INT NULL, Tong_so_mon_thi_lai INT NULL, Tong_so_mon_hoc_lai INT NULL,
+    ID_xep_loai10 INT NULL, ID_xep_loai4 INT NULL, ID_xep_loai_tich_luy10 INT NULL, ID_xep_loai_tich_luy4 INT NULL,
+    CreateUserName VARCHAR(50) NULL, CreateDate DATETIME NULL,
+    PRIMARY KEY (ID_sv, ID_dt, Hoc_ky, Nam_hoc)
+);
+CREATE TABLE svDiemHocKyLan1 (
+    ID_sv INT NOT NULL,
+    ID_dt INT NOT NULL,
+    Hoc_ky INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    TBCHT10 DOUBLE NULL, TBCHT4 DOUBLE NULL, TBCHT10_tich_luy DOUBLE NULL, TBCHT4_tich_luy DOUBLE NULL,
+    Tong_so_hoc_trinh DOUBLE NULL, Tong_so_hoc_trinh_tich_luy DOUBLE NULL, Tong_so_hoc_trinh_thi_lai DOUBLE NULL,
+    Tong_so_hoc_trinh_hoc_lai DOUBLE NULL, Tong_so_mon INT NULL, Tong_so_mon_thi_lai INT NULL, Tong_so_mon_hoc_lai INT NULL,
+    ID_xep_loai10 INT NULL, ID_xep_loai4 INT NULL, ID_xep_loai_tich_luy10 INT NULL, ID_xep_loai_tich_luy4 INT NULL,
+    Tong_so_hoc_trinh_khong_dat_tbchp DOUBLE NULL, Tong_so_hoc_trinh_khong_dat_thi DOUBLE NULL,
+    Tong_so_hoc_trinh_khong_dat_kiem_tra DOUBLE NULL, Tong_so_mon_khong_dat_tbchp INT NULL, Tong_so_mon_khong_dat_thi INT NULL,
+    Tong_so_mon_khong_dat_kiem_tra INT NULL, TBCHT10_mon_chuyen_nganh DOUBLE NULL, TBCHT4_mon_chuyen_nganh DOUBLE NULL,
+    Diem_thuong_hoc_bong DOUBLE NULL,
+    CreateUserName VARCHAR(50) NULL, CreateDate DATETIME NULL,
+    PRIMARY KEY (ID_sv, ID_dt, Hoc_ky, Nam_hoc)
+);
+CREATE TABLE svDiemNamHoc (
+    ID_sv INT NOT NULL,
+    ID_dt INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    TBCHT10 DOUBLE NULL, TBCHT4 DOUBLE NULL, TBCHT10_tich_luy DOUBLE NULL, TBCHT4_tich_luy DOUBLE NULL,
+    Tong_so_hoc_trinh DOUBLE NULL, Tong_so_hoc_trinh_tich_luy DOUBLE NULL, Tong_so_hoc_trinh_thi_lai DOUBLE NULL,
+    Tong_so_hoc_trinh_hoc_lai DOUBLE NULL, Tong_so_mon INT NULL, Tong_so_mon_thi_lai INT NULL, Tong_so_mon_hoc_lai INT NULL,
+    ID_xep_loai10 INT NULL, ID_xep_loai4 INT NULL, ID_xep_loai_tich_luy10 INT NULL, ID_xep_loai_tich_luy4 INT NULL,
+    CreateUserName VARCHAR(50) NULL, CreateDate DATETIME NULL,
+    PRIMARY KEY (ID_sv, ID_dt, Nam_hoc)
+);
+CREATE TABLE svDiemNamHocLan1 (
+    ID_sv INT NOT NULL,
+    ID_dt INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    TBCHT10 DOUBLE NULL, TBCHT4 DOUBLE NULL, TBCHT10_tich_luy DOUBLE NULL, TBCHT4_tich_luy DOUBLE NULL,
+    Tong_so_hoc_trinh DOUBLE NULL, Tong_so_hoc_trinh_tich_luy DOUBLE NULL, Tong_so_hoc_trinh_thi_lai DOUBLE NULL,
+    Tong_so_hoc_trinh_hoc_lai DOUBLE NULL, Tong_so_mon INT NULL, Tong_so_mon_thi_lai INT NULL, Tong_so_mon_hoc_lai INT NULL,
+    ID_xep_loai10 INT NULL, ID_xep_loai4 INT NULL, ID_xep_loai_tich_luy10 INT NULL, ID_xep_loai_tich_luy4 INT NULL,
+    Tong_so_hoc_trinh_khong_dat_tbchp DOUBLE NULL, Tong_so_hoc_trinh_khong_dat_thi DOUBLE NULL,
+    Tong_so_hoc_trinh_khong_dat_kiem_tra DOUBLE NULL, Tong_so_mon_khong_dat_tbchp INT NULL, Tong_so_mon_khong_dat_thi INT NULL,
+    Tong_so_mon_khong_dat_kiem_tra INT NULL, TBCHT10_mon_chuyen_nganh DOUBLE NULL, TBCHT4_mon_chuyen_nganh DOUBLE NULL,
+    CreateUserName VARCHAR(50) NULL, CreateDate DATETIME NULL,
+    PRIMARY KEY (ID_sv, ID_dt, Nam_hoc)
+);
+CREATE TABLE svDiemToanKhoa (
+    ID_sv INT NOT NULL,
+    ID_dt INT NOT NULL,
+    TBCHT10 DOUBLE NULL, TBCHT4 DOUBLE NULL, TBCHT10_tich_luy DOUBLE NULL, TBCHT4_tich_luy DOUBLE NULL,
+    TBCHT10_mon_thuong DOUBLE NULL, TBCHT4_mon_thuong DOUBLE NULL, TBCHT10_mon_khoa_luan DOUBLE NULL, TBCHT4_mon_khoa_luan DOUBLE NULL,
+    TBCHT10_mon_dieu_kien DOUBLE NULL, TBCHT4_mon_dieu_kien DOUBLE NULL, TBCHT10_mon_tot_nghiep DOUBLE NULL, TBCHT4_mon_tot_nghiep DOUBLE NULL,
+    TBCHT10_mon_tot_nghiep_LT DOUBLE NULL, TBCHT4_mon_tot_nghiep_LT DOUBLE NULL, TBCHT10_mon_tot_nghiep_TH DOUBLE NULL,
+    TBCHT4_mon_tot_nghiep_TH DOUBLE NULL, TBCHT10_mon_nam_cuoi DOUBLE NULL, TBCHT4_mon_nam_cuoi DOUBLE NULL,
+    TBCHT10_mon_chuyen_nganh DOUBLE NULL, TBCHT4_mon_chuyen_nganh DOUBLE NULL,
+    Tong_so_hoc_trinh DOUBLE NULL, Tong_so_hoc_trinh_tich_luy DOUBLE NULL, Tong_so_hoc_trinh_thi_lai DOUBLE NULL,
+    Tong_so_hoc_trinh_hoc_lai DOUBLE NULL, Tong_so_hoc_trinh_mon_thuong DOUBLE NULL, Tong_so_hoc_trinh_mon_khoa_luan DOUBLE NULL,
+    Tong_so_hoc_trinh_mon_dieu_kien DOUBLE NULL, Tong_so_hoc_trinh_mon_tot_nghiep DOUBLE NULL,
+    Tong_so_hoc_trinh_mon_tot_nghiep_LT DOUBLE NULL, Tong_so_hoc_trinh_mon_tot_nghiep_TH DOUBLE NULL,
+    Tong_so_hoc_trinh_mon_nam_cuoi DOUBLE NULL, Tong_so_mon INT NULL, Tong_so_mon_thi_lai INT NULL, Tong_so_mon_hoc_lai INT NULL,
+    ID_xep_loai10 INT NULL, ID_xep_loai4 INT NULL, ID_xep_loai_tich_luy10 INT NULL, ID_xep_loai_tich_luy4 INT NULL,
+    ID_xep_hang INT NULL, Nam_dao_tao INT NULL, Nganh2 BOOLEAN NOT NULL DEFAULT 0,
+    Danh_sach_hoc_phan_no VARCHAR(4000) NULL, Tong_so_tin_chi_no_chuyen_nganh DOUBLE NULL,
+    CreateUserName VARCHAR(50) NULL, CreateDate DATETIME NULL,
+    PRIMARY KEY (ID_sv, ID_dt)
+);
+-- Student discipline and awards, read by the summaries and the conduct scores (issue 8)
+CREATE TABLE svKyLuat (
+    ID_ky_luat INT AUTO_INCREMENT PRIMARY KEY,
+    ID_sv INT NOT NULL,
+    Hoc_ky INT NULL,
+    Nam_hoc VARCHAR(10) NULL,
+    Muc_xu_ly INT NULL,
+    Xu_ly VARCHAR(200) NULL,
+    Ly_do VARCHAR(500) NULL,
+    So_quyet_dinh VARCHAR(50) NULL,
+    Ngay_quyet_dinh DATETIME NULL,
+    ID_hanh_vi INT NULL,
+    ID_xu_ly INT NULL,
+    ID_cap_ky_luat INT NULL
+);
+CREATE TABLE svKhenThuong (
+    ID_khen_thuong INT AUTO_INCREMENT PRIMARY KEY,
+    ID_sv INT NOT NULL,
+    Hoc_ky INT NULL,
+    Nam_hoc VARCHAR(10) NULL,
+    Hinh_thuc VARCHAR(200) NULL,
+    Ly_do VARCHAR(500) NULL,
+    So_quyet_dinh VARCHAR(50) NULL,
+    Ngay_quyet_dinh DATETIME NULL,
+    ID_loai_kt INT NULL,
+    ID_cap_khen_thuong INT NULL
+);
+-- Academic status decisions (DiemHocVu_DAL, issue 8): credit-system warnings and expulsions, year-end decisions
+CREATE TABLE svTongHopXetThoiHocCanhBao (
+    ID_sv INT NOT NULL,
+    Hoc_ky INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    ID_lop INT NULL,
+    TBCTL DOUBLE NULL,
+    TBCTK DOUBLE NULL,
+    TBC_ky_xet DOUBLE NULL,
+    Nam_dao_tao INT NULL,
+    Tong_so_tin_chi_no DOUBLE NULL,
+    Ly_do VARCHAR(1000) NULL,
+    Canh_bao_dang_ky_hoc VARCHAR(500) NULL,
+    Du_lieu_xet VARCHAR(4000) NULL,
+    CreateUserName VARCHAR(50) NULL,
+    CreateDate DATETIME NULL,
+    PRIMARY KEY (ID_sv, Hoc_ky, Nam_hoc)
+);
+CREATE TABLE svTongHopXetThoiHoc (
+    ID_sv INT NOT NULL,
+    Hoc_ky INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    ID_lop INT NULL,
+    Ly_do VARCHAR(1000) NULL,
+    Du_lieu_xet VARCHAR(4000) NULL,
+    CreateUserName VARCHAR(50) NULL,
+    CreateDate DATETIME NULL,
+    PRIMARY KEY (ID_sv, Hoc_ky, Nam_hoc)
+);
+CREATE TABLE svXetLenLopDanhSach (
+    ID_sv INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    ID_lop INT NULL,
+    TBCHT_nam DOUBLE NULL,
+    TBCHT_toan_khoa DOUBLE NULL,
+    Tong_so_hoc_trinh_no DOUBLE NULL,
+    Nam_dao_tao INT NULL,
+    Trang_thai INT NULL,
+    Ly_do VARCHAR(1000) NULL,
+    Du_lieu_xet VARCHAR(4000) NULL,
+    CreateUserName VARCHAR(50) NULL,
+    CreateDate DATETIME NULL,
+    PRIMARY KEY (ID_sv, Nam_hoc)
+);
+-- Certificates: the courses each certificate needs and the certificates granted (DiemHocVu_DAL, issue 8)
+CREATE TABLE svChungChi (
+    ID_chung_chi INT AUTO_INCREMENT PRIMARY KEY,
+    Ten_chung_chi VARCHAR(200) NULL,
+    Loai_chung_chi VARCHAR(200) NULL,
+    Bat_buoc_tot_nghiep BOOLEAN NOT NULL DEFAULT 0
+);
+CREATE TABLE svChungChiHocPhan (
+    ID_chung_chi INT NOT NULL,
+    ID_mon INT NOT NULL,
+    Tu_chon BOOLEAN NOT NULL DEFAULT 0,
+    Nhom_tu_chon INT NULL,
+    PRIMARY KEY (ID_chung_chi, ID_mon)
+);
+CREATE TABLE svChungChiSinhVien (
+    ID_sv INT NOT NULL,
+    ID_chung_chi INT NOT NULL,
+    TBCHT DOUBLE NULL,
+    ID_xep_loai INT NULL,
+    Ngay_cap DATETIME NULL,
+    Ngay_het_han DATETIME NULL,
+    PRIMARY KEY (ID_sv, ID_chung_chi)
+);
+-- Conduct scores (DiemRenLuyenDAL, issue 8): criteria, marks per criterion, the bands and the summaries
+CREATE TABLE svLoaiRenLuyen (
+    ID_loai_rl INT AUTO_INCREMENT PRIMARY KEY,
+    STT INT NULL,
+    Ten_loai VARCHAR(300) NULL,
+    Diem_toi_da DOUBLE NULL
+);
+CREATE TABLE svDiemRenLuyen (
+    ID_sv INT NOT NULL,
+    Hoc_ky INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    ID_loai_rl INT NOT NULL,
+    Diem DOUBLE NULL,
+    PRIMARY KEY (ID_sv, Hoc_ky, Nam_hoc, ID_loai_rl)
+);
+CREATE TABLE svXepLoaiRenLuyen (
+    ID_xep_loai INT AUTO_INCREMENT PRIMARY KEY,
+    Xep_loai VARCHAR(100) NULL,
+    Xep_loai_en VARCHAR(100) NULL,
+    Tu_diem DOUBLE NULL,
+    Den_diem DOUBLE NULL
+);
+CREATE TABLE svDiemRenLuyenHocKy (
+    ID_sv INT NOT NULL,
+    Hoc_ky INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    Tong_diem_RL DOUBLE NULL,
+    ID_xep_loai INT NULL,
+    Ha_diem_rl_ky BOOLEAN NULL,
+    Ky_luat VARCHAR(500) NULL,
+    CreateUserName VARCHAR(50) NULL,
+    CreateDate DATETIME NULL,
+    PRIMARY KEY (ID_sv, Hoc_ky, Nam_hoc)
+);
+CREATE TABLE svDiemRenLuyenNamHoc (
+    ID_sv INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    Tong_diem_RL DOUBLE NULL,
+    ID_xep_loai INT NULL,
+    Tong_diem_rl_ky1 DOUBLE NULL, ID_xep_loai_ky1 INT NULL, Ha_diem_rl_ky1 BOOLEAN NULL, Ky_luat_ky1 VARCHAR(500) NULL,
+    Tong_diem_rl_ky2 DOUBLE NULL, ID_xep_loai_ky2 INT NULL, Ha_diem_rl_ky2 BOOLEAN NULL, Ky_luat_ky2 VARCHAR(500) NULL,
+    CreateUserName VARCHAR(50) NULL,
+    CreateDate DATETIME NULL,
+    PRIMARY KEY (ID_sv, Nam_hoc)
+);
+CREATE TABLE svDiemRenLuyenToanKhoa (
+    ID_sv INT NOT NULL PRIMARY KEY,
+    Tong_diem_RL DOUBLE NULL,
+    ID_xep_loai INT NULL,
+    Ky_luat VARCHAR(500) NULL,
+    Tinh_theo_ky BOOLEAN NULL,
+    CreateUserName VARCHAR(50) NULL,
+    CreateDate DATETIME NULL
+);
+
+-- Catalogs and rows of the statistics reports (001 DiemHocPhanThongke, HoSoSinhVienThongke, KhenThuongThongke,
+-- KyLuatThongke, issue 9): discipline acts and measures, award kinds, admission areas, nationalities, aid kinds,
+-- family backgrounds, target groups, the 10-point grade bands and districts
+CREATE TABLE svXuLy (
+    ID_xu_ly INT AUTO_INCREMENT PRIMARY KEY,
+    Ma_xu_ly VARCHAR(20) NULL,
+    Xu_ly VARCHAR(200) NOT NULL,
+    Muc_xu_ly INT NOT NULL DEFAULT 0
+);
+CREATE TABLE svHanhVi (
+    ID_hanh_vi INT AUTO_INCREMENT PRIMARY KEY,
+    Ma_hanh_vi VARCHAR(20) NULL,
+    Hanh_vi VARCHAR(200) NOT NULL
+);
+CREATE TABLE svLoaiKhenThuong (
+    ID_loai_kt INT AUTO_INCREMENT PRIMARY KEY,
+    Ma_loai_kt VARCHAR(20) NULL,
+    Loai_khen_thuong VARCHAR(200) NOT NULL
+);
+CREATE TABLE svKhuVuc (
+    ID_kv INT AUTO_INCREMENT PRIMARY KEY,
+    Ma_kv VARCHAR(20) NULL,
+    Ten_kv VARCHAR(100) NOT NULL
+);
+CREATE TABLE svQuocTich (
+    ID_quoc_tich INT AUTO_INCREMENT PRIMARY KEY,
+    Quoc_tich VARCHAR(100) NOT NULL
+);
+CREATE TABLE svDoiTuongHocBong (
+    ID_dt_hb INT AUTO_INCREMENT PRIMARY KEY,
+    Ten_dt_hb VARCHAR(200) NOT NULL
+);
+CREATE TABLE svThanhPhanXuatThan (
+    ID_thanh_phan_xuat_than INT AUTO_INCREMENT PRIMARY KEY,
+    Ten_thanh_phan VARCHAR(200) NOT NULL
+);
+CREATE TABLE svNhomDoiTuong (
+    ID_nhom_doi_tuong INT AUTO_INCREMENT PRIMARY KEY,
+    Ten_nhom VARCHAR(200) NOT NULL
+);
+CREATE TABLE svXepLoaiPhoDiemThang10 (
+    ID_pho_diem INT AUTO_INCREMENT PRIMARY KEY,
+    Ten_pho_diem VARCHAR(50) NOT NULL,
+    Tu_diem DOUBLE NOT NULL,
+    Den_diem DOUBLE NOT NULL
+);
+CREATE TABLE svHuyen (
+    ID_huyen INT AUTO_INCREMENT PRIMARY KEY,
+    Ten_huyen VARCHAR(100) NOT NULL,
+    ID_tinh VARCHAR(10) NULL
+);
+-- Teaching schedule (001 LichGiangDay, issue 9): periods of the day, ways of teaching, and the weekly
+-- events of administrative-class (year-system) teaching, one row per week starting on its Monday
+CREATE TABLE tkbCaHoc (
+    ID_ca INT AUTO_INCREMENT PRIMARY KEY,
+    Ten_ca VARCHAR(50) NOT NULL,
+    Tu_gio VARCHAR(10) NULL,
+    Den_gio VARCHAR(10) NULL
+);
+CREATE TABLE tkbHinhThucHoc (
+    ID_hinh_thuc_hoc INT AUTO_INCREMENT PRIMARY KEY,
+    Ten_hinh_thuc_hoc VARCHAR(100) NOT NULL
+);
+CREATE TABLE tkbSukiensNienChe (
+    ID_su_kien INT AUTO_INCREMENT PRIMARY KEY,
+    ID_lop INT NOT NULL,
+    ID_mon INT NOT NULL,
+    ID_cb INT NOT NULL,
+    Hoc_ky INT NULL,
+    Nam_hoc VARCHAR(10) NULL,
+    Thu INT NOT NULL,
+    Ca_hoc INT NULL,
+    Tu_tiet INT NULL,
+    Den_tiet INT NULL,
+    ID_phong INT NULL,
+    ID_hinh_thuc_hoc INT NULL,
+    Tu_ngay_sk DATETIME NOT NULL,
+    Den_ngay_sk DATETIME NULL
+);
+-- One student's transcript (001 DiemSinhVien, issue 9): marks, components and exam marks as deleted (kept by
+-- triggers on delete), cancelled results, improvement sittings set aside, and course mappings between programmes
+CREATE TABLE svDiemXoa (
+    ID_diem INT NOT NULL,
+    ID_dv VARCHAR(10) NULL,
+    ID_sv INT NOT NULL,
+    ID_mon INT NOT NULL,
+    ID_dt INT NOT NULL,
+    Hoc_ky INT NULL,
+    Nam_hoc VARCHAR(10) NULL,
+    UserName VARCHAR(50) NULL,
+    Ngay_xoa DATETIME NULL
+);
+CREATE TABLE svDiemThanhPhanXoa (
+    ID_diem_tp INT NOT NULL,
+    ID_diem INT NOT NULL,
+    ID_thanh_phan INT NOT NULL,
+    Lan_kiem_tra INT NULL,
+    Lan_hoc_TP INT NULL,
+    Hoc_ky_TP INT NULL,
+    Nam_hoc_TP VARCHAR(10) NULL,
+    Diem DOUBLE NULL,
+    UserName VARCHAR(50) NULL,
+    Ngay_xoa DATETIME NULL
+);
+CREATE TABLE svDiemThiXoa (
+    ID_diem_thi INT NOT NULL,
+    ID_diem INT NOT NULL,
+    Lan_thi INT NULL,
+    Lan_hoc_thi INT NULL,
+    Hoc_ky_thi INT NULL,
+    Nam_hoc_thi VARCHAR(10) NULL,
+    Diem_thi DOUBLE NULL,
+    Ghi_chu VARCHAR(500) NULL,
+    UserName VARCHAR(50) NULL,
+    Ngay_xoa DATETIME NULL
+);
+CREATE TABLE svDiemHuyKetQua (
+    ID_huy INT AUTO_INCREMENT PRIMARY KEY,
+    ID_diem INT NOT NULL,
+    Hoc_ky INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    Ly_do VARCHAR(500) NULL,
+    UserName VARCHAR(50) NULL,
+    Ngay_huy DATETIME NULL
+);
+CREATE TABLE svDiemHocPhanXoa (
+    ID_diem_hp INT NOT NULL PRIMARY KEY,
+    ID_diem INT NOT NULL,
+    Lan_thi_hp INT NOT NULL,
+    Lan_hoc_hp INT NOT NULL,
+    Hoc_ky_hp INT NULL,
+    Nam_hoc_hp VARCHAR(10) NULL,
+    TBCHP DOUBLE NULL,
+    Diem_chu VARCHAR(10) NULL,
+    Diem_so DOUBLE NULL,
+    ID_diem_goc INT NULL,
+    Cong_thuc_tinh_diem VARCHAR(1000) NULL,
+    Du_lieu_tinh_diem VARCHAR(2000) NULL,
+    Ghi_chu_hp VARCHAR(500) NULL,
+    UserName VARCHAR(50) NULL,
+    Ngay_cap_nhat DATETIME NULL
+);
+CREATE TABLE svMonHocAnhXa (
+    ID_dt1 INT NOT NULL,
+    ID_mon1 INT NOT NULL,
+    ID_dt2 INT NOT NULL,
+    ID_mon2 INT NOT NULL,
+    PRIMARY KEY (ID_dt1, ID_mon1, ID_dt2, ID_mon2)
+);
+-- Knowledge blocks of a programme (general, foundation, major...); svChuongTrinhDaoTaoChiTiet.ID_kien_thuc (issue 8)
+CREATE TABLE svKhoiKienThuc (
+    ID_kien_thuc INT AUTO_INCREMENT PRIMARY KEY,
+    Ma_kien_thuc VARCHAR(20) NULL,
+    Ten_kien_thuc VARCHAR(200) NULL
 );

@@ -1,0 +1,68 @@
+Imports GarviLin.Machine
+Imports GarviLin.MarkCore.Business
+Imports GarviLin.MarkCore.Entity
+Imports Xunit
+
+''' <summary>
+''' Term and whole-course summaries (DiemTongHop) over course grades stored as the mark screens store them.
+''' </summary>
+Public Class DiemTongHopTest
+    ''' <summary>A grade of student i in a course: one sitting per (TBCHP, letter, number) triple given.</summary>
+    Friend Shared Sub Grade(ByVal data As MarkCoreData, ByVal i As Integer, ByVal mon As Integer, ByVal Hoc_ky As Integer, ByVal ParamArray sittings() As Object)
+        Dim id As Integer = MarkCoreData.NewId("INSERT INTO svDiem (ID_dv, ID_sv, ID_mon, ID_dt, Hoc_ky, Nam_hoc) VALUES ('P1', " & data.ID_sv(i) & ", " & mon & ", " & data.ID_dt & ", " & Hoc_ky & ", '" & MarkCoreData.Nam_hoc & "')")
+        For k As Integer = 0 To sittings.Length - 1 Step 3
+            UDB.Execute("INSERT INTO svDiemHocPhan (ID_diem, Lan_thi_hp, Lan_hoc_hp, Hoc_ky_hp, Nam_hoc_hp, TBCHP, Diem_chu, Diem_so) VALUES (" & id & ", " & (k \ 3 + 1) &
+                        ", 1, " & Hoc_ky & ", '" & MarkCoreData.Nam_hoc & "', " & CDbl(sittings(k)).ToString(Globalization.CultureInfo.InvariantCulture) & ", '" & sittings(k + 1) & "', " & sittings(k + 2) & ")")
+        Next
+    End Sub
+
+    ''' <summary>The system's own 4-point ranking bands (copied from the shared ones), as a system configures them.</summary>
+    Friend Shared Sub Bands(ByVal data As MarkCoreData)
+        UDB.Execute("INSERT INTO svXepLoaiHocTap (ID_he, Ma_xep_loai, Xep_loai, Xep_loai_en, Tu_diem, Den_diem) SELECT " & data.ID_he &
+                    ", Ma_xep_loai, Xep_loai, Xep_loai_en, Tu_diem, Den_diem FROM svXepLoaiHocTap WHERE ID_he IS NULL")
+    End Sub
+
+    Friend Shared Function ClassOf(ByVal data As MarkCoreData) As Lop
+        Dim lop As New Lop()
+        lop.ID_he = data.ID_he : lop.ID_lop = data.ID_lop : lop.dsID_lop = data.ID_lop.ToString() : lop.Khoa_hoc = 2026 : lop.Nien_khoa = "2026-2030"
+        Return lop
+    End Function
+
+    Friend Shared Sub RemoveSummaries(ByVal data As MarkCoreData)
+        For Each t As String In {"svDiemHocKy", "svDiemHocKyLan1", "svDiemNamHoc", "svDiemNamHocLan1", "svDiemToanKhoa"}
+            UDB.Execute("DELETE FROM " & t & " WHERE ID_sv IN (" & String.Join(",", data.ID_sv) & ")")
+        Next
+        UDB.Execute("DELETE FROM svXepLoaiHocTap WHERE ID_he = " & data.ID_he)
+    End Sub
+
+    <Fact>
+    Public Sub TermSummary_IsComputedStored_AndShownWithAColumnPerCourse()
+        Dim data As New MarkCoreData()
+        Try
+            Bands(data)
+            Dim mon2 As Integer = data.NewCourse("2")
+            Grade(data, 0, data.ID_mon, 1, 7.5, "B", 3)
+            Grade(data, 0, mon2, 1, 8.6, "A", 4)
+            Grade(data, 1, data.ID_mon, 1, 3.0, "F", 0, 6.0, "C", 2)
+            Grade(data, 1, mon2, 1, 5.0, "D", 1)
+            Dim th As New DiemTongHop(data.ID_he, "test")
+            Assert.True(th.TongHopDiemHocKy(1, MarkCoreData.Nam_hoc, ClassOf(data), False))
+            ' (7.5*3 + 8.6*3) / 6 = 8.05 and (3*3 + 4*3) / 6 = 3.5, a "Giỏi" on the 4-point scale
+            Dim row As DataTable = UDB.SelectTable("SELECT h.TBCHT10, h.TBCHT4, h.Tong_so_hoc_trinh_tich_luy, x.Xep_loai FROM svDiemHocKy h JOIN svXepLoaiHocTap x ON x.ID_xep_loai = h.ID_xep_loai4 WHERE h.ID_sv = " & data.ID_sv(0))
+            Assert.Equal(8.05, CDbl(row.Rows(0)("TBCHT10")))
+            Assert.Equal(3.5, CDbl(row.Rows(0)("TBCHT4")))
+            Assert.Equal(6.0, CDbl(row.Rows(0)("Tong_so_hoc_trinh_tich_luy")))
+            Assert.Equal("Giỏi", row.Rows(0)("Xep_loai"))
+            ' Student 1 passed the first course at the resit: (6*3 + 5*3) / 6 = 5.5, with one course resat
+            Assert.Equal(5.5, CDbl(MarkCoreData.Value("SELECT TBCHT10 FROM svDiemHocKy WHERE ID_sv = " & data.ID_sv(1))))
+
+            Dim pivot As DataTable = th.Load_DiemTongHopHocKy(1, MarkCoreData.Nam_hoc, ClassOf(data), 0, False)
+            pivot.DefaultView.RowFilter = "ID_sv = " & data.ID_sv(0)
+            Assert.Equal("8.6", pivot.DefaultView(0)("M" & mon2 & "_3").ToString())
+            Assert.Equal(8.05, CDbl(pivot.DefaultView(0)("TBCHT10")))
+        Finally
+            RemoveSummaries(data)
+            data.Remove()
+        End Try
+    End Sub
+End Class
