@@ -169,6 +169,7 @@ Public Class frmGiaoVienImportExcel
                mGiangVien.ID_hoc_vi = dt.DefaultView(i).Item("ID_hoc_vi")
                mGiangVien.ID_khoa = dt.DefaultView(i).Item("ID_khoa")
                mGiangVien.ID_gioi_tinh = dt.DefaultView(i).Item("ID_gioi_tinh")
+               mGiangVien.ID_cb = dt.DefaultView(i).Item("ID_cb")
                If dt.Columns.Contains("Thinh_giang") Then
                   ' Only "1" or "x"/"X" marks a visiting lecturer. Any other value leaves the
                   ' property at its default.

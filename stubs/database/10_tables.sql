@@ -1192,7 +1192,9 @@ CREATE TABLE tkbLopTinChi (
     ID_cb INT NULL,
     Tu_ngay DATETIME NULL,
     Den_ngay DATETIME NULL,
-    So_sv_max INT NULL
+    So_sv_max INT NULL,
+    Ky_hieu_lop_tc VARCHAR(50) NULL,
+    STT_lop INT NULL
 );
 CREATE TABLE tkbSukiensTinChi (
     ID_su_kien INT AUTO_INCREMENT PRIMARY KEY,
@@ -1204,7 +1206,9 @@ CREATE TABLE tkbSukiensTinChi (
     Tu_ngay_sk DATETIME NULL,
     Den_ngay_sk DATETIME NULL,
     Ca_hoc INT NULL,
-    ID_hinh_thuc_hoc INT NULL
+    ID_hinh_thuc_hoc INT NULL,
+    Tiet INT AS (Tu_tiet - 1) VIRTUAL,
+    So_tiet INT AS (Den_tiet - Tu_tiet + 1) VIRTUAL
 );
 CREATE TABLE svDanhSachLopTinChi (
     ID_lop_tc INT NOT NULL,
@@ -1741,7 +1745,20 @@ CREATE TABLE svToChucThi (
     Hoc_ky INT NOT NULL,
     Nam_hoc VARCHAR(10) NOT NULL,
     Lan_thi INT NOT NULL DEFAULT 1,
-    Ngay_thi DATETIME NULL
+    Ngay_thi DATETIME NULL,
+    ID_khoa INT NULL,
+    Dot_thi INT NOT NULL DEFAULT 1,
+    Ca_thi INT NULL,
+    Tu_tiet INT NULL,
+    Den_tiet INT NULL,
+    Gio_thi VARCHAR(50) NULL,
+    Khoa_hoc INT NULL,
+    ID_chuyen_nganh INT NULL,
+    ID_hinh_thuc_thi INT NULL,
+    Thoi_gian_lam_bai INT NULL,
+    Trang_thai BOOLEAN NOT NULL DEFAULT 0,
+    Hoc_ky_chuyen_gio INT NULL,
+    Nam_hoc_chuyen_gio VARCHAR(10) NULL
 );
 CREATE TABLE svToChucThiChiTiet (
     ID_thi INT NOT NULL,
@@ -1749,6 +1766,17 @@ CREATE TABLE svToChucThiChiTiet (
     ID_sv INT NOT NULL,
     Tui_so INT NOT NULL DEFAULT 0,
     SBD VARCHAR(20) NULL,
+    ID_ds_thi INT NOT NULL AUTO_INCREMENT UNIQUE,
+    So_bao_danh VARCHAR(20) NULL,
+    So_phach VARCHAR(20) NULL,
+    Ghi_chu_thi VARCHAR(500) NULL,
+    OrderBy INT NULL,
+    Ky_hieu_thi VARCHAR(20) NULL,
+    Hoc_ky_thi INT NULL,
+    Nam_hoc_thi VARCHAR(10) NULL,
+    STT_ds_thi INT NULL,
+    Ghi_chu_danh_phach VARCHAR(500) NULL,
+    ID_lop_tc INT NULL,
     PRIMARY KEY (ID_thi, ID_sv)
 );
 
@@ -1825,7 +1853,12 @@ CREATE TABLE svDanhsachsv (
 CREATE TABLE svXepLoaiHocBong (
     ID_xep_loai_hb INT AUTO_INCREMENT PRIMARY KEY,
     ID_he INT NULL,
-    Ten_xep_loai VARCHAR(100) NOT NULL
+    Ten_xep_loai VARCHAR(100) NOT NULL,
+    Ma_xep_loai VARCHAR(20) NULL,
+    Tu_diem_ht DOUBLE NULL,
+    Tu_diem_ht4 DOUBLE NULL,
+    Tu_diem_rl DOUBLE NULL,
+    So_tien DECIMAL(18,2) NULL
 );
 CREATE TABLE svToChucThiQuyDinhDangKy (
     ID_quy_dinh INT AUTO_INCREMENT PRIMARY KEY,
@@ -1973,6 +2006,10 @@ CREATE TABLE svDanhSachHocBong (
     Diem_ren_luyen DOUBLE NULL,
     So_tien DECIMAL(18,2) NULL,
     Ghi_chu VARCHAR(500) NULL,
+    Hoc_ky INT NULL,
+    Nam_hoc VARCHAR(10) NULL,
+    HB_HT DECIMAL(18,2) NULL,
+    HB_CS DECIMAL(18,2) NULL,
     PRIMARY KEY (ID_phan_bo, ID_sv, Phuong_an_xet)
 );
 
@@ -2747,7 +2784,7 @@ CREATE TABLE svTongHopXetThoiHocCanhBao (
     Nam_dao_tao INT NULL,
     Tong_so_tin_chi_no DOUBLE NULL,
     Ly_do VARCHAR(1000) NULL,
-    Canh_bao_dang_ky_hoc VARCHAR(500) NULL,
+    Canh_bao_dang_ky_hoc BOOLEAN NULL,
     Du_lieu_xet VARCHAR(4000) NULL,
     CreateUserName VARCHAR(50) NULL,
     CreateDate DATETIME NULL,
@@ -3011,4 +3048,150 @@ CREATE TABLE svKhoiKienThuc (
     ID_kien_thuc INT AUTO_INCREMENT PRIMARY KEY,
     Ma_kien_thuc VARCHAR(20) NULL,
     Ten_kien_thuc VARCHAR(200) NULL
+);
+
+-- Exam rooms of an exam (svToChucThiPhong: invigilators, markers, papers), re-marking requests
+-- (svToChucThiPhucKhao) and the exam forms (svHinhThucThi; Trac_nghiem = multiple choice)
+-- (TochucThi_DAL)
+CREATE TABLE svToChucThiPhong (
+    ID_phong_thi INT AUTO_INCREMENT PRIMARY KEY,
+    ID_thi INT NOT NULL,
+    ID_phong INT NULL,
+    Ten_phong VARCHAR(50) NULL,
+    So_sv INT NOT NULL DEFAULT 0,
+    ID_lop INT NULL,
+    ID_giam_thi1 INT NULL,
+    ID_giam_thi2 INT NULL,
+    ID_giam_thi3 INT NULL,
+    ID_giam_thi4 INT NULL,
+    ID_cham_thi1 INT NULL,
+    ID_cham_thi2 INT NULL,
+    So_bai_thi INT NULL,
+    Dia_diem_cham_thi VARCHAR(500) NULL,
+    Thoi_gian_cham_thi VARCHAR(200) NULL
+);
+CREATE TABLE svToChucThiPhucKhao (
+    ID_phuc_khao INT AUTO_INCREMENT PRIMARY KEY,
+    ID_thi INT NOT NULL,
+    ID_ds_thi INT NOT NULL,
+    Lan INT NOT NULL DEFAULT 1,
+    Diem1 DOUBLE NULL,
+    Diem2 DOUBLE NULL,
+    Ghi_chu VARCHAR(500) NULL
+);
+CREATE TABLE svHinhThucThi (
+    ID_hinh_thuc_thi INT AUTO_INCREMENT PRIMARY KEY,
+    Ma_hinh_thuc_thi VARCHAR(20) NOT NULL,
+    Hinh_thuc_thi VARCHAR(200) NOT NULL,
+    Trac_nghiem BOOLEAN NOT NULL DEFAULT 0
+);
+
+-- Equivalent courses (MonHocTuongDuong_DAL): course ID_mon of So_tin_chi credits counts as ID_mon1
+CREATE TABLE svMonHocTuongDuong (
+    ID_mon INT NOT NULL,
+    ID_mon1 INT NOT NULL,
+    So_tin_chi DOUBLE NULL,
+    So_tin_chi1 DOUBLE NULL,
+    PRIMARY KEY (ID_mon, ID_mon1)
+);
+
+-- Class attendance log: one row per taught session of a class (NhatKyDiemDanhLop_DAL)
+CREATE TABLE svNhatKyDiemDanhLop (
+    ID_nhat_ky_diem_danh INT AUTO_INCREMENT PRIMARY KEY,
+    Hoc_ky INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    ID_lop INT NULL,
+    ID_lop_tc INT NULL,
+    ID_mon INT NOT NULL,
+    ID_cb INT NULL,
+    Phong_hoc VARCHAR(50) NULL,
+    Ngay_diem_danh DATETIME NOT NULL,
+    Thu_diem_danh INT NULL,
+    Ca_hoc INT NULL,
+    Nhom_thu INT NULL,
+    Ten_lop_ghep VARCHAR(200) NULL,
+    Lop_ghep BOOLEAN NOT NULL DEFAULT 0,
+    Si_so_lop INT NULL,
+    Si_so_di_hoc INT NULL,
+    Si_so_lop_dd INT NULL,
+    Si_so_di_hoc_dd INT NULL,
+    Tong_so_tiet INT NULL,
+    So_tiet_day INT NULL,
+    Ghi_chu VARCHAR(500) NULL,
+    So_phut_that_thoat INT NULL,
+    Khong_ghi_hinh BOOLEAN NOT NULL DEFAULT 0,
+    Khong_thoat_lop BOOLEAN NOT NULL DEFAULT 0,
+    Nghi_hoc BOOLEAN NOT NULL DEFAULT 0,
+    Hoc_bu BOOLEAN NOT NULL DEFAULT 0,
+    Khong_bat_cam BOOLEAN NOT NULL DEFAULT 0,
+    CreateDate DATETIME NULL,
+    CreateUserName VARCHAR(50) NULL,
+    ModifyDate DATETIME NULL,
+    ModifyUserName VARCHAR(50) NULL
+);
+
+-- Registrations to sit an exam again to improve a passed mark (svToChucThiDangKyCaiThienDiem: the
+-- student's online request with its approval; svDanhSachThiCaiThien: the office's list) and to
+-- re-study a course (svDanhSachHocLai) (ToChucThiDangKyCaiThienDiem_DAL, DanhSachThiCaiThien_DAL,
+-- DanhSachHocLai_DAL)
+CREATE TABLE svToChucThiDangKyCaiThienDiem (
+    ID_sv INT NOT NULL,
+    Hoc_ky INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    ID_mon INT NOT NULL,
+    Duyet BOOLEAN NOT NULL DEFAULT 0,
+    Hoc_ky_thi INT NULL,
+    Nam_hoc_thi VARCHAR(10) NULL,
+    Ghi_chu VARCHAR(500) NULL,
+    Ngay_dang_ky DATETIME NULL,
+    UserName VARCHAR(50) NULL,
+    Ngay_duyet DATETIME NULL,
+    PRIMARY KEY (ID_sv, Hoc_ky, Nam_hoc, ID_mon)
+);
+CREATE TABLE svDanhSachThiCaiThien (
+    ID_dk_thi_lai INT AUTO_INCREMENT PRIMARY KEY,
+    Hoc_ky INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    ID_sv INT NOT NULL,
+    ID_mon INT NOT NULL,
+    So_hoc_trinh INT NULL,
+    Ngay_cap_nhat DATETIME NULL
+);
+CREATE TABLE svDanhSachHocLai (
+    ID_dk_hoc_lai INT AUTO_INCREMENT PRIMARY KEY,
+    Hoc_ky INT NOT NULL,
+    Nam_hoc VARCHAR(10) NOT NULL,
+    ID_sv INT NOT NULL,
+    ID_mon INT NOT NULL,
+    So_hoc_trinh INT NULL,
+    Ten_lop_hoc_lai VARCHAR(100) NULL,
+    ID_lop INT NULL
+);
+
+-- Exam and component marks as they were before each change (kept by the update triggers of
+-- 20_DiemLog_DAL.sql; DiemLog_DAL lists them beside svDiemThiXoa / svDiemThanhPhanXoa)
+CREATE TABLE svDiemThiSua (
+    ID_diem_thi INT NOT NULL,
+    ID_diem INT NOT NULL,
+    Lan_thi INT NULL,
+    Lan_hoc_thi INT NULL,
+    Hoc_ky_thi INT NULL,
+    Nam_hoc_thi VARCHAR(10) NULL,
+    Diem_thi_cu DOUBLE NULL,
+    Diem_thi_moi DOUBLE NULL,
+    UserName VARCHAR(50) NULL,
+    Ngay_sua DATETIME NULL
+);
+CREATE TABLE svDiemThanhPhanSua (
+    ID_diem_tp INT NOT NULL,
+    ID_diem INT NOT NULL,
+    ID_thanh_phan INT NOT NULL,
+    Lan_kiem_tra INT NULL,
+    Lan_hoc_TP INT NULL,
+    Hoc_ky_TP INT NULL,
+    Nam_hoc_TP VARCHAR(10) NULL,
+    Diem_cu DOUBLE NULL,
+    Diem_moi DOUBLE NULL,
+    UserName VARCHAR(50) NULL,
+    Ngay_sua DATETIME NULL
 );

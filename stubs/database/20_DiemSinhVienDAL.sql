@@ -21,7 +21,6 @@ DROP PROCEDURE IF EXISTS sp_ptThongTinSinhVien_Load;
 DROP PROCEDURE IF EXISTS sp_svKyLuatSV_Load;
 DROP PROCEDURE IF EXISTS sp_svKhenThuongKyLuatSinhVien_TotNghiep_Load_List;
 DROP PROCEDURE IF EXISTS sp_svXLRenLuyen_Load;
-DROP PROCEDURE IF EXISTS sp_svHe_Load_QuyChe_Nhom;
 DROP PROCEDURE IF EXISTS sp_svDiemRenLuyen_SinhVien_TongHop_HocKy_Load;
 DROP PROCEDURE IF EXISTS sp_svDiemRenLuyen_SinhVien_ToanKhoaTungNam_Load;
 DROP PROCEDURE IF EXISTS sp_svDiemRenLuyen_SinhVien_ToanKhoaTungKy_Load;
@@ -55,10 +54,11 @@ CREATE TRIGGER trg_svDiemThi_Xoa AFTER DELETE ON svDiemThi FOR EACH ROW
     VALUES (OLD.ID_diem_thi, OLD.ID_diem, OLD.Lan_thi, OLD.Lan_hoc_thi, OLD.Hoc_ky_thi, OLD.Nam_hoc_thi, OLD.Diem_thi, OLD.Ghi_chu, OLD.UserName, NOW())$$
 -- The transcript rows of tmp_svDiemTH (filled by sp_svDiemTongHop_HocPhan_Chon): the chosen grade of each
 -- course (TBCHP, TBCMH_Max, Diem_so_max, Diem_chu_max), the first sitting of that study (TBCHP1, TBCMH_lan1,
--- Diem_so_lan1, Diem_chu_lan1), its second sitting (TBCHP2), the latest sitting (TBCMH_KL), and the student.
+-- Diem_so_lan1, Diem_chu_lan1), its second sitting (TBCHP2), the latest sitting (TBCMH_KL), and the student;
+-- Thang_nhap_diem is 10 (marks entered on the 10-point scale) where the programme names none.
 CREATE PROCEDURE sp_svDiemSinhVien_KetQua()
 BEGIN
-    SELECT t.*, s.Ma_sv, s.Ho_ten, s.Ngay_sinh, ct.Thang_nhap_diem,
+    SELECT t.*, s.Ma_sv, s.Ho_ten, s.Ngay_sinh, IFNULL(ct.Thang_nhap_diem, 10) AS Thang_nhap_diem,
            t.TBCHP AS TBCMH_Max, t.Diem_so AS Diem_so_max, t.Diem_chu AS Diem_chu_max,
            t.TBCHP1 AS TBCMH_lan1, h1.Diem_so AS Diem_so_lan1, IFNULL(h1.Diem_chu, '') AS Diem_chu_lan1,
            h2.TBCHP AS TBCHP2,
@@ -162,14 +162,6 @@ END$$
 CREATE PROCEDURE sp_svXLRenLuyen_Load()
 BEGIN
     SELECT ID_xep_loai, Xep_loai, Xep_loai_en, Tu_diem, Den_diem FROM svXepLoaiRenLuyen ORDER BY Tu_diem;
-END$$
--- The rule set's parameters of a group: every Ma_tham_so starting with the group's name (He_so_nam -> He_so_nam_1 ...).
-CREATE PROCEDURE sp_svHe_Load_QuyChe_Nhom(IN pQuy_che INT, IN pMa_tham_so VARCHAR(100))
-BEGIN
-    SELECT Quy_che, Ma_tham_so, Ten_tham_so, Gia_tri, Nhom_tham_so
-    FROM svThamSoQuyChe
-    WHERE Quy_che = pQuy_che AND Ma_tham_so LIKE CONCAT(pMa_tham_so, '%')
-    ORDER BY Ma_tham_so;
 END$$
 -- The student's conduct score per term: the sum of the criteria marks (So_tieu_chi of them) and the highest
 -- discipline level of that term.

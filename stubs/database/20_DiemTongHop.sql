@@ -5,7 +5,7 @@
 -- svDiemNamHocLan1, svDiemToanKhoa) and the reports and graduation lists built on them.
 
 -- Every course grade sitting (svDiemHocPhan) with its course's attributes, the exam and practical mark of the
--- same sitting, and the lowest component mark of the same study. Flags come back as numbers (0/1).
+-- same sitting, and the lowest component mark of the same study (-1: none). Flags come back as numbers (0/1).
 CREATE OR REPLACE VIEW vsvDiemTongHopHP AS
 SELECT d.ID_diem, d.ID_sv, d.ID_dt, d.ID_mon, hp.ID_diem_hp, hp.Lan_hoc_hp, hp.Lan_thi_hp, hp.Hoc_ky_hp, hp.Nam_hoc_hp,
        hp.TBCHP, IFNULL(hp.Diem_chu, '') AS Diem_chu, IFNULL(hp.Diem_so, 0) AS Diem_so, IFNULL(hp.Ghi_chu_hp, '') AS Ghi_chu_hp,
@@ -14,7 +14,7 @@ SELECT d.ID_diem, d.ID_sv, d.ID_dt, d.ID_mon, hp.ID_diem_hp, hp.Lan_hoc_hp, hp.L
        (SELECT MAX(th.Diem_thuc_hanh) FROM svDiemThucHanh th WHERE th.ID_diem = d.ID_diem
            AND th.Lan_thi_thuc_hanh = hp.Lan_thi_hp AND th.Lan_hoc_thuc_hanh = hp.Lan_hoc_hp) AS Diem_thi_TH,
        (SELECT COUNT(*) FROM svDiemThucHanh th WHERE th.ID_diem = d.ID_diem AND th.Lan_hoc_thuc_hanh = hp.Lan_hoc_hp) AS So_lan_thi_TH,
-       (SELECT MIN(tp.Diem) FROM svDiemThanhPhan tp WHERE tp.ID_diem = d.ID_diem AND tp.Lan_hoc_TP = hp.Lan_hoc_hp) AS Diem_thanh_phan_min,
+       IFNULL((SELECT MIN(tp.Diem) FROM svDiemThanhPhan tp WHERE tp.ID_diem = d.ID_diem AND tp.Lan_hoc_TP = hp.Lan_hoc_hp), -1) AS Diem_thanh_phan_min,
        mh.Ky_hieu, mh.Ten_mon, IFNULL(ct.So_hoc_trinh, 0) AS So_hoc_trinh, IFNULL(ct.So_hoc_trinh_thuc_hanh, 0) AS So_hoc_trinh_thuc_hanh,
        IFNULL(ct.Ky_thu, 0) AS Ky_thu, IFNULL(ct.STT_mon, 0) AS STT_mon,
        CAST(IFNULL(ct.Tu_chon, 0) AS SIGNED) AS Tu_chon,
@@ -26,7 +26,8 @@ SELECT d.ID_diem, d.ID_sv, d.ID_dt, d.ID_mon, hp.ID_diem_hp, hp.Lan_hoc_hp, hp.L
        CAST(IFNULL(ct.Mon_khoa_luan, 0) AS SIGNED) AS Mon_khoa_luan,
        CAST(IFNULL(ct.Mon_chung_chi, 0) AS SIGNED) AS Mon_chung_chi,
        CAST(IFNULL(ct.Mon_chuyen_nganh, 0) AS SIGNED) AS Mon_chuyen_nganh,
-       IFNULL(ct.Diem_TBCHP_dat, 0) AS Diem_TBCHP_dat, IFNULL(ct.Diem_thi_dat, 0) AS Diem_thi_dat
+       IFNULL(ct.Diem_TBCHP_dat, 0) AS Diem_TBCHP_dat, IFNULL(ct.Diem_thi_dat, 0) AS Diem_thi_dat,
+       IFNULL(ct.ID_mon_cha, 0) AS ID_mon_cha
 FROM svDiemHocPhan hp
 INNER JOIN svDiem d ON d.ID_diem = hp.ID_diem
 INNER JOIN svMonHoc mh ON mh.ID_mon = d.ID_mon
@@ -46,7 +47,8 @@ DELIMITER $$
 -- Fills tmp_svDiemTH with the course grades the summaries read. pKieu: 'HK' the term's grade of each course
 -- (latest study, best sitting), 'NH' the same over a school year, 'TK' the best grade over the whole course,
 -- 'LC' the latest study's grade. pLan1 keeps the first study only, and its first sitting. pTatCa keeps every
--- sitting. So_lan_thi counts the sittings of the chosen study; TBCHP1/Ghi_chu_hp1/Diem_thi1 are its first sitting.
+-- sitting. So_lan_thi counts the sittings of the chosen study; TBCHP1/Ghi_chu_hp1/Diem_thi1 are its first sitting (Diem_thi1
+-- -1: no exam mark).
 CREATE PROCEDURE sp_svDiemTongHop_HocPhan_Chon(IN pKieu VARCHAR(5), IN pLan1 BOOLEAN, IN pTatCa BOOLEAN, IN pHoc_ky INT,
                                                IN pNam_hoc VARCHAR(10), IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT,
                                                IN pdsID_lop VARCHAR(4000), IN pdsID_dt VARCHAR(4000), IN pID_sv INT)
@@ -55,7 +57,7 @@ BEGIN
     CREATE TEMPORARY TABLE tmp_svDiemTH AS
     SELECT x.ID_sv, x.ID_dt, x.ID_mon, x.ID_diem, x.ID_lop, x.Ky_hieu, x.Ten_mon, x.So_hoc_trinh, x.So_hoc_trinh_thuc_hanh,
            x.Ky_thu, x.STT_mon, x.Tu_chon, x.Khong_tinh_TBCHT, x.Mon_thuc_hanh, x.Mon_ly_thuyet_thuc_hanh, x.Mon_tot_nghiep,
-           x.Mon_dk_tn, x.Mon_khoa_luan, x.Mon_chung_chi, x.Mon_chuyen_nganh, x.Diem_TBCHP_dat, x.Diem_thi_dat,
+           x.Mon_dk_tn, x.Mon_khoa_luan, x.Mon_chung_chi, x.Mon_chuyen_nganh, x.Diem_TBCHP_dat, x.Diem_thi_dat, x.ID_mon_cha,
            x.Hoc_ky_hp AS Hoc_ky, x.Nam_hoc_hp AS Nam_hoc, x.Hoc_ky_hp, x.Nam_hoc_hp, x.Lan_hoc_hp, x.Lan_thi_hp,
            x.Lan_thi_hp AS Lan_thi, x.TBCHP, x.Diem_chu, x.Diem_so, x.Ghi_chu_hp, x.TBCHP1, x.Ghi_chu_hp1,
            x.Diem_thi, x.Diem_thi1, x.Diem_thi_TH, x.So_lan_thi, x.So_lan_thi_TH, x.Diem_thanh_phan_min,
@@ -65,7 +67,7 @@ BEGIN
                COUNT(*) OVER (PARTITION BY v.ID_diem, v.Lan_hoc_hp) AS So_lan_thi,
                FIRST_VALUE(v.TBCHP) OVER (PARTITION BY v.ID_diem, v.Lan_hoc_hp ORDER BY v.Lan_thi_hp) AS TBCHP1,
                FIRST_VALUE(v.Ghi_chu_hp) OVER (PARTITION BY v.ID_diem, v.Lan_hoc_hp ORDER BY v.Lan_thi_hp) AS Ghi_chu_hp1,
-               FIRST_VALUE(v.Diem_thi) OVER (PARTITION BY v.ID_diem, v.Lan_hoc_hp ORDER BY v.Lan_thi_hp) AS Diem_thi1,
+               IFNULL(FIRST_VALUE(v.Diem_thi) OVER (PARTITION BY v.ID_diem, v.Lan_hoc_hp ORDER BY v.Lan_thi_hp), -1) AS Diem_thi1,
                ROW_NUMBER() OVER (PARTITION BY v.ID_sv, v.ID_dt, v.ID_mon
                    ORDER BY IF(pLan1, v.Lan_thi_hp, 0), IF(pKieu = 'TK', v.TBCHP, 0) DESC, v.Nam_hoc_hp DESC, v.Hoc_ky_hp DESC,
                             v.Lan_hoc_hp DESC, v.TBCHP DESC, v.Lan_thi_hp DESC) AS rn
@@ -361,7 +363,7 @@ CREATE PROCEDURE sp_svDiemHocKyLan1_DiemHocPhan_DiemThanhPhan_Load_List(IN pID_d
                                                                         IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
 BEGIN
     CALL sp_svDiemTongHop_HocPhan_Chon('HK', 1, 0, pHoc_ky, pNam_hoc, pID_he, pID_khoa, pKhoa_hoc, pdsID_lop, NULL, NULL);
-    SELECT ID_sv, ID_dt, ID_mon, So_hoc_trinh, Diem_thanh_phan_min FROM tmp_svDiemTH WHERE Diem_thanh_phan_min IS NOT NULL;
+    SELECT ID_sv, ID_dt, ID_mon, So_hoc_trinh, Diem_thanh_phan_min FROM tmp_svDiemTH WHERE Diem_thanh_phan_min >= 0;
 END$$
 -- Each component mark of the term's first-study course grades, for the pivot's component columns
 CREATE PROCEDURE sp_svDiemHocKyLan1_DiemHocPhan_DiemThanhPhan_HienThi_Load_List(IN pID_dv VARCHAR(10), IN pHoc_ky INT, IN pNam_hoc VARCHAR(10), IN pID_he INT,
@@ -699,5 +701,288 @@ BEGIN
       AND (IFNULL(pKhoa_hoc, 0) = 0 OR sv.Khoa_hoc = pKhoa_hoc)
       AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0)
     GROUP BY x.ID_sv;
+END$$
+DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------------------
+-- Reports: credits per knowledge block, mark-entry progress
+-- ---------------------------------------------------------------------------------------------------------
+DROP PROCEDURE IF EXISTS sp_svDiemHocPhan_KhoiKienThucTheoChuongTrinhDaoTao_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDiemHocPhan_TongHopTinChiTichLuyTheoKhoiKienThuc_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDiemTongHop_ThongKeNhapDiem;
+DROP PROCEDURE IF EXISTS sp_svDiemThanhPhan_ThongkeNhapDiem_LopKeHoach_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDiemThanhPhan_ThongkeNhapDiem_LopTinChi_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDiemThi_ThongkeNhapDiem_LopKeHoach_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDiemThi_ThongkeNhapDiem_LopTinChi_Load_List;
+DELIMITER $$
+-- The knowledge blocks of the programmes of the system / faculty / intake / specialisation, with their credits
+CREATE PROCEDURE sp_svDiemHocPhan_KhoiKienThucTheoChuongTrinhDaoTao_Load_List(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pID_chuyen_nganh INT)
+BEGIN
+    SELECT k.ID_kien_thuc, k.Ma_kien_thuc, k.Ten_kien_thuc, SUM(ct.So_hoc_trinh) AS So_tin_chi
+    FROM svChuongTrinhDaoTaoChiTiet ct
+    INNER JOIN svChuongTrinhDaoTao dt ON dt.ID_dt = ct.ID_dt
+    INNER JOIN svKhoiKienThuc k ON k.ID_kien_thuc = ct.ID_kien_thuc
+    WHERE (IFNULL(pID_he, 0) = 0 OR dt.ID_he = pID_he)
+      AND (IFNULL(pID_khoa, 0) = 0 OR dt.ID_khoa = pID_khoa)
+      AND (IFNULL(pKhoa_hoc, 0) = 0 OR dt.Khoa_hoc = pKhoa_hoc)
+      AND (IFNULL(pID_chuyen_nganh, 0) = 0 OR dt.ID_chuyen_nganh = pID_chuyen_nganh)
+    GROUP BY k.ID_kien_thuc, k.Ma_kien_thuc, k.Ten_kien_thuc
+    ORDER BY k.ID_kien_thuc;
+END$$
+-- Credits each student has accumulated (best grade at or above the system's pass mark) per knowledge block
+CREATE PROCEDURE sp_svDiemHocPhan_TongHopTinChiTichLuyTheoKhoiKienThuc_Load_List(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
+BEGIN
+    DECLARE vDat DOUBLE DEFAULT 4;
+    SELECT IFNULL(MAX(CAST(q.Gia_tri AS DOUBLE)), 4) INTO vDat FROM svThamSoQuyChe q INNER JOIN svHe h ON h.Quy_che = q.Quy_che
+    WHERE h.ID_he = pID_he AND q.Ma_tham_so = 'Diem_hoc_phan_dat';
+    CALL sp_svDiemTongHop_HocPhan_Chon('TK', 0, 0, NULL, NULL, pID_he, pID_khoa, pKhoa_hoc, pdsID_lop, NULL, NULL);
+    SELECT t.ID_sv, ct.ID_kien_thuc, SUM(t.So_hoc_trinh) AS So_tin_chi_tich_luy
+    FROM tmp_svDiemTH t
+    INNER JOIN svChuongTrinhDaoTaoChiTiet ct ON ct.ID_dt = t.ID_dt AND ct.ID_mon = t.ID_mon
+    WHERE ct.ID_kien_thuc IS NOT NULL AND t.TBCHP >= vDat AND t.Diem_chu <> 'F'
+    GROUP BY t.ID_sv, ct.ID_kien_thuc;
+END$$
+-- Mark-entry progress of the term per class and course: the students, and how many have component (pLoai 'TP')
+-- or exam (pLoai 'THI') marks. pTinChi groups by credit class, otherwise by administrative class.
+CREATE PROCEDURE sp_svDiemTongHop_ThongKeNhapDiem(IN pLoai VARCHAR(5), IN pTinChi BOOLEAN, IN pHoc_ky INT, IN pNam_hoc VARCHAR(10),
+                                                  IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
+BEGIN
+    IF pTinChi THEN
+        SELECT l.ID_lop_tc, l.Ten_lop_tc AS Ten_lop, m.ID_mon, mh.Ky_hieu, mh.Ten_mon, COUNT(DISTINCT x.ID_sv) AS So_sv,
+               COUNT(DISTINCT CASE WHEN (pLoai = 'TP' AND EXISTS (SELECT 1 FROM svDiemThanhPhan tp WHERE tp.ID_diem = d.ID_diem AND tp.Diem IS NOT NULL))
+                                     OR (pLoai = 'THI' AND EXISTS (SELECT 1 FROM svDiemThi th WHERE th.ID_diem = d.ID_diem AND th.Diem_thi IS NOT NULL))
+                                   THEN x.ID_sv END) AS So_sv_da_nhap
+        FROM tkbMonTinChi m
+        INNER JOIN tkbLopTinChi l ON l.ID_mon_tc = m.ID_mon_tc
+        INNER JOIN svMonHoc mh ON mh.ID_mon = m.ID_mon
+        LEFT JOIN svDanhSachLopTinChi x ON x.ID_lop_tc = l.ID_lop_tc
+        LEFT JOIN svDiem d ON d.ID_sv = x.ID_sv AND d.ID_mon = m.ID_mon
+        WHERE m.Hoc_ky = pHoc_ky AND m.Nam_hoc = pNam_hoc AND (IFNULL(pID_he, 0) = 0 OR m.ID_he = pID_he)
+        GROUP BY l.ID_lop_tc, l.Ten_lop_tc, m.ID_mon, mh.Ky_hieu, mh.Ten_mon
+        ORDER BY mh.Ky_hieu, l.Ten_lop_tc;
+    ELSE
+        SELECT sv.ID_lop, sv.Ten_lop, d.ID_mon, mh.Ky_hieu, mh.Ten_mon, COUNT(DISTINCT d.ID_sv) AS So_sv,
+               COUNT(DISTINCT CASE WHEN (pLoai = 'TP' AND EXISTS (SELECT 1 FROM svDiemThanhPhan tp WHERE tp.ID_diem = d.ID_diem AND tp.Diem IS NOT NULL))
+                                     OR (pLoai = 'THI' AND EXISTS (SELECT 1 FROM svDiemThi th WHERE th.ID_diem = d.ID_diem AND th.Diem_thi IS NOT NULL))
+                                   THEN d.ID_sv END) AS So_sv_da_nhap
+        FROM svDiem d
+        INNER JOIN vsvDiemTongHopSV sv ON sv.ID_sv = d.ID_sv
+        INNER JOIN svMonHoc mh ON mh.ID_mon = d.ID_mon
+        WHERE d.Hoc_ky = pHoc_ky AND d.Nam_hoc = pNam_hoc
+          AND (IFNULL(pID_he, 0) = 0 OR sv.ID_he = pID_he)
+          AND (IFNULL(pID_khoa, 0) = 0 OR sv.ID_khoa = pID_khoa)
+          AND (IFNULL(pKhoa_hoc, 0) = 0 OR sv.Khoa_hoc = pKhoa_hoc)
+          AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0)
+        GROUP BY sv.ID_lop, sv.Ten_lop, d.ID_mon, mh.Ky_hieu, mh.Ten_mon
+        ORDER BY sv.Ten_lop, mh.Ky_hieu;
+    END IF;
+END$$
+CREATE PROCEDURE sp_svDiemThanhPhan_ThongkeNhapDiem_LopKeHoach_Load_List(IN pID_dv VARCHAR(10), IN pHoc_ky INT, IN pNam_hoc VARCHAR(10), IN pID_he INT,
+                                                                         IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
+BEGIN
+    CALL sp_svDiemTongHop_ThongKeNhapDiem('TP', 0, pHoc_ky, pNam_hoc, pID_he, pID_khoa, pKhoa_hoc, pdsID_lop);
+END$$
+CREATE PROCEDURE sp_svDiemThanhPhan_ThongkeNhapDiem_LopTinChi_Load_List(IN pID_dv VARCHAR(10), IN pHoc_ky INT, IN pNam_hoc VARCHAR(10), IN pID_he INT,
+                                                                        IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
+BEGIN
+    CALL sp_svDiemTongHop_ThongKeNhapDiem('TP', 1, pHoc_ky, pNam_hoc, pID_he, pID_khoa, pKhoa_hoc, pdsID_lop);
+END$$
+CREATE PROCEDURE sp_svDiemThi_ThongkeNhapDiem_LopKeHoach_Load_List(IN pID_dv VARCHAR(10), IN pHoc_ky INT, IN pNam_hoc VARCHAR(10), IN pID_he INT,
+                                                                   IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
+BEGIN
+    CALL sp_svDiemTongHop_ThongKeNhapDiem('THI', 0, pHoc_ky, pNam_hoc, pID_he, pID_khoa, pKhoa_hoc, pdsID_lop);
+END$$
+CREATE PROCEDURE sp_svDiemThi_ThongkeNhapDiem_LopTinChi_Load_List(IN pID_dv VARCHAR(10), IN pHoc_ky INT, IN pNam_hoc VARCHAR(10), IN pID_he INT,
+                                                                  IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
+BEGIN
+    CALL sp_svDiemTongHop_ThongKeNhapDiem('THI', 1, pHoc_ky, pNam_hoc, pID_he, pID_khoa, pKhoa_hoc, pdsID_lop);
+END$$
+DELIMITER ;
+
+-- ---------------------------------------------------------------------------------------------------------
+-- Graduation review lists
+-- ---------------------------------------------------------------------------------------------------------
+DROP PROCEDURE IF EXISTS sp_svChuongTrinhDaoTao_XetTotNghiep_Load_List;
+DROP PROCEDURE IF EXISTS sp_svChuongTrinhDaoTao_XetTotNghiep_Nganh2_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDanhSachLopTinChi_DangKyTinChiXetHocVu_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDanhSachLuanVan_NoSuaChuaLuanVan_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDanhSachTotNghiepDangKy_Load_XetTN;
+DROP PROCEDURE IF EXISTS sp_svDanhSachXetTotNghiep_Delete;
+DROP PROCEDURE IF EXISTS sp_svDanhSachXetTotNghiepNganh2_Delete;
+DROP PROCEDURE IF EXISTS sp_svDanhSachXetTotNghiep_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDanhSachXetTotNghiep_Nganh2_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDanhSachXetTotNghiep_NoChungChi_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDanhSachXetTotNghiep_NoChungChi_HetHieuLuc_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDanhSachXetTotNghiep_NoChungChi_Nganh2_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDanhSachXetTotNghiep_NoGiayTo_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDanhSachXetTotNghiep_NoKhac_Load_List;
+DELIMITER $$
+-- The courses of the classes' programmes (or of the given programmes), for the graduation review
+CREATE PROCEDURE sp_svChuongTrinhDaoTao_XetTotNghiep_Load_List(IN pID_dv VARCHAR(10), IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
+BEGIN
+    SELECT ct.ID_dt, ct.ID_mon, mh.Ky_hieu, mh.Ten_mon, ct.So_hoc_trinh AS So_tin_chi, ct.So_hoc_trinh, ct.Ky_thu,
+           CAST(IFNULL(ct.Tu_chon, 0) AS SIGNED) AS Tu_chon, CAST(IFNULL(ct.Khong_tinh_TBCHT, 0) AS SIGNED) AS Khong_tinh_TBCHT,
+           CAST(IFNULL(ct.Mon_chung_chi, 0) AS SIGNED) AS Mon_chung_chi, ct.ID_kien_thuc
+    FROM svChuongTrinhDaoTaoChiTiet ct
+    INNER JOIN svMonHoc mh ON mh.ID_mon = ct.ID_mon
+    WHERE ct.ID_dt IN (SELECT l.ID_dt FROM svLop l
+                       WHERE (IFNULL(pID_he, 0) = 0 OR l.ID_he = pID_he)
+                         AND (IFNULL(pID_khoa, 0) = 0 OR l.ID_khoa = pID_khoa)
+                         AND (IFNULL(pKhoa_hoc, 0) = 0 OR l.Khoa_hoc = pKhoa_hoc)
+                         AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(l.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0))
+    ORDER BY ct.ID_dt, ct.Ky_thu, ct.STT_mon;
+END$$
+CREATE PROCEDURE sp_svChuongTrinhDaoTao_XetTotNghiep_Nganh2_Load_List(IN pID_dv VARCHAR(10), IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_dt VARCHAR(4000))
+BEGIN
+    SELECT ct.ID_dt, ct.ID_mon, mh.Ky_hieu, mh.Ten_mon, ct.So_hoc_trinh AS So_tin_chi, ct.So_hoc_trinh, ct.Ky_thu,
+           CAST(IFNULL(ct.Tu_chon, 0) AS SIGNED) AS Tu_chon, CAST(IFNULL(ct.Khong_tinh_TBCHT, 0) AS SIGNED) AS Khong_tinh_TBCHT,
+           CAST(IFNULL(ct.Mon_chung_chi, 0) AS SIGNED) AS Mon_chung_chi, ct.ID_kien_thuc
+    FROM svChuongTrinhDaoTaoChiTiet ct
+    INNER JOIN svMonHoc mh ON mh.ID_mon = ct.ID_mon
+    WHERE FIND_IN_SET(ct.ID_dt, REPLACE(IFNULL(pdsID_dt, ''), ' ', '')) > 0
+    ORDER BY ct.ID_dt, ct.Ky_thu, ct.STT_mon;
+END$$
+-- Credits each student of the classes registered for in the term
+CREATE PROCEDURE sp_svDanhSachLopTinChi_DangKyTinChiXetHocVu_Load_List(IN pID_dv VARCHAR(10), IN pHoc_ky INT, IN pNam_hoc VARCHAR(10), IN pID_he INT,
+                                                                       IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
+BEGIN
+    SELECT x.ID_sv, m.Hoc_ky, m.Nam_hoc, COUNT(*) AS So_mon_dang_ky, SUM(IFNULL(ct.So_hoc_trinh, 0)) AS So_tin_chi_dang_ky
+    FROM svDanhSachLopTinChi x
+    INNER JOIN tkbLopTinChi l ON l.ID_lop_tc = x.ID_lop_tc
+    INNER JOIN tkbMonTinChi m ON m.ID_mon_tc = l.ID_mon_tc
+    INNER JOIN vsvDiemTongHopSV sv ON sv.ID_sv = x.ID_sv
+    LEFT JOIN svChuongTrinhDaoTaoChiTiet ct ON ct.ID_dt = sv.ID_dt AND ct.ID_mon = m.ID_mon
+    WHERE (pHoc_ky IS NULL OR m.Hoc_ky = pHoc_ky) AND (pNam_hoc IS NULL OR m.Nam_hoc = pNam_hoc) AND IFNULL(x.Rut_bot, 0) = 0
+      AND (IFNULL(pID_he, 0) = 0 OR sv.ID_he = pID_he)
+      AND (IFNULL(pID_khoa, 0) = 0 OR sv.ID_khoa = pID_khoa)
+      AND (IFNULL(pKhoa_hoc, 0) = 0 OR sv.Khoa_hoc = pKhoa_hoc)
+      AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0)
+    GROUP BY x.ID_sv, m.Hoc_ky, m.Nam_hoc;
+END$$
+-- Theses of the classes' students whose required corrections are not finished
+CREATE PROCEDURE sp_svDanhSachLuanVan_NoSuaChuaLuanVan_Load_List(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000), IN pNam_hoc VARCHAR(10))
+BEGIN
+    SELECT lv.ID_sv, lv.Nam_hoc, lv.Lan_xet, lv.Ten_de_tai, 'Chưa hoàn thành sửa chữa luận văn' AS Ly_do
+    FROM svDanhSachLuanVan lv
+    INNER JOIN vsvDiemTongHopSV sv ON sv.ID_sv = lv.ID_sv
+    WHERE IFNULL(lv.Hoan_thanh_sua_chua, 0) = 0 AND lv.Ngay_bao_ve IS NOT NULL
+      AND (IFNULL(pNam_hoc, '') = '' OR lv.Nam_hoc = pNam_hoc)
+      AND (IFNULL(pID_he, 0) = 0 OR sv.ID_he = pID_he)
+      AND (IFNULL(pID_khoa, 0) = 0 OR sv.ID_khoa = pID_khoa)
+      AND (IFNULL(pKhoa_hoc, 0) = 0 OR sv.Khoa_hoc = pKhoa_hoc)
+      AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0);
+END$$
+-- The classes' students who registered for the graduation review of the year and round
+CREATE PROCEDURE sp_svDanhSachTotNghiepDangKy_Load_XetTN(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000),
+                                                         IN pNganh INT, IN pNam_hoc VARCHAR(10), IN pDot_xet INT)
+BEGIN
+    SELECT r.ID_sv, sv.ID_dt, sv.Ma_sv, sv.Ho_ten, sv.ID_lop, sv.Ten_lop, r.Dot_xet, r.Nam_hoc, r.Ngay_dang_ky
+    FROM svDanhSachTotNghiepDangKy r
+    INNER JOIN vsvDiemTongHopSV sv ON sv.ID_sv = r.ID_sv
+    WHERE (IFNULL(pNam_hoc, '') = '' OR r.Nam_hoc = pNam_hoc) AND (IFNULL(pDot_xet, 0) = 0 OR r.Dot_xet = pDot_xet)
+      AND (IFNULL(pID_he, 0) = 0 OR sv.ID_he = pID_he)
+      AND (IFNULL(pID_khoa, 0) = 0 OR sv.ID_khoa = pID_khoa)
+      AND (IFNULL(pKhoa_hoc, 0) = 0 OR sv.Khoa_hoc = pKhoa_hoc)
+      AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0);
+END$$
+-- Removes the unlocked graduation results of the classes' students in the given major (1 first, 2 second)
+CREATE PROCEDURE sp_svDanhSachXetTotNghiep_Delete(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000), IN pNganh INT)
+BEGIN
+    DELETE t FROM svDanhSachTotNghiep t
+    WHERE IFNULL(t.Locked, 0) = 0 AND (IFNULL(pNganh, 0) = 0 OR t.Nganh = pNganh)
+      AND t.ID_sv IN (SELECT sv.ID_sv FROM vsvDiemTongHopSV sv
+                      WHERE (IFNULL(pID_he, 0) = 0 OR sv.ID_he = pID_he)
+                        AND (IFNULL(pID_khoa, 0) = 0 OR sv.ID_khoa = pID_khoa)
+                        AND (IFNULL(pKhoa_hoc, 0) = 0 OR sv.Khoa_hoc = pKhoa_hoc)
+                        AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0));
+END$$
+CREATE PROCEDURE sp_svDanhSachXetTotNghiepNganh2_Delete(IN pdsID_dt VARCHAR(4000), IN pNganh INT)
+BEGIN
+    DELETE t FROM svDanhSachTotNghiep t
+    WHERE IFNULL(t.Locked, 0) = 0 AND t.Nganh = IFNULL(pNganh, 2)
+      AND t.ID_sv IN (SELECT n.ID_sv FROM svDanhSachNganh2 n WHERE FIND_IN_SET(n.ID_dt, REPLACE(IFNULL(pdsID_dt, ''), ' ', '')) > 0);
+END$$
+-- The students reviewed for graduation, with their whole-course conduct score, its band and their discipline
+CREATE PROCEDURE sp_svDanhSachXetTotNghiep_Load_List(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000), IN pNganh INT)
+BEGIN
+    SELECT sv.ID_sv, sv.ID_dt, sv.Ma_sv, sv.Ho_ten, sv.Ngay_sinh, sv.ID_lop, sv.Ten_lop, sv.Nien_khoa, rl.Tong_diem_RL,
+           rl.ID_xep_loai, xl.Xep_loai, IFNULL(rl.Ky_luat, '') AS Ky_luat
+    FROM vsvDiemTongHopSV sv
+    LEFT JOIN svDiemRenLuyenToanKhoa rl ON rl.ID_sv = sv.ID_sv
+    LEFT JOIN svXepLoaiRenLuyen xl ON xl.ID_xep_loai = rl.ID_xep_loai
+    WHERE sv.Active = 1
+      AND (IFNULL(pID_he, 0) = 0 OR sv.ID_he = pID_he)
+      AND (IFNULL(pID_khoa, 0) = 0 OR sv.ID_khoa = pID_khoa)
+      AND (IFNULL(pKhoa_hoc, 0) = 0 OR sv.Khoa_hoc = pKhoa_hoc)
+      AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0)
+    ORDER BY sv.Ten_lop, sv.Ma_sv;
+END$$
+CREATE PROCEDURE sp_svDanhSachXetTotNghiep_Nganh2_Load_List(IN pdsID_dt VARCHAR(4000), IN pNganh INT)
+BEGIN
+    SELECT n.ID_sv, n.ID_dt, hs.Ma_sv, hs.Ho_ten, hs.Ngay_sinh, rl.Tong_diem_RL, rl.ID_xep_loai, xl.Xep_loai, IFNULL(rl.Ky_luat, '') AS Ky_luat
+    FROM svDanhSachNganh2 n
+    INNER JOIN svHoSoSinhVien hs ON hs.ID_sv = n.ID_sv
+    LEFT JOIN svDiemRenLuyenToanKhoa rl ON rl.ID_sv = n.ID_sv
+    LEFT JOIN svXepLoaiRenLuyen xl ON xl.ID_xep_loai = rl.ID_xep_loai
+    WHERE FIND_IN_SET(n.ID_dt, REPLACE(IFNULL(pdsID_dt, ''), ' ', '')) > 0 AND IFNULL(n.Thoi_hoc, 0) = 0
+    ORDER BY hs.Ma_sv;
+END$$
+-- Certificates required for graduation that a student of the classes has not been granted
+CREATE PROCEDURE sp_svDanhSachXetTotNghiep_NoChungChi_Load_List(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
+BEGIN
+    SELECT sv.ID_sv, c.ID_chung_chi, IFNULL(c.Loai_chung_chi, c.Ten_chung_chi) AS Loai_chung_chi
+    FROM vsvDiemTongHopSV sv
+    CROSS JOIN svChungChi c
+    WHERE c.Bat_buoc_tot_nghiep = 1
+      AND NOT EXISTS (SELECT 1 FROM svChungChiSinhVien s WHERE s.ID_sv = sv.ID_sv AND s.ID_chung_chi = c.ID_chung_chi)
+      AND (IFNULL(pID_he, 0) = 0 OR sv.ID_he = pID_he)
+      AND (IFNULL(pID_khoa, 0) = 0 OR sv.ID_khoa = pID_khoa)
+      AND (IFNULL(pKhoa_hoc, 0) = 0 OR sv.Khoa_hoc = pKhoa_hoc)
+      AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0);
+END$$
+-- Granted certificates that expire before the date of the graduation decision
+CREATE PROCEDURE sp_svDanhSachXetTotNghiep_NoChungChi_HetHieuLuc_Load_List(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT,
+                                                                          IN pdsID_lop VARCHAR(4000), IN pNgay_quyet_dinh_xet_tn DATETIME)
+BEGIN
+    SELECT s.ID_sv, c.ID_chung_chi, IFNULL(c.Loai_chung_chi, c.Ten_chung_chi) AS Loai_chung_chi, s.Ngay_het_han
+    FROM svChungChiSinhVien s
+    INNER JOIN svChungChi c ON c.ID_chung_chi = s.ID_chung_chi
+    INNER JOIN vsvDiemTongHopSV sv ON sv.ID_sv = s.ID_sv
+    WHERE s.Ngay_het_han IS NOT NULL AND s.Ngay_het_han < IFNULL(pNgay_quyet_dinh_xet_tn, NOW())
+      AND (IFNULL(pID_he, 0) = 0 OR sv.ID_he = pID_he)
+      AND (IFNULL(pID_khoa, 0) = 0 OR sv.ID_khoa = pID_khoa)
+      AND (IFNULL(pKhoa_hoc, 0) = 0 OR sv.Khoa_hoc = pKhoa_hoc)
+      AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0);
+END$$
+CREATE PROCEDURE sp_svDanhSachXetTotNghiep_NoChungChi_Nganh2_Load_List(IN pdsID_dt VARCHAR(4000), IN pNganh INT)
+BEGIN
+    SELECT n.ID_sv, c.ID_chung_chi, IFNULL(c.Loai_chung_chi, c.Ten_chung_chi) AS Loai_chung_chi
+    FROM svDanhSachNganh2 n
+    CROSS JOIN svChungChi c
+    WHERE c.Bat_buoc_tot_nghiep = 1 AND FIND_IN_SET(n.ID_dt, REPLACE(IFNULL(pdsID_dt, ''), ' ', '')) > 0
+      AND NOT EXISTS (SELECT 1 FROM svChungChiSinhVien s WHERE s.ID_sv = n.ID_sv AND s.ID_chung_chi = c.ID_chung_chi);
+END$$
+-- Required documents (svLoaiGiayTo.Bat_buoc of the system) a student of the classes has not handed in
+CREATE PROCEDURE sp_svDanhSachXetTotNghiep_NoGiayTo_Load_List(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
+BEGIN
+    SELECT sv.ID_sv, g.ID_giay_to, g.Ten_giay_to
+    FROM vsvDiemTongHopSV sv
+    INNER JOIN svLoaiGiayTo g ON IFNULL(g.Bat_buoc, 0) = 1 AND (g.ID_he IS NULL OR g.ID_he = 0 OR g.ID_he = sv.ID_he)
+    WHERE NOT EXISTS (SELECT 1 FROM svHoSoNop n WHERE n.ID_sv = sv.ID_sv AND n.ID_giay_to = g.ID_giay_to AND IFNULL(n.Da_tra, 0) = 0)
+      AND (IFNULL(pID_he, 0) = 0 OR sv.ID_he = pID_he)
+      AND (IFNULL(pID_khoa, 0) = 0 OR sv.ID_khoa = pID_khoa)
+      AND (IFNULL(pKhoa_hoc, 0) = 0 OR sv.Khoa_hoc = pKhoa_hoc)
+      AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0);
+END$$
+-- Other debts recorded against the classes' students (svDanhSachNoTotNghiepKhac)
+CREATE PROCEDURE sp_svDanhSachXetTotNghiep_NoKhac_Load_List(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
+BEGIN
+    SELECT k.ID_sv, k.ID_loai_no_khac, k.Noi_dung, IFNULL(k.Ly_do, k.Noi_dung) AS Ly_do
+    FROM svDanhSachNoTotNghiepKhac k
+    INNER JOIN vsvDiemTongHopSV sv ON sv.ID_sv = k.ID_sv
+    WHERE (IFNULL(pID_he, 0) = 0 OR sv.ID_he = pID_he)
+      AND (IFNULL(pID_khoa, 0) = 0 OR sv.ID_khoa = pID_khoa)
+      AND (IFNULL(pKhoa_hoc, 0) = 0 OR sv.Khoa_hoc = pKhoa_hoc)
+      AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0);
 END$$
 DELIMITER ;

@@ -2,7 +2,8 @@
 -- 001 SinhVienThongKeDAL, the groups every statistics report (DiemThongke, DiemHocPhanThongke,
 -- HoSoSinhVienThongke, KhenThuongThongke, KyLuatThongke, TuyenSinhThongke) counts in: the classes a Lop
 -- filter chooses, grouped by class, faculty/intake/major, system, course, province, district or commune,
--- with the number of students in each (Tong_so). fn_svLopChon is the Lop filter they all share.
+-- with the number of students in each (Tong_so, and Tong_so_sv, which the reports that count their own
+-- categories overwrite). fn_svLopChon is the Lop filter they all share.
 DROP FUNCTION IF EXISTS fn_svLopChon;
 DROP PROCEDURE IF EXISTS sp_svLop_ThongKeSinhVienTheoLop_Load_List;
 DROP PROCEDURE IF EXISTS sp_svLop_ThongKeSinhVienTheoKhoaKhoaHocNganh_Load_List;
@@ -30,7 +31,8 @@ END$$
 CREATE PROCEDURE sp_svLop_ThongKeSinhVienTheoLop_Load_List(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
 BEGIN
     SELECT l.ID_lop, l.Ten_lop, l.ID_he, l.ID_khoa, l.Khoa_hoc, IFNULL(cn.ID_nganh, 0) AS ID_nganh, l.ID_chuyen_nganh,
-           (SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1) AS Tong_so
+           (SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1) AS Tong_so,
+           (SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1) AS Tong_so_sv
     FROM svLop l
     LEFT JOIN svChuyenNganh cn ON cn.ID_chuyen_nganh = l.ID_chuyen_nganh
     WHERE fn_svLopChon(l.ID_lop, l.ID_he, l.ID_khoa, l.Khoa_hoc, pID_he, pID_khoa, pKhoa_hoc, pdsID_lop)
@@ -40,7 +42,8 @@ CREATE PROCEDURE sp_svLop_ThongKeSinhVienTheoKhoaKhoaHocNganh_Load_List(IN pID_h
 BEGIN
     SELECT 0 AS ID_lop, CONCAT(IFNULL(k.Ten_khoa, ''), ' - K', l.Khoa_hoc, ' - ', IFNULL(n.Ten_nganh, '')) AS Ten_lop,
            MIN(l.ID_he) AS ID_he, l.ID_khoa, l.Khoa_hoc, IFNULL(cn.ID_nganh, 0) AS ID_nganh, 0 AS ID_chuyen_nganh,
-           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so
+           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so,
+           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so_sv
     FROM svLop l
     LEFT JOIN svChuyenNganh cn ON cn.ID_chuyen_nganh = l.ID_chuyen_nganh
     LEFT JOIN svNganh n ON n.ID_nganh = cn.ID_nganh
@@ -53,7 +56,8 @@ CREATE PROCEDURE sp_svLop_ThongKeSinhVienTheoKhoaKhoaHoc_Load_List(IN pID_he INT
 BEGIN
     SELECT 0 AS ID_lop, CONCAT(IFNULL(k.Ten_khoa, ''), ' - K', l.Khoa_hoc) AS Ten_lop,
            MIN(l.ID_he) AS ID_he, l.ID_khoa, l.Khoa_hoc, 0 AS ID_nganh, 0 AS ID_chuyen_nganh,
-           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so
+           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so,
+           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so_sv
     FROM svLop l
     LEFT JOIN svKhoa k ON k.ID_khoa = l.ID_khoa
     WHERE fn_svLopChon(l.ID_lop, l.ID_he, l.ID_khoa, l.Khoa_hoc, pID_he, pID_khoa, pKhoa_hoc, pdsID_lop)
@@ -64,7 +68,8 @@ CREATE PROCEDURE sp_svLop_ThongKeSinhVienTheoKhoa_Load_List(IN pID_he INT, IN pI
 BEGIN
     SELECT 0 AS ID_lop, IFNULL(k.Ten_khoa, '') AS Ten_lop,
            MIN(l.ID_he) AS ID_he, l.ID_khoa, 0 AS Khoa_hoc, 0 AS ID_nganh, 0 AS ID_chuyen_nganh,
-           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so
+           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so,
+           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so_sv
     FROM svLop l
     LEFT JOIN svKhoa k ON k.ID_khoa = l.ID_khoa
     WHERE fn_svLopChon(l.ID_lop, l.ID_he, l.ID_khoa, l.Khoa_hoc, pID_he, pID_khoa, pKhoa_hoc, pdsID_lop)
@@ -75,7 +80,8 @@ CREATE PROCEDURE sp_svLop_ThongKeSinhVienTheoKhoaHoc_Load_List(IN pID_he INT, IN
 BEGIN
     SELECT 0 AS ID_lop, CONCAT('K', l.Khoa_hoc) AS Ten_lop,
            MIN(l.ID_he) AS ID_he, 0 AS ID_khoa, l.Khoa_hoc, 0 AS ID_nganh, 0 AS ID_chuyen_nganh,
-           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so
+           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so,
+           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so_sv
     FROM svLop l
     WHERE fn_svLopChon(l.ID_lop, l.ID_he, l.ID_khoa, l.Khoa_hoc, pID_he, pID_khoa, pKhoa_hoc, pdsID_lop)
     GROUP BY l.Khoa_hoc
@@ -85,7 +91,8 @@ CREATE PROCEDURE sp_svLop_ThongKeSinhVienTheoNganh_Load_List(IN pID_he INT, IN p
 BEGIN
     SELECT 0 AS ID_lop, IFNULL(n.Ten_nganh, '') AS Ten_lop,
            MIN(l.ID_he) AS ID_he, 0 AS ID_khoa, 0 AS Khoa_hoc, IFNULL(cn.ID_nganh, 0) AS ID_nganh, 0 AS ID_chuyen_nganh,
-           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so
+           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so,
+           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so_sv
     FROM svLop l
     LEFT JOIN svChuyenNganh cn ON cn.ID_chuyen_nganh = l.ID_chuyen_nganh
     LEFT JOIN svNganh n ON n.ID_nganh = cn.ID_nganh
@@ -97,7 +104,8 @@ CREATE PROCEDURE sp_svLop_ThongKeSinhVienTheoHeDaoTao_Load_List(IN pID_he INT, I
 BEGIN
     SELECT 0 AS ID_lop, IFNULL(h.Ten_he, '') AS Ten_lop,
            l.ID_he, 0 AS ID_khoa, 0 AS Khoa_hoc, 0 AS ID_nganh, 0 AS ID_chuyen_nganh,
-           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so
+           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so,
+           SUM((SELECT COUNT(*) FROM svDanhSach d WHERE d.ID_lop = l.ID_lop AND d.Active = 1)) AS Tong_so_sv
     FROM svLop l
     LEFT JOIN svHe h ON h.ID_he = l.ID_he
     WHERE fn_svLopChon(l.ID_lop, l.ID_he, l.ID_khoa, l.Khoa_hoc, pID_he, pID_khoa, pKhoa_hoc, pdsID_lop)
@@ -107,7 +115,7 @@ END$$
 -- One group per course the students of the chosen classes have marks in.
 CREATE PROCEDURE sp_svLop_ThongKeSinhVienTheoHocPhan_Load_List(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
 BEGIN
-    SELECT m.ID_mon, m.Ky_hieu, m.Ten_mon AS Ten_lop, MIN(l.ID_he) AS ID_he, COUNT(DISTINCT x.ID_sv) AS Tong_so
+    SELECT m.ID_mon, m.Ky_hieu, m.Ten_mon AS Ten_lop, MIN(l.ID_he) AS ID_he, COUNT(DISTINCT x.ID_sv) AS Tong_so, COUNT(DISTINCT x.ID_sv) AS Tong_so_sv
     FROM svDiem x
     INNER JOIN svDanhSach d ON d.ID_sv = x.ID_sv AND d.Active = 1
     INNER JOIN svLop l ON l.ID_lop = d.ID_lop
@@ -116,8 +124,7 @@ BEGIN
     GROUP BY m.ID_mon, m.Ky_hieu, m.Ten_mon
     ORDER BY m.Ten_mon;
 END$$
--- Groups by the province, district or commune of the students' permanent address; these groups carry
--- their own student count (Tong_so_sv), since the reports do not recount them from their detail rows.
+-- Groups by the province, district or commune of the students' permanent address.
 CREATE PROCEDURE sp_svLop_ThongKeSinhVienTheoTinhTP_Load_List(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
 BEGIN
     SELECT CAST(s.ID_tinh_tt AS CHAR) AS ID, IFNULL(t.Ten_tinh, CAST(s.ID_tinh_tt AS CHAR)) AS Ten_lop, IFNULL(pID_he, 0) AS ID_he,

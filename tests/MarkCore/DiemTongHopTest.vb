@@ -65,4 +65,22 @@ Public Class DiemTongHopTest
             data.Remove()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub AFailedCourse_IsAResitAfterOneSitting_AndARetakeAfterTheSecond()
+        Dim data As New MarkCoreData()
+        Try
+            Bands(data)
+            Grade(data, 0, data.ID_mon, 1, 3.0, "F", 0)
+            Grade(data, 1, data.ID_mon, 1, 3.0, "F", 0, 3.5, "F", 0)
+            Assert.True(New DiemTongHop(data.ID_he, "test").TongHopDiemHocKy(1, MarkCoreData.Nam_hoc, ClassOf(data), False))
+            ' Rule set 43 allows one resit: a second failed sitting makes the course one to study again.
+            Dim q As String = "SELECT CONCAT(Tong_so_mon_thi_lai, '/', Tong_so_mon_hoc_lai, '/', Tong_so_hoc_trinh_tich_luy) FROM svDiemHocKy WHERE ID_sv = "
+            Assert.Equal("1/0/0", MarkCoreData.Value(q & data.ID_sv(0)))
+            Assert.Equal("0/1/0", MarkCoreData.Value(q & data.ID_sv(1)))
+        Finally
+            RemoveSummaries(data)
+            data.Remove()
+        End Try
+    End Sub
 End Class
