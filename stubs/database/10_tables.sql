@@ -3195,3 +3195,12 @@ CREATE TABLE svDiemThanhPhanSua (
     UserName VARCHAR(50) NULL,
     Ngay_sua DATETIME NULL
 );
+
+-- Conversion of a conduct score band to the value used in rankings (Diem_DAL, ThongTinDiemSinhVien_DAL)
+CREATE TABLE svDiemRenLuyenQuyDoi (
+    ID_quy_doi INT AUTO_INCREMENT PRIMARY KEY,
+    Tu_diem DOUBLE NOT NULL,
+    Den_diem DOUBLE NOT NULL,
+    Diem_quy_doi DOUBLE NOT NULL,
+    Xep_loai VARCHAR(100) NULL
+);

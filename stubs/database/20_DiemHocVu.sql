@@ -190,19 +190,20 @@ BEGIN
 END$$
 DELIMITER ;
 
--- Second major: the students, their term summaries in both programmes
+-- Second major: the students (with whether they are suspended, Ngung_hoc), their term summaries in both programmes
 DROP PROCEDURE IF EXISTS sp_svDanhSachNganh2_Load_List_XetHocVu;
 DROP PROCEDURE IF EXISTS sp_svDiemHocKy_Nganh1VaNganh2_Load_List;
 DROP PROCEDURE IF EXISTS sp_svDiemHocKy_HaiKyLienTiepNganh2_Load_List;
 DELIMITER $$
 CREATE PROCEDURE sp_svDanhSachNganh2_Load_List_XetHocVu(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_dt VARCHAR(4000))
 BEGIN
-    SELECT n.ID_sv, MIN(sv.ID_dt) AS ID_dt, n.ID_dt AS ID_dt2, hs.Ma_sv, hs.Ho_ten, hs.Ngay_sinh, n.Hoc_ky, n.Nam_hoc
+    SELECT n.ID_sv, MIN(sv.ID_dt) AS ID_dt, n.ID_dt AS ID_dt2, hs.Ma_sv, hs.Ho_ten, hs.Ngay_sinh, n.Hoc_ky, n.Nam_hoc,
+           CAST(IFNULL(n.Ngung_hoc, 0) AS SIGNED) AS Ngung_hoc, CAST(IFNULL(n.Thoi_hoc, 0) AS SIGNED) AS Thoi_hoc
     FROM svDanhSachNganh2 n
     INNER JOIN svHoSoSinhVien hs ON hs.ID_sv = n.ID_sv
     LEFT JOIN vsvDiemTongHopSV sv ON sv.ID_sv = n.ID_sv
-    WHERE FIND_IN_SET(n.ID_dt, REPLACE(IFNULL(pdsID_dt, ''), ' ', '')) > 0 AND IFNULL(n.Thoi_hoc, 0) = 0 AND IFNULL(n.Ngung_hoc, 0) = 0
-    GROUP BY n.ID_sv, n.ID_dt, hs.Ma_sv, hs.Ho_ten, hs.Ngay_sinh, n.Hoc_ky, n.Nam_hoc
+    WHERE FIND_IN_SET(n.ID_dt, REPLACE(IFNULL(pdsID_dt, ''), ' ', '')) > 0 AND IFNULL(n.Thoi_hoc, 0) = 0
+    GROUP BY n.ID_sv, n.ID_dt, hs.Ma_sv, hs.Ho_ten, hs.Ngay_sinh, n.Hoc_ky, n.Nam_hoc, n.Ngung_hoc, n.Thoi_hoc
     ORDER BY hs.Ma_sv;
 END$$
 -- The term summaries (svDiemHocKy) of the second-major students in the second programme (ID_dt2) and the first (ID_dt)

@@ -36,6 +36,7 @@ END$$
 -- the main terms of a year (pNam_hoc) or every term; Nam_hoc_dau / Nam_hoc_cuoi the student's first and last scored year
 CREATE PROCEDURE sp_svDiemRenLuyen_Ky_Chon(IN pID_lops VARCHAR(4000), IN pHoc_ky INT, IN pNam_hoc VARCHAR(10))
 BEGIN
+    SELECT k.* FROM (
     SELECT d.ID_sv, d.Hoc_ky, d.Nam_hoc, SUM(IFNULL(d.Diem, 0)) AS Diem, COUNT(*) AS So_tieu_chi,
            MIN(MIN(d.Nam_hoc)) OVER (PARTITION BY d.ID_sv) AS Nam_hoc_dau, MAX(MAX(d.Nam_hoc)) OVER (PARTITION BY d.ID_sv) AS Nam_hoc_cuoi
     FROM svDiemRenLuyen d
@@ -43,7 +44,8 @@ BEGIN
       AND (pHoc_ky IS NOT NULL OR d.Hoc_ky IN (1, 2))
       AND d.ID_sv IN (SELECT ds.ID_sv FROM svDanhSach ds WHERE IFNULL(pID_lops, '') = '' OR FIND_IN_SET(ds.ID_lop, REPLACE(pID_lops, ' ', '')) > 0)
     GROUP BY d.ID_sv, d.Hoc_ky, d.Nam_hoc
-    ORDER BY d.ID_sv, d.Nam_hoc, d.Hoc_ky;
+    ) k
+    ORDER BY k.ID_sv, k.Nam_hoc, k.Hoc_ky;
 END$$
 CREATE PROCEDURE sp_svDiemRenLuyen_HocKy_Load(IN pID_lops VARCHAR(4000), IN pHoc_ky INT, IN pNam_hoc VARCHAR(10))
 BEGIN
@@ -122,17 +124,18 @@ END$$
 CREATE PROCEDURE sp_svDiemRenLuyen_ThongKeXepLoai(IN pLoai VARCHAR(2), IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000),
                                                   IN pHoc_ky INT, IN pNam_hoc VARCHAR(10))
 BEGIN
-    SELECT l.ID_he, l.ID_khoa, l.Khoa_hoc, l.ID_lop, l.Ten_lop, r.ID_xep_loai, COUNT(*) AS Tong_so_sv, MAX(r.CreateDate) AS Ngay_tong_hop
+    SELECT l.ID_he, l.ID_khoa, l.Khoa_hoc, IFNULL(cn.ID_nganh, 0) AS ID_nganh, l.ID_lop, l.Ten_lop, r.ID_xep_loai, COUNT(*) AS Tong_so_sv, MAX(r.CreateDate) AS Ngay_tong_hop
     FROM (SELECT ID_sv, ID_xep_loai, CreateDate FROM svDiemRenLuyenHocKy WHERE pLoai = 'HK' AND Hoc_ky = pHoc_ky AND Nam_hoc = pNam_hoc
           UNION ALL SELECT ID_sv, ID_xep_loai, CreateDate FROM svDiemRenLuyenNamHoc WHERE pLoai = 'NH' AND Nam_hoc = pNam_hoc
           UNION ALL SELECT ID_sv, ID_xep_loai, CreateDate FROM svDiemRenLuyenToanKhoa WHERE pLoai = 'TK') r
     INNER JOIN svDanhSach ds ON ds.ID_sv = r.ID_sv
     INNER JOIN svLop l ON l.ID_lop = ds.ID_lop
+    LEFT JOIN svChuyenNganh cn ON cn.ID_chuyen_nganh = l.ID_chuyen_nganh
     WHERE (IFNULL(pID_he, 0) = 0 OR l.ID_he = pID_he)
       AND (IFNULL(pID_khoa, 0) = 0 OR l.ID_khoa = pID_khoa)
       AND (IFNULL(pKhoa_hoc, 0) = 0 OR l.Khoa_hoc = pKhoa_hoc)
       AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(l.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0)
-    GROUP BY l.ID_he, l.ID_khoa, l.Khoa_hoc, l.ID_lop, l.Ten_lop, r.ID_xep_loai
+    GROUP BY l.ID_he, l.ID_khoa, l.Khoa_hoc, cn.ID_nganh, l.ID_lop, l.Ten_lop, r.ID_xep_loai
     ORDER BY l.Ten_lop, r.ID_xep_loai;
 END$$
 CREATE PROCEDURE sp_svDiemRenLuyenHocKy_ThongKeXepLoaiLop_Load_List(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000),
@@ -150,11 +153,3 @@ BEGIN
     CALL sp_svDiemRenLuyen_ThongKeXepLoai('TK', pID_he, pID_khoa, pKhoa_hoc, pdsID_lop, NULL, NULL);
 END$$
 DELIMITER ;
-
--- The conduct bands (the whole-score scale of 100), added once when none exist
-INSERT INTO svXepLoaiRenLuyen (Xep_loai, Xep_loai_en, Tu_diem, Den_diem)
-SELECT b.* FROM (SELECT 'Xuất sắc' AS Xep_loai, 'Excellent' AS Xep_loai_en, 90 AS Tu_diem, 100 AS Den_diem
-                 UNION ALL SELECT 'Tốt', 'Very good', 80, 89.99 UNION ALL SELECT 'Khá', 'Good', 65, 79.99
-                 UNION ALL SELECT 'Trung bình', 'Average', 50, 64.99 UNION ALL SELECT 'Yếu', 'Weak', 35, 49.99
-                 UNION ALL SELECT 'Kém', 'Poor', 0, 34.99) b
-WHERE NOT EXISTS (SELECT 1 FROM svXepLoaiRenLuyen);

@@ -318,7 +318,8 @@ END$$
 CREATE PROCEDURE sp_svDiemTongHop_ThucHanh_Chon(IN pHoc_ky INT, IN pNam_hoc VARCHAR(10), IN pLan1 BOOLEAN, IN pID_he INT,
                                                 IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
 BEGIN
-    SELECT d.ID_sv, d.ID_dt, d.ID_mon, IFNULL(ct.So_hoc_trinh, 0) AS So_hoc_trinh, th.Lan_thi_thuc_hanh AS Lan_thi,
+    SELECT t.ID_sv, t.ID_dt, t.ID_mon, t.So_hoc_trinh, t.Lan_thi, t.So_lan_thi, t.Diem_thuc_hanh, t.Ghi_chu FROM (
+    SELECT d.ID_sv, d.ID_dt, d.ID_mon, IFNULL(ct.So_hoc_trinh, 0) AS So_hoc_trinh, th.Lan_thi_thuc_hanh AS Lan_thi, th.Lan_hoc_thuc_hanh,
            COUNT(*) OVER (PARTITION BY th.ID_diem, th.Lan_hoc_thuc_hanh) AS So_lan_thi, th.Diem_thuc_hanh, IFNULL(th.Ghi_chu, '') AS Ghi_chu
     FROM svDiemThucHanh th
     INNER JOIN svDiem d ON d.ID_diem = th.ID_diem
@@ -331,7 +332,8 @@ BEGIN
                         AND (IFNULL(pID_khoa, 0) = 0 OR sv.ID_khoa = pID_khoa)
                         AND (IFNULL(pKhoa_hoc, 0) = 0 OR sv.Khoa_hoc = pKhoa_hoc)
                         AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0))
-    ORDER BY d.ID_sv, d.ID_mon, th.Lan_hoc_thuc_hanh DESC, th.Lan_thi_thuc_hanh;
+    ) t
+    ORDER BY t.ID_sv, t.ID_mon, t.Lan_hoc_thuc_hanh DESC, t.Lan_thi;
 END$$
 CREATE PROCEDURE sp_svDiemHocKyLan1_DiemHocPhan_DiemThi_ThucHanh_Load_List(IN pID_dv VARCHAR(10), IN pHoc_ky INT, IN pNam_hoc VARCHAR(10), IN pID_he INT,
                                                                            IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
@@ -822,7 +824,9 @@ CREATE PROCEDURE sp_svChuongTrinhDaoTao_XetTotNghiep_Load_List(IN pID_dv VARCHAR
 BEGIN
     SELECT ct.ID_dt, ct.ID_mon, mh.Ky_hieu, mh.Ten_mon, ct.So_hoc_trinh AS So_tin_chi, ct.So_hoc_trinh, ct.Ky_thu,
            CAST(IFNULL(ct.Tu_chon, 0) AS SIGNED) AS Tu_chon, CAST(IFNULL(ct.Khong_tinh_TBCHT, 0) AS SIGNED) AS Khong_tinh_TBCHT,
-           CAST(IFNULL(ct.Mon_chung_chi, 0) AS SIGNED) AS Mon_chung_chi, ct.ID_kien_thuc
+           CAST(IFNULL(ct.Mon_chung_chi, 0) AS SIGNED) AS Mon_chung_chi, CAST(IFNULL(ct.Mon_tot_nghiep, 0) AS SIGNED) AS Mon_tot_nghiep,
+           CAST(IFNULL(ct.Mon_khoa_luan, 0) AS SIGNED) AS Mon_khoa_luan, CAST(IFNULL(ct.Mon_dieu_kien_tot_nghiep, 0) AS SIGNED) AS Mon_dk_tn,
+           ct.ID_kien_thuc
     FROM svChuongTrinhDaoTaoChiTiet ct
     INNER JOIN svMonHoc mh ON mh.ID_mon = ct.ID_mon
     WHERE ct.ID_dt IN (SELECT l.ID_dt FROM svLop l
@@ -836,7 +840,9 @@ CREATE PROCEDURE sp_svChuongTrinhDaoTao_XetTotNghiep_Nganh2_Load_List(IN pID_dv 
 BEGIN
     SELECT ct.ID_dt, ct.ID_mon, mh.Ky_hieu, mh.Ten_mon, ct.So_hoc_trinh AS So_tin_chi, ct.So_hoc_trinh, ct.Ky_thu,
            CAST(IFNULL(ct.Tu_chon, 0) AS SIGNED) AS Tu_chon, CAST(IFNULL(ct.Khong_tinh_TBCHT, 0) AS SIGNED) AS Khong_tinh_TBCHT,
-           CAST(IFNULL(ct.Mon_chung_chi, 0) AS SIGNED) AS Mon_chung_chi, ct.ID_kien_thuc
+           CAST(IFNULL(ct.Mon_chung_chi, 0) AS SIGNED) AS Mon_chung_chi, CAST(IFNULL(ct.Mon_tot_nghiep, 0) AS SIGNED) AS Mon_tot_nghiep,
+           CAST(IFNULL(ct.Mon_khoa_luan, 0) AS SIGNED) AS Mon_khoa_luan, CAST(IFNULL(ct.Mon_dieu_kien_tot_nghiep, 0) AS SIGNED) AS Mon_dk_tn,
+           ct.ID_kien_thuc
     FROM svChuongTrinhDaoTaoChiTiet ct
     INNER JOIN svMonHoc mh ON mh.ID_mon = ct.ID_mon
     WHERE FIND_IN_SET(ct.ID_dt, REPLACE(IFNULL(pdsID_dt, ''), ' ', '')) > 0

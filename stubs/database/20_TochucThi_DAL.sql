@@ -63,14 +63,16 @@ DELIMITER $$
 -- already have an exam of the course
 CREATE PROCEDURE sp_svTochucThi_MonThiTinChi_Load_List(pHoc_ky INT, pNam_hoc VARCHAR(10), pDot_dang_ky INT)
 BEGIN
-    SELECT m.ID_mon, m.Ky_hieu, m.Ten_mon, m.ID_bm, COUNT(DISTINCT ltc.ID_lop_tc) AS So_lop_tc, COUNT(DISTINCT ds.ID_sv) AS So_sv,
+    SELECT m.ID_mon, m.Ky_hieu, m.Ten_mon, m.ID_bm, COUNT(DISTINCT ltc.ID_lop_tc) AS So_lop_tc,
+        COUNT(DISTINCT ds.ID_sv) AS So_sv,
            COUNT(DISTINCT ct.ID_sv) AS So_sv_da_xep_thi
     FROM tkbMonTinChi mtc
     JOIN svMonHoc m ON m.ID_mon = mtc.ID_mon
     JOIN tkbLopTinChi ltc ON ltc.ID_mon_tc = mtc.ID_mon_tc
     LEFT JOIN svDanhSachLopTinChi ds ON ds.ID_lop_tc = ltc.ID_lop_tc AND ds.Rut_bot = 0
     LEFT JOIN svToChucThiChiTiet ct ON ct.ID_sv = ds.ID_sv
-         AND ct.ID_thi IN (SELECT t.ID_thi FROM svToChucThi t WHERE t.ID_mon = mtc.ID_mon AND t.Hoc_ky = pHoc_ky AND t.Nam_hoc = pNam_hoc)
+         AND ct.ID_thi IN (SELECT t.ID_thi FROM svToChucThi t WHERE t.ID_mon = mtc.ID_mon AND t.Hoc_ky = pHoc_ky
+             AND t.Nam_hoc = pNam_hoc)
     WHERE mtc.Hoc_ky = pHoc_ky AND mtc.Nam_hoc = pNam_hoc AND (IFNULL(pDot_dang_ky, 0) = 0 OR mtc.Ky_dang_ky = pDot_dang_ky)
     GROUP BY m.ID_mon, m.Ky_hieu, m.Ten_mon, m.ID_bm
     ORDER BY m.Ky_hieu;
@@ -91,7 +93,8 @@ END$$
 -- Each student's exams of the term's exam round
 CREATE PROCEDURE sp_svTochucThi_Load_SinhVien_KyThi(pHoc_ky INT, pNam_hoc VARCHAR(10), pDot INT)
 BEGIN
-    SELECT ct.ID_ds_thi, ct.ID_sv, hs.Ma_sv, hs.Ho_ten, t.ID_thi, t.ID_mon, m.Ky_hieu, m.Ten_mon, t.Lan_thi, t.Ngay_thi, t.Ca_thi,
+    SELECT ct.ID_ds_thi, ct.ID_sv, hs.Ma_sv, hs.Ho_ten, t.ID_thi, t.ID_mon, m.Ky_hieu, m.Ten_mon, t.Lan_thi, t.Ngay_thi,
+        t.Ca_thi,
            t.Tu_tiet, t.Den_tiet, t.Gio_thi, ct.ID_phong_thi, p.Ten_phong, ct.So_bao_danh, ct.Ghi_chu_thi
     FROM svToChucThi t
     JOIN svToChucThiChiTiet ct ON ct.ID_thi = t.ID_thi
@@ -102,7 +105,8 @@ BEGIN
     ORDER BY hs.Ma_sv, t.Ngay_thi, t.Tu_tiet;
 END$$
 -- The course's registered students who are already placed in an exam of the course this term
-CREATE PROCEDURE sp_svTochucThi_MonThiTinChi_Load_SinhVien_DaThi(pHoc_ky INT, pNam_hoc VARCHAR(10), pDot_dang_ky INT, pID_mon INT)
+CREATE PROCEDURE sp_svTochucThi_MonThiTinChi_Load_SinhVien_DaThi(pHoc_ky INT, pNam_hoc VARCHAR(10), pDot_dang_ky INT,
+    pID_mon INT)
 BEGIN
     SELECT DISTINCT ds.ID_sv, hs.Ma_sv, hs.Ho_ten, ct.ID_thi, ct.ID_phong_thi, ct.So_bao_danh
     FROM tkbMonTinChi mtc
@@ -110,13 +114,15 @@ BEGIN
     JOIN svDanhSachLopTinChi ds ON ds.ID_lop_tc = ltc.ID_lop_tc AND ds.Rut_bot = 0
     JOIN svHoSoSinhVien hs ON hs.ID_sv = ds.ID_sv
     JOIN svToChucThiChiTiet ct ON ct.ID_sv = ds.ID_sv
-    JOIN svToChucThi t ON t.ID_thi = ct.ID_thi AND t.ID_mon = mtc.ID_mon AND t.Hoc_ky = mtc.Hoc_ky AND t.Nam_hoc = mtc.Nam_hoc
+    JOIN svToChucThi t ON t.ID_thi = ct.ID_thi AND t.ID_mon = mtc.ID_mon AND t.Hoc_ky = mtc.Hoc_ky
+        AND t.Nam_hoc = mtc.Nam_hoc
     WHERE mtc.ID_mon = pID_mon AND mtc.Hoc_ky = pHoc_ky AND mtc.Nam_hoc = pNam_hoc
       AND (IFNULL(pDot_dang_ky, 0) = 0 OR mtc.Ky_dang_ky = pDot_dang_ky)
     ORDER BY hs.Ma_sv;
 END$$
 -- The timetables of the course's registered students (every credit class each of them attends)
-CREATE PROCEDURE sp_svTochucThi_MonThiTinChi_Load_SinhVien_LichHoc(pHoc_ky INT, pNam_hoc VARCHAR(10), pDot_dang_ky INT, pID_mon INT)
+CREATE PROCEDURE sp_svTochucThi_MonThiTinChi_Load_SinhVien_LichHoc(pHoc_ky INT, pNam_hoc VARCHAR(10), pDot_dang_ky INT,
+    pID_mon INT)
 BEGIN
     SELECT DISTINCT ds.ID_sv, sk.ID_lop_tc, sk.Thu, sk.Tu_tiet, sk.Den_tiet, sk.Tu_ngay_sk, sk.Den_ngay_sk
     FROM tkbMonTinChi mtc
@@ -187,7 +193,8 @@ END$$
 -- The exam plan of the given classes (comma-separated IDs): each exam their students sit
 CREATE PROCEDURE sp_svTochucThi_KeHoachThi_Load_List(pHoc_ky INT, pNam_hoc VARCHAR(10), pID_lop_list VARCHAR(8000))
 BEGIN
-    SELECT l.ID_lop, l.Ten_lop, t.ID_thi, t.ID_mon, m.Ky_hieu, m.Ten_mon, t.Lan_thi, t.Dot_thi, t.Ngay_thi, t.Ca_thi, t.Tu_tiet,
+    SELECT l.ID_lop, l.Ten_lop, t.ID_thi, t.ID_mon, m.Ky_hieu, m.Ten_mon, t.Lan_thi, t.Dot_thi, t.Ngay_thi, t.Ca_thi,
+        t.Tu_tiet,
            t.Den_tiet, t.Gio_thi, GROUP_CONCAT(DISTINCT p.Ten_phong ORDER BY p.Ten_phong SEPARATOR ', ') AS Ten_phong,
            COUNT(DISTINCT ct.ID_sv) AS So_sv
     FROM svToChucThi t
@@ -198,14 +205,17 @@ BEGIN
     LEFT JOIN svToChucThiPhong p ON p.ID_phong_thi = ct.ID_phong_thi
     WHERE t.Hoc_ky = pHoc_ky AND t.Nam_hoc = pNam_hoc
       AND FIND_IN_SET(ds.ID_lop, REPLACE(IFNULL(pID_lop_list, ''), ' ', '')) > 0
-    GROUP BY l.ID_lop, l.Ten_lop, t.ID_thi, t.ID_mon, m.Ky_hieu, m.Ten_mon, t.Lan_thi, t.Dot_thi, t.Ngay_thi, t.Ca_thi, t.Tu_tiet,
+    GROUP BY l.ID_lop, l.Ten_lop, t.ID_thi, t.ID_mon, m.Ky_hieu, m.Ten_mon, t.Lan_thi, t.Dot_thi, t.Ngay_thi, t.Ca_thi,
+        t.Tu_tiet,
              t.Den_tiet, t.Gio_thi
     ORDER BY l.Ten_lop, t.Ngay_thi, t.Ca_thi;
 END$$
 -- Tree of the term's exams and their rooms
-CREATE PROCEDURE sp_svTochucThi_KhongCoTui_Load_TreeView_Load_List(pHoc_ky INT, pNam_hoc VARCHAR(10), pID_bm INT, pID_khoa INT)
+CREATE PROCEDURE sp_svTochucThi_KhongCoTui_Load_TreeView_Load_List(pHoc_ky INT, pNam_hoc VARCHAR(10), pID_bm INT,
+    pID_khoa INT)
 BEGIN
-    SELECT t.ID_thi, t.ID_mon, m.Ky_hieu, m.Ten_mon, t.Lan_thi, t.Dot_thi, t.Ngay_thi, t.Ca_thi, p.ID_phong_thi, p.Ten_phong, p.So_sv
+    SELECT t.ID_thi, t.ID_mon, m.Ky_hieu, m.Ten_mon, t.Lan_thi, t.Dot_thi, t.Ngay_thi, t.Ca_thi, p.ID_phong_thi, p.Ten_phong,
+        p.So_sv
     FROM svToChucThi t
     JOIN svMonHoc m ON m.ID_mon = t.ID_mon
     LEFT JOIN svToChucThiPhong p ON p.ID_thi = t.ID_thi
@@ -224,7 +234,8 @@ BEGIN
     LEFT JOIN svToChucThiPhong p ON p.ID_phong_thi = ct.ID_phong_thi
     WHERE t.Hoc_ky = pHoc_ky AND t.Nam_hoc = pNam_hoc AND (IFNULL(pID_bm, 0) = 0 OR m.ID_bm = pID_bm)
       AND (IFNULL(pID_khoa, 0) = 0 OR t.ID_khoa = pID_khoa)
-    GROUP BY t.ID_thi, t.ID_mon, m.Ky_hieu, m.Ten_mon, t.Lan_thi, t.Dot_thi, t.Ngay_thi, t.Ca_thi, p.ID_phong_thi, p.Ten_phong, ct.Tui_so
+    GROUP BY t.ID_thi, t.ID_mon, m.Ky_hieu, m.Ten_mon, t.Lan_thi, t.Dot_thi, t.Ngay_thi, t.Ca_thi, p.ID_phong_thi,
+        p.Ten_phong, ct.Tui_so
     ORDER BY m.Ky_hieu, t.Lan_thi, p.Ten_phong, ct.Tui_so;
 END$$
 CREATE PROCEDURE sp_svTochucThi_Load(pID_thi INT)
@@ -254,13 +265,15 @@ END$$
 -- A room's candidates (0 = every room) with their mark of this sitting, rounded to the given decimals
 CREATE PROCEDURE sp_svTochucThiChiTiet_Load_TracNghiem(pID_thi INT, pID_phong_thi INT, pLam_tron_diem_thi INT)
 BEGIN
-    SELECT ct.ID_ds_thi, ct.ID_thi, ct.ID_phong_thi, ct.ID_sv, hs.Ma_sv, hs.Ho_ten, hs.Ngay_sinh, ct.So_bao_danh, ct.So_phach,
+    SELECT ct.ID_ds_thi, ct.ID_thi, ct.ID_phong_thi, ct.ID_sv, hs.Ma_sv, hs.Ho_ten, hs.Ngay_sinh, ct.So_bao_danh,
+        ct.So_phach,
            ct.Tui_so, d.ID_diem, ROUND(dt.Diem_thi, IFNULL(pLam_tron_diem_thi, 1)) AS Diem_thi
     FROM svToChucThiChiTiet ct
     JOIN svToChucThi t ON t.ID_thi = ct.ID_thi
     JOIN svHoSoSinhVien hs ON hs.ID_sv = ct.ID_sv
     LEFT JOIN svDiem d ON d.ID_sv = ct.ID_sv AND d.ID_mon = t.ID_mon
-    LEFT JOIN svDiemThi dt ON dt.ID_diem = d.ID_diem AND dt.Lan_thi = t.Lan_thi AND dt.Hoc_ky_thi = t.Hoc_ky AND dt.Nam_hoc_thi = t.Nam_hoc
+    LEFT JOIN svDiemThi dt ON dt.ID_diem = d.ID_diem AND dt.Lan_thi = t.Lan_thi AND dt.Hoc_ky_thi = t.Hoc_ky
+        AND dt.Nam_hoc_thi = t.Nam_hoc
     WHERE ct.ID_thi = pID_thi AND (IFNULL(pID_phong_thi, 0) = 0 OR ct.ID_phong_thi = pID_phong_thi)
     ORDER BY ct.So_bao_danh, hs.Ma_sv;
 END$$
@@ -274,7 +287,8 @@ BEGIN
     JOIN svChuongTrinhDaoTaoChiTiet ctdt ON ctdt.ID_dt = n2.ID_dt AND ctdt.ID_mon = pID_mon
     JOIN svDanhSachLopTinChi ds ON ds.ID_sv = n2.ID_sv AND ds.Rut_bot = 0
     JOIN tkbLopTinChi ltc ON ltc.ID_lop_tc = ds.ID_lop_tc
-    JOIN tkbMonTinChi mtc ON mtc.ID_mon_tc = ltc.ID_mon_tc AND mtc.ID_mon = pID_mon AND mtc.Hoc_ky = pHoc_ky AND mtc.Nam_hoc = pNam_hoc
+    JOIN tkbMonTinChi mtc ON mtc.ID_mon_tc = ltc.ID_mon_tc AND mtc.ID_mon = pID_mon AND mtc.Hoc_ky = pHoc_ky
+        AND mtc.Nam_hoc = pNam_hoc
     WHERE n2.Ngung_hoc = 0 AND n2.Thoi_hoc = 0
     ORDER BY hs.Ma_sv;
 END$$
@@ -303,11 +317,13 @@ BEGIN
     WHERE ct.ID_thi = pID_thi AND (SELECT MAX(h.TBCHP) FROM svDiemHocPhan h WHERE h.ID_diem = d.ID_diem) >= 4
     ORDER BY hs.Ma_sv;
 END$$
-CREATE PROCEDURE sp_svTochucThi_CheckExist(pHoc_ky INT, pNam_hoc VARCHAR(10), pID_he INT, pID_khoa INT, pID_mon INT, pLan_thi INT,
+CREATE PROCEDURE sp_svTochucThi_CheckExist(pHoc_ky INT, pNam_hoc VARCHAR(10), pID_he INT, pID_khoa INT, pID_mon INT,
+    pLan_thi INT,
     pDot_thi INT)
 BEGIN
     SELECT * FROM svToChucThi
-    WHERE Hoc_ky = pHoc_ky AND Nam_hoc = pNam_hoc AND IFNULL(ID_he, 0) = IFNULL(pID_he, 0) AND IFNULL(ID_khoa, 0) = IFNULL(pID_khoa, 0)
+    WHERE Hoc_ky = pHoc_ky AND Nam_hoc = pNam_hoc AND IFNULL(ID_he, 0) = IFNULL(pID_he, 0)
+        AND IFNULL(ID_khoa, 0) = IFNULL(pID_khoa, 0)
       AND ID_mon = pID_mon AND Lan_thi = pLan_thi AND Dot_thi = IFNULL(pDot_thi, 1);
 END$$
 CREATE PROCEDURE sp_svTochucThiChiTiet_CheckExist(pID_thi INT, pID_sv INT)
@@ -315,13 +331,16 @@ BEGIN
     SELECT * FROM svToChucThiChiTiet WHERE ID_thi = pID_thi AND ID_sv = pID_sv;
 END$$
 -- Returns the new ID_thi
-CREATE PROCEDURE sp_svTochucThi_Insert(pHoc_ky INT, pNam_hoc VARCHAR(10), pID_he INT, pID_khoa INT, pID_mon INT, pLan_thi INT,
+CREATE PROCEDURE sp_svTochucThi_Insert(pHoc_ky INT, pNam_hoc VARCHAR(10), pID_he INT, pID_khoa INT, pID_mon INT,
+    pLan_thi INT,
     pDot_thi INT, pNgay_thi DATETIME, pCa_thi INT, pTu_tiet INT, pGio_thi VARCHAR(50), pDen_tiet INT, pKhoa_hoc INT,
     pID_chuyen_nganh INT, pID_hinh_thuc_thi INT, pThoi_gian_lam_bai INT)
 BEGIN
-    INSERT INTO svToChucThi (Hoc_ky, Nam_hoc, ID_he, ID_khoa, ID_mon, Lan_thi, Dot_thi, Ngay_thi, Ca_thi, Tu_tiet, Gio_thi, Den_tiet,
+    INSERT INTO svToChucThi (Hoc_ky, Nam_hoc, ID_he, ID_khoa, ID_mon, Lan_thi, Dot_thi, Ngay_thi, Ca_thi, Tu_tiet, Gio_thi,
+        Den_tiet,
         Khoa_hoc, ID_chuyen_nganh, ID_hinh_thuc_thi, Thoi_gian_lam_bai)
-    VALUES (pHoc_ky, pNam_hoc, pID_he, pID_khoa, pID_mon, IFNULL(pLan_thi, 1), IFNULL(pDot_thi, 1), pNgay_thi, pCa_thi, pTu_tiet,
+    VALUES (pHoc_ky, pNam_hoc, pID_he, pID_khoa, pID_mon, IFNULL(pLan_thi, 1), IFNULL(pDot_thi, 1), pNgay_thi, pCa_thi,
+        pTu_tiet,
         pGio_thi, pDen_tiet, pKhoa_hoc, pID_chuyen_nganh, pID_hinh_thuc_thi, pThoi_gian_lam_bai);
     SELECT LAST_INSERT_ID() AS ID_thi;
 END$$
@@ -329,19 +348,23 @@ END$$
 CREATE PROCEDURE sp_svTochucThi_Insert_TachLich(pDot_thi INT, pNgay_thi DATETIME, pCa_thi INT, pTu_tiet INT, pDen_tiet INT,
     pGio_thi VARCHAR(50), pID_thi INT)
 BEGIN
-    INSERT INTO svToChucThi (Hoc_ky, Nam_hoc, ID_he, ID_khoa, ID_mon, Lan_thi, Dot_thi, Ngay_thi, Ca_thi, Tu_tiet, Gio_thi, Den_tiet,
+    INSERT INTO svToChucThi (Hoc_ky, Nam_hoc, ID_he, ID_khoa, ID_mon, Lan_thi, Dot_thi, Ngay_thi, Ca_thi, Tu_tiet, Gio_thi,
+        Den_tiet,
         Khoa_hoc, ID_chuyen_nganh, ID_hinh_thuc_thi, Thoi_gian_lam_bai)
-    SELECT Hoc_ky, Nam_hoc, ID_he, ID_khoa, ID_mon, Lan_thi, IFNULL(pDot_thi, Dot_thi), pNgay_thi, pCa_thi, pTu_tiet, pGio_thi,
+    SELECT Hoc_ky, Nam_hoc, ID_he, ID_khoa, ID_mon, Lan_thi, IFNULL(pDot_thi, Dot_thi), pNgay_thi, pCa_thi, pTu_tiet,
+        pGio_thi,
         pDen_tiet, Khoa_hoc, ID_chuyen_nganh, ID_hinh_thuc_thi, Thoi_gian_lam_bai
     FROM svToChucThi WHERE ID_thi = pID_thi;
     SELECT LAST_INSERT_ID() AS ID_thi FROM DUAL WHERE ROW_COUNT() > 0;
 END$$
 CREATE PROCEDURE sp_svTochucThi_Update(pID_thi INT, pHoc_ky INT, pNam_hoc VARCHAR(10), pID_he INT, pID_khoa INT, pID_mon INT,
-    pLan_thi INT, pDot_thi INT, pNgay_thi DATETIME, pCa_thi INT, pTu_tiet INT, pGio_thi VARCHAR(50), pDen_tiet INT, pKhoa_hoc INT,
+    pLan_thi INT, pDot_thi INT, pNgay_thi DATETIME, pCa_thi INT, pTu_tiet INT, pGio_thi VARCHAR(50), pDen_tiet INT,
+        pKhoa_hoc INT,
     pID_chuyen_nganh INT, pID_hinh_thuc_thi INT, pThoi_gian_lam_bai INT)
 BEGIN
     UPDATE svToChucThi SET Hoc_ky = pHoc_ky, Nam_hoc = pNam_hoc, ID_he = pID_he, ID_khoa = pID_khoa, ID_mon = pID_mon,
-        Lan_thi = IFNULL(pLan_thi, 1), Dot_thi = IFNULL(pDot_thi, 1), Ngay_thi = pNgay_thi, Ca_thi = pCa_thi, Tu_tiet = pTu_tiet,
+        Lan_thi = IFNULL(pLan_thi, 1), Dot_thi = IFNULL(pDot_thi, 1), Ngay_thi = pNgay_thi, Ca_thi = pCa_thi,
+            Tu_tiet = pTu_tiet,
         Gio_thi = pGio_thi, Den_tiet = pDen_tiet, Khoa_hoc = pKhoa_hoc, ID_chuyen_nganh = pID_chuyen_nganh,
         ID_hinh_thuc_thi = pID_hinh_thuc_thi, Thoi_gian_lam_bai = pThoi_gian_lam_bai
     WHERE ID_thi = pID_thi;
@@ -361,11 +384,14 @@ BEGIN
     VALUES (pTen_phong, IFNULL(pSo_sv, 0), pID_phong, pID_thi, pID_lop);
     SELECT LAST_INSERT_ID() AS ID_phong_thi;
 END$$
-CREATE PROCEDURE sp_svToChucThiPhong_Update(pID_phong_thi INT, pID_phong INT, pTen_phong VARCHAR(50), pSo_sv INT, pID_giam_thi1 INT,
+CREATE PROCEDURE sp_svToChucThiPhong_Update(pID_phong_thi INT, pID_phong INT, pTen_phong VARCHAR(50), pSo_sv INT,
+    pID_giam_thi1 INT,
     pID_giam_thi2 INT, pID_giam_thi3 INT, pID_giam_thi4 INT, pID_cham_thi1 INT, pID_cham_thi2 INT)
 BEGIN
-    UPDATE svToChucThiPhong SET ID_phong = pID_phong, Ten_phong = pTen_phong, So_sv = IFNULL(pSo_sv, 0), ID_giam_thi1 = pID_giam_thi1,
-        ID_giam_thi2 = pID_giam_thi2, ID_giam_thi3 = pID_giam_thi3, ID_giam_thi4 = pID_giam_thi4, ID_cham_thi1 = pID_cham_thi1,
+    UPDATE svToChucThiPhong SET ID_phong = pID_phong, Ten_phong = pTen_phong, So_sv = IFNULL(pSo_sv, 0),
+        ID_giam_thi1 = pID_giam_thi1,
+        ID_giam_thi2 = pID_giam_thi2, ID_giam_thi3 = pID_giam_thi3, ID_giam_thi4 = pID_giam_thi4,
+            ID_cham_thi1 = pID_cham_thi1,
         ID_cham_thi2 = pID_cham_thi2
     WHERE ID_phong_thi = pID_phong_thi;
 END$$
@@ -373,20 +399,27 @@ CREATE PROCEDURE sp_svToChucThiPhong_Update_TachLich(pID_phong_thi INT, pID_thi 
 BEGIN
     UPDATE svToChucThiPhong SET ID_thi = pID_thi WHERE ID_phong_thi = pID_phong_thi;
 END$$
-CREATE PROCEDURE sp_svTochucThiChiTiet_Insert(pID_thi INT, pID_sv INT, pID_phong_thi INT, pSo_bao_danh VARCHAR(20), pSo_phach VARCHAR(20),
-    pTui_so INT, pGhi_chu_thi VARCHAR(500), pOrderBy INT, pKy_hieu_thi VARCHAR(20), pHoc_ky_thi INT, pNam_hoc_thi VARCHAR(10),
+CREATE PROCEDURE sp_svTochucThiChiTiet_Insert(pID_thi INT, pID_sv INT, pID_phong_thi INT, pSo_bao_danh VARCHAR(20),
+    pSo_phach VARCHAR(20),
+    pTui_so INT, pGhi_chu_thi VARCHAR(500), pOrderBy INT, pKy_hieu_thi VARCHAR(20), pHoc_ky_thi INT,
+        pNam_hoc_thi VARCHAR(10),
     pSTT_ds_thi INT, pGhi_chu_danh_phach VARCHAR(500), pID_lop_tc INT)
 BEGIN
-    INSERT INTO svToChucThiChiTiet (ID_thi, ID_sv, ID_phong_thi, So_bao_danh, So_phach, Tui_so, Ghi_chu_thi, OrderBy, Ky_hieu_thi,
+    INSERT INTO svToChucThiChiTiet (ID_thi, ID_sv, ID_phong_thi, So_bao_danh, So_phach, Tui_so, Ghi_chu_thi, OrderBy,
+        Ky_hieu_thi,
         Hoc_ky_thi, Nam_hoc_thi, STT_ds_thi, Ghi_chu_danh_phach, ID_lop_tc)
-    VALUES (pID_thi, pID_sv, pID_phong_thi, pSo_bao_danh, pSo_phach, IFNULL(pTui_so, 0), pGhi_chu_thi, pOrderBy, pKy_hieu_thi,
+    VALUES (pID_thi, pID_sv, pID_phong_thi, pSo_bao_danh, pSo_phach, IFNULL(pTui_so, 0), pGhi_chu_thi, pOrderBy,
+        pKy_hieu_thi,
         pHoc_ky_thi, pNam_hoc_thi, pSTT_ds_thi, pGhi_chu_danh_phach, pID_lop_tc);
 END$$
-CREATE PROCEDURE sp_svTochucThiChiTiet_Update(pID_ds_thi INT, pID_thi INT, pID_sv INT, pID_phong_thi INT, pSo_bao_danh VARCHAR(20),
-    pSo_phach VARCHAR(20), pTui_so INT, pGhi_chu_thi VARCHAR(500), pOrderBy INT, pSTT_ds_thi INT, pGhi_chu_danh_phach VARCHAR(500))
+CREATE PROCEDURE sp_svTochucThiChiTiet_Update(pID_ds_thi INT, pID_thi INT, pID_sv INT, pID_phong_thi INT,
+    pSo_bao_danh VARCHAR(20),
+    pSo_phach VARCHAR(20), pTui_so INT, pGhi_chu_thi VARCHAR(500), pOrderBy INT, pSTT_ds_thi INT,
+        pGhi_chu_danh_phach VARCHAR(500))
 BEGIN
     UPDATE svToChucThiChiTiet SET ID_thi = pID_thi, ID_sv = pID_sv, ID_phong_thi = pID_phong_thi, So_bao_danh = pSo_bao_danh,
-        So_phach = pSo_phach, Tui_so = IFNULL(pTui_so, 0), Ghi_chu_thi = pGhi_chu_thi, OrderBy = pOrderBy, STT_ds_thi = pSTT_ds_thi,
+        So_phach = pSo_phach, Tui_so = IFNULL(pTui_so, 0), Ghi_chu_thi = pGhi_chu_thi, OrderBy = pOrderBy,
+            STT_ds_thi = pSTT_ds_thi,
         Ghi_chu_danh_phach = pGhi_chu_danh_phach
     WHERE ID_ds_thi = pID_ds_thi;
 END$$
@@ -399,9 +432,11 @@ CREATE PROCEDURE sp_svTochucThiChiTiet_Update_NoHocPhi_NienChe(pHoc_ky INT, pNam
 BEGIN
     UPDATE svToChucThiChiTiet ct
     JOIN svToChucThi t ON t.ID_thi = ct.ID_thi
-    JOIN svDanhSachNoHocPhiNienChe n ON n.ID_sv = ct.ID_sv AND n.Hoc_ky = t.Hoc_ky AND n.Nam_hoc = t.Nam_hoc AND n.So_tien_no > 0
+    JOIN svDanhSachNoHocPhiNienChe n ON n.ID_sv = ct.ID_sv AND n.Hoc_ky = t.Hoc_ky AND n.Nam_hoc = t.Nam_hoc
+        AND n.So_tien_no > 0
     SET ct.Ghi_chu_thi = 'Nợ học phí'
-    WHERE t.Hoc_ky = pHoc_ky AND t.Nam_hoc = pNam_hoc AND t.Lan_thi = pLan_thi AND (IFNULL(pDot_thi, 0) = 0 OR t.Dot_thi = pDot_thi);
+    WHERE t.Hoc_ky = pHoc_ky AND t.Nam_hoc = pNam_hoc AND t.Lan_thi = pLan_thi
+        AND (IFNULL(pDot_thi, 0) = 0 OR t.Dot_thi = pDot_thi);
 END$$
 -- Candidates of the term's resits (sitting 2 or later) with no receipt (not cancelled) for the course
 CREATE PROCEDURE sp_svTochucThiChiTiet_Update_NoLePhi_ThiLai(pHoc_ky INT, pNam_hoc VARCHAR(10), pLan_thi INT, pDot_thi INT)
@@ -428,7 +463,8 @@ BEGIN
                    AND kt.Hoc_ky_kt = pHoc_ky AND kt.Nam_hoc_kt = pNam_hoc));
 END$$
 -- The student's candidacies in the term's exams (sitting, round) marked as owing credit tuition ...
-CREATE PROCEDURE sp_svTochucThiChiTiet_Update_NoHocPhi_TinChi(pHoc_ky INT, pNam_hoc VARCHAR(10), pLan_thi INT, pDot_thi INT, pID_sv INT)
+CREATE PROCEDURE sp_svTochucThiChiTiet_Update_NoHocPhi_TinChi(pHoc_ky INT, pNam_hoc VARCHAR(10), pLan_thi INT, pDot_thi INT,
+    pID_sv INT)
 BEGIN
     UPDATE svToChucThiChiTiet ct
     JOIN svToChucThi t ON t.ID_thi = ct.ID_thi
@@ -437,7 +473,8 @@ BEGIN
       AND (IFNULL(pDot_thi, 0) = 0 OR t.Dot_thi = pDot_thi);
 END$$
 -- ... and cleared once paid
-CREATE PROCEDURE sp_svTochucThiChiTiet_Update_GachNo_TinChi(pHoc_ky INT, pNam_hoc VARCHAR(10), pLan_thi INT, pDot_thi INT, pID_sv INT)
+CREATE PROCEDURE sp_svTochucThiChiTiet_Update_GachNo_TinChi(pHoc_ky INT, pNam_hoc VARCHAR(10), pLan_thi INT, pDot_thi INT,
+    pID_sv INT)
 BEGIN
     UPDATE svToChucThiChiTiet ct
     JOIN svToChucThi t ON t.ID_thi = ct.ID_thi
@@ -447,13 +484,16 @@ BEGIN
 END$$
 -- Per student of the given classes: the credit tuition of the term's registered courses (rate of
 -- the class's training system and round, first-time rate) against what the receipts paid
-CREATE PROCEDURE sp_svBienLaiThu_TongHop_MonTinChi_ToChucThi(pHoc_ky INT, pNam_hoc VARCHAR(10), pDot INT, pdsID_lops VARCHAR(8000))
+CREATE PROCEDURE sp_svBienLaiThu_TongHop_MonTinChi_ToChucThi(pHoc_ky INT, pNam_hoc VARCHAR(10), pDot INT,
+    pdsID_lops VARCHAR(8000))
 BEGIN
-    SELECT v.ID_sv, v.Ma_sv, v.Ho_ten, v.ID_lop, v.Ten_lop, IFNULL(f.Phai_nop, 0) AS Phai_nop, IFNULL(pd.Da_nop, 0) AS Da_nop,
+    SELECT v.ID_sv, v.Ma_sv, v.Ho_ten, v.ID_lop, v.Ten_lop, IFNULL(f.Phai_nop, 0) AS Phai_nop, IFNULL(pd.Da_nop,
+        0) AS Da_nop,
            IFNULL(f.Phai_nop, 0) - IFNULL(pd.Da_nop, 0) AS Con_no
     FROM vsvSinhVienLop v
     LEFT JOIN (SELECT ds.ID_sv, l.ID_lop, SUM(IFNULL((SELECT MAX(hp.So_tien_hoc_di) FROM svMucHocPhiTinChiHocPhan hp
-                   WHERE hp.Hoc_ky = mtc.Hoc_ky AND hp.Nam_hoc = mtc.Nam_hoc AND hp.ID_he = l.ID_he AND hp.ID_mon = mtc.ID_mon
+                   WHERE hp.Hoc_ky = mtc.Hoc_ky AND hp.Nam_hoc = mtc.Nam_hoc AND hp.ID_he = l.ID_he
+                       AND hp.ID_mon = mtc.ID_mon
                      AND (IFNULL(pDot, 0) = 0 OR hp.Dot = pDot)), 0)) AS Phai_nop
                FROM svDanhSachLopTinChi ds
                JOIN tkbLopTinChi ltc ON ltc.ID_lop_tc = ds.ID_lop_tc
@@ -464,7 +504,8 @@ BEGIN
                GROUP BY ds.ID_sv, l.ID_lop) f ON f.ID_sv = v.ID_sv AND f.ID_lop = v.ID_lop
     LEFT JOIN (SELECT b.ID_sv, SUM(bc.So_tien) AS Da_nop FROM svBienLaiThu b
                JOIN svBienLaiThuChiTiet bc ON bc.ID_bien_lai = b.ID_bien_lai
-               WHERE b.Hoc_ky = pHoc_ky AND b.Nam_hoc = pNam_hoc AND b.Huy_phieu = 0 AND b.Thu_chi = 1 AND bc.ID_mon IS NOT NULL
+               WHERE b.Hoc_ky = pHoc_ky AND b.Nam_hoc = pNam_hoc AND b.Huy_phieu = 0 AND b.Thu_chi = 1
+                   AND bc.ID_mon IS NOT NULL
                  AND (IFNULL(pDot, 0) = 0 OR IFNULL(b.Dot, pDot) = pDot)
                GROUP BY b.ID_sv) pd ON pd.ID_sv = v.ID_sv
     WHERE v.Active = 1 AND FIND_IN_SET(v.ID_lop, REPLACE(IFNULL(pdsID_lops, ''), ' ', '')) > 0
@@ -512,7 +553,8 @@ BEGIN
     ORDER BY v.Ten_lop, v.HoTenOrder;
 END$$
 -- The student's other exams that day at the same session (Ca_thi) or overlapping periods
-CREATE PROCEDURE sp_svTochucThi_TheoSV_CheckExist(pID_thi INT, pCa_thi INT, pTu_tiet INT, pDen_tiet INT, pNgay_thi DATETIME, pID_sv INT)
+CREATE PROCEDURE sp_svTochucThi_TheoSV_CheckExist(pID_thi INT, pCa_thi INT, pTu_tiet INT, pDen_tiet INT, pNgay_thi DATETIME,
+    pID_sv INT)
 BEGIN
     SELECT t.*, m.Ky_hieu, m.Ten_mon FROM svToChucThi t
     JOIN svToChucThiChiTiet ct ON ct.ID_thi = t.ID_thi AND ct.ID_sv = pID_sv
@@ -521,7 +563,8 @@ BEGIN
       AND ((IFNULL(pCa_thi, 0) > 0 AND t.Ca_thi = pCa_thi) OR (t.Tu_tiet <= pDen_tiet AND t.Den_tiet >= pTu_tiet));
 END$$
 -- Other exams in the room that day at the same session or overlapping periods
-CREATE PROCEDURE sp_svTochucThi_TheoPhongThi_CheckExist(pID_thi INT, pCa_thi INT, pTu_tiet INT, pDen_tiet INT, pNgay_thi DATETIME,
+CREATE PROCEDURE sp_svTochucThi_TheoPhongThi_CheckExist(pID_thi INT, pCa_thi INT, pTu_tiet INT, pDen_tiet INT,
+    pNgay_thi DATETIME,
     pID_phong INT)
 BEGIN
     SELECT t.*, p.ID_phong_thi, p.Ten_phong FROM svToChucThi t
@@ -531,7 +574,8 @@ BEGIN
 END$$
 -- The lecturer's teaching sessions at that day (weekday Thu within the session's dates) and periods:
 -- busy, so not free to invigilate
-CREATE PROCEDURE sp_tkbSukiensTinChi_Select_GiaoVien(pID_cb INT, pNgay_thi DATETIME, pCa_thi INT, pTu_tiet INT, pDen_tiet INT, pThu INT)
+CREATE PROCEDURE sp_tkbSukiensTinChi_Select_GiaoVien(pID_cb INT, pNgay_thi DATETIME, pCa_thi INT, pTu_tiet INT,
+    pDen_tiet INT, pThu INT)
 BEGIN
     SELECT sk.*, ltc.Ten_lop_tc, ltc.ID_cb FROM tkbSukiensTinChi sk
     JOIN tkbLopTinChi ltc ON ltc.ID_lop_tc = sk.ID_lop_tc
@@ -550,7 +594,8 @@ BEGIN
 END$$
 CREATE PROCEDURE sp_svToChucThiPhucKhao_Load_List_All(pHoc_ky INT, pNam_hoc VARCHAR(10))
 BEGIN
-    SELECT pk.*, ct.ID_sv, hs.Ma_sv, hs.Ho_ten, ct.So_bao_danh, ct.So_phach, t.ID_mon, m.Ky_hieu, m.Ten_mon, t.Lan_thi, t.Ngay_thi
+    SELECT pk.*, ct.ID_sv, hs.Ma_sv, hs.Ho_ten, ct.So_bao_danh, ct.So_phach, t.ID_mon, m.Ky_hieu, m.Ten_mon, t.Lan_thi,
+        t.Ngay_thi
     FROM svToChucThiPhucKhao pk
     JOIN svToChucThi t ON t.ID_thi = pk.ID_thi
     JOIN svMonHoc m ON m.ID_mon = t.ID_mon
@@ -559,15 +604,18 @@ BEGIN
     WHERE t.Hoc_ky = pHoc_ky AND t.Nam_hoc = pNam_hoc
     ORDER BY m.Ky_hieu, hs.Ma_sv, pk.Lan;
 END$$
-CREATE PROCEDURE sp_svToChucThiPhucKhao_Insert(pID_thi INT, pID_ds_thi INT, pLan INT, pDiem1 DOUBLE, pDiem2 DOUBLE, pGhi_chu VARCHAR(500))
+CREATE PROCEDURE sp_svToChucThiPhucKhao_Insert(pID_thi INT, pID_ds_thi INT, pLan INT, pDiem1 DOUBLE, pDiem2 DOUBLE,
+    pGhi_chu VARCHAR(500))
 BEGIN
     INSERT INTO svToChucThiPhucKhao (ID_thi, ID_ds_thi, Lan, Diem1, Diem2, Ghi_chu)
     VALUES (pID_thi, pID_ds_thi, IFNULL(pLan, 1), pDiem1, pDiem2, pGhi_chu);
 END$$
-CREATE PROCEDURE sp_svToChucThiPhucKhao_Update(pID_phuc_khao INT, pID_thi INT, pID_ds_thi INT, pLan INT, pDiem1 DOUBLE, pDiem2 DOUBLE,
+CREATE PROCEDURE sp_svToChucThiPhucKhao_Update(pID_phuc_khao INT, pID_thi INT, pID_ds_thi INT, pLan INT, pDiem1 DOUBLE,
+    pDiem2 DOUBLE,
     pGhi_chu VARCHAR(500))
 BEGIN
-    UPDATE svToChucThiPhucKhao SET ID_thi = pID_thi, ID_ds_thi = pID_ds_thi, Lan = IFNULL(pLan, 1), Diem1 = pDiem1, Diem2 = pDiem2,
+    UPDATE svToChucThiPhucKhao SET ID_thi = pID_thi, ID_ds_thi = pID_ds_thi, Lan = IFNULL(pLan, 1), Diem1 = pDiem1,
+        Diem2 = pDiem2,
         Ghi_chu = pGhi_chu
     WHERE ID_phuc_khao = pID_phuc_khao;
 END$$

@@ -81,3 +81,11 @@ INSERT INTO svXepLoaiChungChi (Xep_hang, Xep_hang_en, Tu_diem, Den_diem) VALUES
 DELETE FROM svDiemKyHieu WHERE Ky_hieu IN ('K', 'V', 'P', 'NC', 'R');
 INSERT INTO svDiemKyHieu (Ky_hieu, Ten_ky_hieu) VALUES
 ('K', 'Không đủ điều kiện dự thi'), ('V', 'Vắng thi'), ('P', 'Hoãn thi có phép'), ('NC', 'Thi nâng cao'), ('R', 'Điểm thi làm điểm học phần');
+
+-- The conduct bands (the whole-score scale of 100), added once when none exist
+INSERT INTO svXepLoaiRenLuyen (Xep_loai, Xep_loai_en, Tu_diem, Den_diem)
+SELECT b.* FROM (SELECT 'Xuất sắc' AS Xep_loai, 'Excellent' AS Xep_loai_en, 90 AS Tu_diem, 100 AS Den_diem
+                 UNION ALL SELECT 'Tốt', 'Very good', 80, 89.99 UNION ALL SELECT 'Khá', 'Good', 65, 79.99
+                 UNION ALL SELECT 'Trung bình', 'Average', 50, 64.99 UNION ALL SELECT 'Yếu', 'Weak', 35, 49.99
+                 UNION ALL SELECT 'Kém', 'Poor', 0, 34.99) b
+WHERE NOT EXISTS (SELECT 1 FROM svXepLoaiRenLuyen);

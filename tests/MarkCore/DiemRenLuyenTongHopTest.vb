@@ -45,4 +45,21 @@ Public Class DiemRenLuyenTongHopTest
             DiemHocVuTest.Cleanup(data)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub YearConduct_WeighsTheTermsByTheRuleSetsWeights()
+        Dim data As New MarkCoreData()
+        Try
+            DiemHocVuTest.RuleSet(data, "He_so_ky1", "1", "He_so_ky2", "2")
+            ConductMarks(data, 25, 60)
+            UDB.Execute("INSERT INTO svDiemRenLuyen (ID_sv, Hoc_ky, Nam_hoc, ID_loai_rl, Diem) SELECT ID_sv, 2, Nam_hoc, ID_loai_rl, Diem - 5 FROM svDiemRenLuyen WHERE ID_sv = " & data.ID_sv(0))
+            Dim students As DataTable = New DiemMonHoc().DanhSachSinhVienLopNienChe_Load_List(data.ID_lop)
+            Assert.True(New DiemRenLuyenTongHop(data.ID_he, "test").TongHopDiemRenLuyenNam(students, DiemTongHopTest.ClassOf(data), MarkCoreData.Nam_hoc))
+            ' Terms of 85 and 75 weighed 1 and 2: 235 / 3 = 78.3, kept to whole points.
+            Assert.Equal("78/85/75", MarkCoreData.Value("SELECT CONCAT(Tong_diem_RL, '/', Tong_diem_rl_ky1, '/', Tong_diem_rl_ky2) FROM svDiemRenLuyenNamHoc WHERE ID_sv = " & data.ID_sv(0)))
+        Finally
+            RemoveConduct(data)
+            DiemHocVuTest.Cleanup(data)
+        End Try
+    End Sub
 End Class

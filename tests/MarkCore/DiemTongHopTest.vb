@@ -16,10 +16,13 @@ Public Class DiemTongHopTest
         Next
     End Sub
 
-    ''' <summary>The system's own 4-point ranking bands (copied from the shared ones), as a system configures them.</summary>
+    ''' <summary>
+    ''' The system's own 4-point ranking bands, copied from the shared ones; a band holds Tu_diem &lt;= x &lt; Den_diem,
+    ''' so each upper bound is the next band's lower bound (4.01 for the top).
+    ''' </summary>
     Friend Shared Sub Bands(ByVal data As MarkCoreData)
         UDB.Execute("INSERT INTO svXepLoaiHocTap (ID_he, Ma_xep_loai, Xep_loai, Xep_loai_en, Tu_diem, Den_diem) SELECT " & data.ID_he &
-                    ", Ma_xep_loai, Xep_loai, Xep_loai_en, Tu_diem, Den_diem FROM svXepLoaiHocTap WHERE ID_he IS NULL")
+                    ", Ma_xep_loai, Xep_loai, Xep_loai_en, Tu_diem, Den_diem + 0.01 FROM svXepLoaiHocTap WHERE ID_he IS NULL")
     End Sub
 
     Friend Shared Function ClassOf(ByVal data As MarkCoreData) As Lop
@@ -78,6 +81,32 @@ Public Class DiemTongHopTest
             Dim q As String = "SELECT CONCAT(Tong_so_mon_thi_lai, '/', Tong_so_mon_hoc_lai, '/', Tong_so_hoc_trinh_tich_luy) FROM svDiemHocKy WHERE ID_sv = "
             Assert.Equal("1/0/0", MarkCoreData.Value(q & data.ID_sv(0)))
             Assert.Equal("0/1/0", MarkCoreData.Value(q & data.ID_sv(1)))
+        Finally
+            RemoveSummaries(data)
+            data.Remove()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WholeCourseRanking_StartsEachBandAtItsLowerBound()
+        Dim data As New MarkCoreData()
+        Try
+            Bands(data)
+            Dim mon2 As Integer = data.NewCourse("2")
+            ' 4-point averages (4 + 2.4) / 2 = 3.2, the lower bound of "Giỏi", and (4 + 2.38) / 2 = 3.19, still "Khá"
+            Grade(data, 0, data.ID_mon, 1, 9.0, "A", 4)
+            Grade(data, 0, mon2, 2, 6.5, "C", 2.4)
+            Grade(data, 1, data.ID_mon, 1, 9.0, "A", 4)
+            Grade(data, 1, mon2, 2, 6.4, "C", 2.38)
+            Dim th As New DiemTongHop(data.ID_he, "test")
+            Assert.True(th.TongHopDiemToanKhoa(ClassOf(data)))
+            Dim q As String = "SELECT CONCAT(h.TBCHT4, ' ', x.Xep_loai) FROM svDiemToanKhoa h JOIN svXepLoaiHocTap x ON x.ID_xep_loai = h.ID_xep_loai4 WHERE h.ID_sv = "
+            Assert.Equal("3.2 Giỏi", MarkCoreData.Value(q & data.ID_sv(0)))
+            Assert.Equal("3.19 Khá", MarkCoreData.Value(q & data.ID_sv(1)))
+            ' The whole-course pivot shows both terms' courses.
+            Dim pivot As DataTable = th.Load_DiemTongHopToanKhoa(ClassOf(data), 0, False)
+            pivot.DefaultView.RowFilter = "ID_sv = " & data.ID_sv(1)
+            Assert.Equal("6.4", pivot.DefaultView(0)("M" & mon2 & "_3").ToString())
         Finally
             RemoveSummaries(data)
             data.Remove()

@@ -1,0 +1,46 @@
+Imports GarviLin.DAL.DBManager
+Imports GarviLin.Machine
+Imports Xunit
+
+Public Class DiemLogTest
+    <Fact>
+    Public Sub MarkLog_ShowsAddedChangedAndDeletedMarks_AndTheExportListsTheCohortsMarks()
+        StudentOfficeTestData.Connect()
+        Dim prog As Integer() = NewProgramme()
+        Dim lop As Integer = NewLop(prog)
+        Dim sv As Integer = NewStudent(lop, "An")
+        Dim ma As String = UDB.SelectTable("SELECT Ma_sv FROM svHoSoSinhVien WHERE ID_sv = " & sv).Rows(0)(0).ToString()
+        Dim mon As Integer = NewMon()
+        UDB.Execute("INSERT INTO svThanhPhanMon (Ky_hieu, Ten_thanh_phan, Ty_le, ID_he) VALUES ('" & NewCode("TP") & "', N'Chuyên cần', 10, " & prog(0) & ")")
+        Dim tp As Integer = IdOf("SELECT MAX(ID_thanh_phan) FROM svThanhPhanMon")
+        UDB.Execute("INSERT INTO svDiem (ID_sv, ID_mon, ID_dt, Hoc_ky, Nam_hoc) VALUES (" & sv & ", " & mon & ", 0, 1, '2030-2031')")
+        Dim diem As Integer = IdOf("SELECT ID_diem FROM svDiem WHERE ID_sv = " & sv)
+        UDB.Execute("INSERT INTO svDiemThi (ID_diem, Lan_thi, Diem_thi, UserName) VALUES (" & diem & ", 1, 4, 'gv1'), (" & diem & ", 2, 5, 'gv1')")
+        UDB.Execute("INSERT INTO svDiemThanhPhan (ID_diem, ID_thanh_phan, Diem, UserName) VALUES (" & diem & ", " & tp & ", 8, 'gv1')")
+        UDB.Execute("UPDATE svDiemThi SET Diem_thi = 6, UserName = 'gv2' WHERE ID_diem = " & diem & " AND Lan_thi = 2")
+        UDB.Execute("UPDATE svDiemThanhPhan SET Diem = 9, UserName = 'gv2' WHERE ID_diem = " & diem)
+        UDB.Execute("DELETE FROM svDiemThi WHERE ID_diem = " & diem & " AND Lan_thi = 1")
+        Dim dal As New DiemLog_DAL()
+        Assert.Equal(1, dal.TraCuuDiemThiThem(mon, lop.ToString(), "").Rows.Count)
+        Dim sua As DataRow = dal.TraCuuDiemThiSua(0, lop.ToString(), ma).Rows(0)
+        Assert.Equal(5.0, CDbl(sua("Diem_thi_cu")))
+        Assert.Equal("gv2", sua("UserName"))
+        Assert.Equal(4.0, CDbl(dal.TraCuuDiemThiXoa(mon, "", ma).Rows(0)("Diem_thi")))
+        Assert.Equal(1, dal.TraCuuDiemThanhPhanThem(mon, lop.ToString(), ma).Rows.Count)
+        Assert.Equal(9.0, CDbl(dal.TraCuuDiemThanhPhanSua(mon, lop.ToString(), ma).Rows(0)("Diem_moi")))
+        Assert.Equal(0, dal.TraCuuDiemThanhPhanXoa(mon, lop.ToString(), ma).Rows.Count)
+        Assert.Equal(0, dal.TraCuuDiemThiThem(NewMon(), lop.ToString(), "").Rows.Count)
+        Assert.Equal(tp, CInt(dal.DuLieuDiemSYNEVEL_Load_ThanPhanDiem(0, prog(1), 0, 0).Rows(0)("ID_thanh_phan")))
+        Assert.Equal(mon, CInt(dal.DuLieuDiemSYNEVEL_Load_MonHoc(0, prog(1), 0, 0).Rows(0)("ID_mon")))
+        Dim ct As DataRow = dal.DuLieuDiemSYNEVEL_Load_DiemChiTiet(0, prog(1), 0, 0).Rows(0)
+        Assert.Equal(9.0, CDbl(ct("Diem")))
+        Assert.Equal(6.0, CDbl(ct("Diem_thi_lan2")))
+        Dim dt2 As Integer = New Random().Next(1000000, 2000000000)
+        UDB.Execute("INSERT INTO svDanhSachNganh2 (ID_sv, ID_dt) VALUES (" & sv & ", " & dt2 & ")")
+        UDB.Execute("INSERT INTO svDiem (ID_sv, ID_mon, ID_dt) VALUES (" & sv & ", " & NewMon() & ", " & dt2 & ")")
+        Assert.Equal(1, dal.DuLieuDiemSYNEVEL_Load_MonHoc_Nganh2(dt2).Rows.Count)
+        Assert.Equal(1, dal.DuLieuDiemSYNEVEL_Load_DiemChiTiet_Nganh2(dt2).Rows.Count)
+        Assert.Equal(0, dal.DuLieuDiemSYNEVEL_Load_ThanPhanDiem_Nganh2(dt2).Rows.Count)
+        UDB.Execute("DELETE FROM svThanhPhanMon WHERE ID_he = " & prog(0))
+    End Sub
+End Class
