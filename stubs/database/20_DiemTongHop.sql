@@ -104,11 +104,11 @@ DROP PROCEDURE IF EXISTS sp_svKyLuatLop_Load;
 DROP PROCEDURE IF EXISTS sp_svDiemThuongHocTap_Load_List;
 DROP PROCEDURE IF EXISTS sp_svDiemThuongToanKhoa_Load_List;
 DELIMITER $$
--- The active students of the classes with their programme
+-- The active students of the classes with their programme (its credits and years: two terms a year)
 CREATE PROCEDURE sp_svDiemTongHop_DanhSachSinhVien_Load_List(IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
 BEGIN
     SELECT sv.ID_sv, sv.ID_dt, sv.Ma_sv, sv.Ho_ten, sv.Ngay_sinh, sv.ID_lop, sv.Ten_lop, sv.Nien_khoa, sv.Khoa_hoc,
-           ct.So_ky_hoc, ct.So_hoc_trinh AS So_tin_chi
+           ct.So_ky_hoc, ct.So_hoc_trinh AS So_tin_chi, CEILING(IFNULL(ct.So_ky_hoc, 8) / 2) AS So_nam_dao_tao
     FROM vsvDiemTongHopSV sv
     LEFT JOIN svChuongTrinhDaoTao ct ON ct.ID_dt = sv.ID_dt
     WHERE sv.Active = 1
@@ -660,12 +660,26 @@ BEGIN
       AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0)
     ORDER BY sv.Ten_lop, sv.Ma_sv;
 END$$
+-- The stored whole-course summaries of the classes' students, with what the training-progress report reads: the
+-- class's years (Nien_khoa), the programme's credits and years, the training year the credits reach
+-- (Xep_hang_nam_dao_tao) and the credits registered in the student's latest term of registration
 CREATE PROCEDURE sp_svDiemToanKhoa_Load_List(IN pID_dv VARCHAR(10), IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
 BEGIN
     SELECT sv.Ma_sv, sv.Ho_ten, sv.Ngay_sinh, sv.ID_lop, sv.Ten_lop, h.*, x10.Xep_loai AS Xep_loai10, x4.Xep_loai AS Xep_loai4,
-           xh.Xep_hang
+           xh.Xep_hang, sv.Nien_khoa, ct.So_hoc_trinh AS So_tin_chi, CEILING(IFNULL(ct.So_ky_hoc, 8) / 2) AS So_nam_dao_tao,
+           h.Nam_dao_tao AS Xep_hang_nam_dao_tao,
+           (SELECT SUM(IFNULL(c.So_hoc_trinh, 0)) FROM svDanhSachLopTinChi x
+            INNER JOIN tkbLopTinChi l ON l.ID_lop_tc = x.ID_lop_tc
+            INNER JOIN tkbMonTinChi m ON m.ID_mon_tc = l.ID_mon_tc
+            LEFT JOIN svChuongTrinhDaoTaoChiTiet c ON c.ID_dt = h.ID_dt AND c.ID_mon = m.ID_mon
+            WHERE x.ID_sv = h.ID_sv AND x.Rut_bot = 0
+              AND CONCAT(m.Nam_hoc, m.Hoc_ky) = (SELECT MAX(CONCAT(m2.Nam_hoc, m2.Hoc_ky)) FROM svDanhSachLopTinChi x2
+                                                 INNER JOIN tkbLopTinChi l2 ON l2.ID_lop_tc = x2.ID_lop_tc
+                                                 INNER JOIN tkbMonTinChi m2 ON m2.ID_mon_tc = l2.ID_mon_tc
+                                                 WHERE x2.ID_sv = h.ID_sv AND x2.Rut_bot = 0)) AS So_tin_chi_dang_ky
     FROM svDiemToanKhoa h
     INNER JOIN vsvDiemTongHopSV sv ON sv.ID_sv = h.ID_sv AND sv.ID_dt = h.ID_dt
+    LEFT JOIN svChuongTrinhDaoTao ct ON ct.ID_dt = h.ID_dt
     LEFT JOIN svXepLoaiHocTapThangdiem10 x10 ON x10.ID_xep_loai = h.ID_xep_loai10
     LEFT JOIN svXepLoaiHocTap x4 ON x4.ID_xep_loai = h.ID_xep_loai4
     LEFT JOIN svXepHangHocLuc xh ON xh.ID_xep_hang = h.ID_xep_hang
@@ -745,7 +759,9 @@ BEGIN
     GROUP BY t.ID_sv, ct.ID_kien_thuc;
 END$$
 -- Mark-entry progress of the term per class and course: the students, and how many have component (pLoai 'TP')
--- or exam (pLoai 'THI') marks. pTinChi groups by credit class, otherwise by administrative class.
+-- or exam (pLoai 'THI') marks. pTinChi groups by credit class (its registered students; the credit classes some
+-- student of the given classes joined), otherwise by administrative class (its active students, for each course
+-- some of them have a mark of the term in).
 CREATE PROCEDURE sp_svDiemTongHop_ThongKeNhapDiem(IN pLoai VARCHAR(5), IN pTinChi BOOLEAN, IN pHoc_ky INT, IN pNam_hoc VARCHAR(10),
                                                   IN pID_he INT, IN pID_khoa INT, IN pKhoa_hoc INT, IN pdsID_lop VARCHAR(4000))
 BEGIN
@@ -757,13 +773,20 @@ BEGIN
         FROM tkbMonTinChi m
         INNER JOIN tkbLopTinChi l ON l.ID_mon_tc = m.ID_mon_tc
         INNER JOIN svMonHoc mh ON mh.ID_mon = m.ID_mon
-        LEFT JOIN svDanhSachLopTinChi x ON x.ID_lop_tc = l.ID_lop_tc
+        LEFT JOIN svDanhSachLopTinChi x ON x.ID_lop_tc = l.ID_lop_tc AND x.Rut_bot = 0
         LEFT JOIN svDiem d ON d.ID_sv = x.ID_sv AND d.ID_mon = m.ID_mon
         WHERE m.Hoc_ky = pHoc_ky AND m.Nam_hoc = pNam_hoc AND (IFNULL(pID_he, 0) = 0 OR m.ID_he = pID_he)
+          AND (IFNULL(pID_khoa, 0) = 0 AND IFNULL(pKhoa_hoc, 0) = 0 AND IFNULL(pdsID_lop, '') = ''
+               OR EXISTS (SELECT 1 FROM svDanhSachLopTinChi x3 INNER JOIN vsvDiemTongHopSV sv ON sv.ID_sv = x3.ID_sv
+                          WHERE x3.ID_lop_tc = l.ID_lop_tc
+                            AND (IFNULL(pID_khoa, 0) = 0 OR sv.ID_khoa = pID_khoa)
+                            AND (IFNULL(pKhoa_hoc, 0) = 0 OR sv.Khoa_hoc = pKhoa_hoc)
+                            AND (IFNULL(pdsID_lop, '') = '' OR FIND_IN_SET(sv.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0)))
         GROUP BY l.ID_lop_tc, l.Ten_lop_tc, m.ID_mon, mh.Ky_hieu, mh.Ten_mon
         ORDER BY mh.Ky_hieu, l.Ten_lop_tc;
     ELSE
-        SELECT sv.ID_lop, sv.Ten_lop, d.ID_mon, mh.Ky_hieu, mh.Ten_mon, COUNT(DISTINCT d.ID_sv) AS So_sv,
+        SELECT sv.ID_lop, sv.Ten_lop, d.ID_mon, mh.Ky_hieu, mh.Ten_mon,
+               (SELECT COUNT(*) FROM vsvDiemTongHopSV s WHERE s.ID_lop = sv.ID_lop AND s.Active = 1) AS So_sv,
                COUNT(DISTINCT CASE WHEN (pLoai = 'TP' AND EXISTS (SELECT 1 FROM svDiemThanhPhan tp WHERE tp.ID_diem = d.ID_diem AND tp.Diem IS NOT NULL))
                                      OR (pLoai = 'THI' AND EXISTS (SELECT 1 FROM svDiemThi th WHERE th.ID_diem = d.ID_diem AND th.Diem_thi IS NOT NULL))
                                    THEN d.ID_sv END) AS So_sv_da_nhap

@@ -112,4 +112,52 @@ Public Class DiemTongHopTest
             data.Remove()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ResultBands_CountEachStudentOfTheTermSummary_OverAllRows()
+        Dim data As New MarkCoreData()
+        Try
+            Bands(data)
+            Grade(data, 0, data.ID_mon, 1, 7.5, "B", 3)
+            Grade(data, 1, data.ID_mon, 1, 5.0, "D", 1)
+            Dim th As New DiemTongHop(data.ID_he, "test")
+            Assert.True(th.TongHopDiemHocKy(1, MarkCoreData.Nam_hoc, ClassOf(data), False))
+            ' Student 2 has no grade: a row of its own in no band, yet counted in each share.
+            Dim dv As DataView = th.Load_DiemTongHopHocKy(1, MarkCoreData.Nam_hoc, ClassOf(data), 0, False).DefaultView
+            Dim thang4 As String = th.TongHopPhanLoaiKetQuaKiem_Thang4(dv)
+            Assert.Contains("Khá: 1" & vbTab & vbTab & vbTab & "Tỷ lệ :33.33 %", thang4)
+            Assert.Contains("Yếu: 1", thang4)
+            Assert.Contains("Giỏi: 0" & vbTab & vbTab & vbTab & "Tỷ lệ :0 %", thang4)
+            Assert.Contains("Trung bình: 1", th.TongHopPhanLoaiKetQuaKiem_Thang10(dv))
+        Finally
+            RemoveSummaries(data)
+            data.Remove()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TrainingProgress_ComparesTheYearTheCreditsReach_AndTheTermsRegistration()
+        Dim data As New MarkCoreData()
+        Try
+            Bands(data)
+            UDB.Execute("UPDATE svChuongTrinhDaoTao SET So_hoc_trinh = 120, So_ky_hoc = 8 WHERE ID_dt = " & data.ID_dt)
+            UDB.Execute("UPDATE svLop SET Nien_khoa = '" & Now.Year & "-" & (Now.Year + 4) & "' WHERE ID_lop = " & data.ID_lop)
+            Grade(data, 0, data.ID_mon, 1, 7.5, "B", 3)
+            ' Student 0 registered the 3-credit course in a credit class: under 2/3 of the 15 credits a term of the programme
+            Dim mtc As Integer = MarkCoreData.NewId("INSERT INTO tkbMonTinChi (ID_mon, ID_he, Hoc_ky, Nam_hoc) VALUES (" & data.ID_mon & ", " & data.ID_he & ", 1, '" & MarkCoreData.Nam_hoc & "')")
+            UDB.Execute("INSERT INTO svDanhSachLopTinChi (ID_lop_tc, ID_sv) VALUES (" & MarkCoreData.NewId("INSERT INTO tkbLopTinChi (ID_mon_tc, Ten_lop_tc) VALUES (" & mtc & ", 'TC')") & ", " & data.ID_sv(0) & ")")
+            Dim th As New DiemTongHop(data.ID_he, "test")
+            Assert.True(th.TongHopDiemToanKhoa(ClassOf(data)))
+            Dim dv As DataView = th.Load_DiemTongHopToanKhoa(ClassOf(data), 0, False).DefaultView
+            th.BaoCao_TienDo_DaoTao(dv)
+            ' In the class's first year, 3 credits reach training year 1 (on track); no credits, year 0 (behind).
+            Dim q As Func(Of Integer, String) = Function(i) String.Join(",", From c In {"Tien_do1", "Tien_do2", "Tien_do3", "Dang_ky_tc1", "Dang_ky_tc2", "Dang_ky_tc3"}
+                                                                             Where dv.Table.Select("ID_sv = " & data.ID_sv(i))(0)(c).ToString() = "x" Select c)
+            Assert.Equal("Tien_do1,Dang_ky_tc2", q(0))
+            Assert.Equal("Tien_do2,Dang_ky_tc1", q(2))
+        Finally
+            RemoveSummaries(data)
+            data.Remove()
+        End Try
+    End Sub
 End Class
