@@ -5,7 +5,7 @@ Imports Xunit
 Public Class BacLuongTest
     <Fact>
     Public Sub SalarySteps_OfOnePayScale_AreAddedCheckedChangedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New BacLuong_DAL()
         Dim ngach As Integer = New Random().Next(1000000, 2000000000)
         For bac As Integer = 1 To 2

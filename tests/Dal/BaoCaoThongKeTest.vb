@@ -5,7 +5,7 @@ Imports Xunit
 Public Class BaoCaoThongKeTest
     <Fact>
     Public Sub DepartmentReports_CountTheStaffOfTheDepartment()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim pb As Integer = HrTestData.NewPhongBan()
         Dim ids() As Integer = {HrTestData.NewStaff(pb), HrTestData.NewStaff(pb)}
         Machine.UDB.Execute("UPDATE hrHoSoChinh SET ID_gioi_tinh = 1 WHERE ID_can_bo = " & ids(0))

@@ -12,7 +12,7 @@ Public Class BaoHiemQuanTrinhTest
 
     <Fact>
     Public Sub InsurancePeriods_ClosedThenOpen_DriveTheChecksAndTheCurrentList()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New BaoHiemQuanTrinh_DAL()
         Dim pb As Integer = HrTestData.NewPhongBan()
         Dim canBo As Integer = HrTestData.NewStaff(pb)

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class BienCheHopDongTest
     <Fact>
     Public Sub Contracts_OfAStaffMember_AreAddedCheckedEndedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New BienCheHopDong_DAL()
         Dim canBo As Integer = HrTestData.NewStaff()
         For i As Integer = 1 To 2

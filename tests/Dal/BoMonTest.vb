@@ -6,16 +6,16 @@ Imports Xunit
 Public Class BoMonTest
     <Fact>
     Public Sub Departments_AreAddedCheckedGivenLecturersAndCoursesAndRemoved()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New BoMon_DAL()
-        Dim codes As String() = {NewCode("BM"), NewCode("BM")}
+        Dim codes As String() = {FreshCode("BM"), FreshCode("BM")}
         For Each ma As String In codes
             Dim obj As New BoMon()
             obj.Ma_bo_mon = ma : obj.Bo_mon = "Bộ môn " & ma
             Assert.Equal(1, dal.Insert_BoMon(obj))
         Next
         Assert.True(dal.CheckExist_BoMon(codes(0)))
-        Assert.False(dal.CheckExist_BoMon(NewCode("BM")))
+        Assert.False(dal.CheckExist_BoMon(FreshCode("BM")))
         Dim bm As Integer = CInt(dal.Load_BoMon_List().Select("Ma_bo_mon = '" & codes(0) & "'")(0)("ID_bm"))
         Assert.True(dal.CheckExist_BoMon(bm))
         Assert.True(dal.GetMaxID_BoMon(0) >= bm)

@@ -12,7 +12,7 @@ Public Class BoNhiemChucVuTest
 
     <Fact>
     Public Sub Appointments_MainAndConcurrent_AreListedCheckedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New BoNhiemChucVu_DAL()
         Dim canBo As Integer = HrTestData.NewStaff()
         Assert.Equal(1, dal.Insert_BoNhiemChucVu(Appointment(canBo, "BN-1", False, New Date(2020, 1, 1))))

@@ -6,7 +6,7 @@ Imports Xunit
 Public Class ChiTieuTuyenSinhTest
     <Fact>
     Public Sub Quotas_PerYearSystemAndMajor_CountTheirRegistrations()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New ChiTieuTuyenSinh_DAL()
         Dim nam As Integer = New Random().Next(100000, 2000000000)
         Dim prog As Integer() = StudentOfficeTestData.NewProgramme()

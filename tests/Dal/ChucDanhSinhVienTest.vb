@@ -5,9 +5,9 @@ Imports Xunit
 Public Class ChucDanhSinhVienTest
     <Fact>
     Public Sub StudentPosts_CarryTheirBonus()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New ChucDanhSinhVien_DAL()
-        Dim name As String = StudentOfficeTestData.FreshCode("Lớp trưởng ")
+        Dim name As String = FreshCode("Lớp trưởng ")
         Dim obj As New ChucDanhSinhVien()
         obj.Chuc_danh = name : obj.Diem_thuong = 2
         Assert.Equal(1, dal.Insert_ChucDanhSinhVien(obj))

@@ -5,9 +5,9 @@ Imports Xunit
 Public Class ChucDanhTest
     <Fact>
     Public Sub JobTitles_AreAddedCheckedByCodeChangedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New ChucDanh_DAL()
-        Dim codes() As String = {HrTestData.FreshCode("CD"), HrTestData.FreshCode("CD")}
+        Dim codes() As String = {FreshCode("CD"), FreshCode("CD")}
         For Each code As String In codes
             Dim obj As New ChucDanh()
             obj.Ma_chuc_danh = code : obj.Ten_chuc_danh = "Giảng viên " & code : obj.Huong_phu_cap_tham_nien = True

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class ChucVuDangDoanTest
     <Fact>
     Public Sub PartyRoles_OfAStaffMember_AreAddedListedChangedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New ChucVuDangDoan_DAL()
         Dim canBo As Integer = HrTestData.NewStaff()
         For i As Integer = 1 To 2

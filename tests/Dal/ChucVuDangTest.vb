@@ -5,9 +5,9 @@ Imports Xunit
 Public Class ChucVuDangTest
     <Fact>
     Public Sub PartyPositions_AreAddedCheckedRenamedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New ChucVuDang_DAL()
-        Dim names() As String = {HrTestData.FreshCode("CVD"), HrTestData.FreshCode("CVD")}
+        Dim names() As String = {FreshCode("CVD"), FreshCode("CVD")}
         For Each name As String In names
             Dim obj As New ChucVuDang()
             obj.Ten_chuc_vu_dang = name

@@ -5,11 +5,11 @@ Imports Xunit
 Public Class ChuyenNganhTest
     <Fact>
     Public Sub Specialisations_AreCheckedByCodeAndByTheirClasses()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New ChuyenNganh_DAL()
         Dim prog As Integer() = StudentOfficeTestData.NewProgramme()
         Dim obj As New ChuyenNganh()
-        obj.Ma_chuyen_nganh = StudentOfficeTestData.FreshCode("CN") : obj.Chuyen_nganh = "Kế toán doanh nghiệp" : obj.ID_nganh = prog(2)
+        obj.Ma_chuyen_nganh = FreshCode("CN") : obj.Chuyen_nganh = "Kế toán doanh nghiệp" : obj.ID_nganh = prog(2)
         Assert.Equal(0, dal.CheckExist_ChuyenNganh(obj.Ma_chuyen_nganh))
         Assert.Equal(1, dal.Insert_ChuyenNganh(obj))
         Assert.Equal(1, dal.CheckExist_ChuyenNganh(obj.Ma_chuyen_nganh))

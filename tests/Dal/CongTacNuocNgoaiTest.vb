@@ -5,7 +5,7 @@ Imports Xunit
 Public Class CongTacNuocNgoaiTest
     <Fact>
     Public Sub TripsAbroad_AreAddedCheckedByStartImportedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New CongTacNuocNgoai_DAL()
         Dim canBo As Integer = HrTestData.NewStaff()
         For i As Integer = 1 To 2

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class CongTacSauDaiHocTest
     <Fact>
     Public Sub PostgraduateSupervision_IsAddedListedChangedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New CongTacSauDaiHoc_DAL()
         Dim canBo As Integer = HrTestData.NewStaff()
         For Each hocVien As String In {"Trần Thị A", "Lê Văn B"}

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class CongTacTrongNuocTest
     <Fact>
     Public Sub WorkHistory_AreAddedCheckedByStartImportedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New CongTacTrongNuoc_DAL()
         Dim canBo As Integer = HrTestData.NewStaff()
         For i As Integer = 1 To 2

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class CongTrinhKhoaHocTest
     <Fact>
     Public Sub PublishedWorks_AreAddedListedChangedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New CongTrinhKhoaHoc_DAL()
         Dim canBo As Integer = HrTestData.NewStaff()
         For i As Integer = 1 To 2

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DaiBieuQHHDNDTest
     <Fact>
     Public Sub Memberships_OfAStaffMember_AreAddedListedChangedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DaiBieuQHHDND_DAL()
         Dim canBo As Integer = HrTestData.NewStaff()
         For Each nhiemKy As String In {"2016-2021", "2021-2026"}

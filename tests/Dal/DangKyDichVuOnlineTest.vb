@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DangKyDichVuOnlineTest
     <Fact>
     Public Sub ServiceRequests_AreFiledProcessedAndRemoved()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DangKyDichVuOnline_DAL()
         Dim sv As Integer = StudentOfficeTestData.NewStudent(StudentOfficeTestData.NewLop(), "Quách Văn Xuân")
         Dim obj As New DangKyDichVuOnline()

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DangVienSinhVienTest
     <Fact>
     Public Sub PartyMembers_AreListedPerClass_OneEntryPerStudent()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DangVienSinhVien_DAL()
         Dim lop As Integer = StudentOfficeTestData.NewLop()
         Dim sv1 As Integer = StudentOfficeTestData.NewStudent(lop, "Lê Văn Cường")

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DanhGiaCanBoTest
     <Fact>
     Public Sub YearlyEvaluations_AreAddedCheckedByYearListedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DanhGiaCanBo_DAL()
         Dim pb As Integer = HrTestData.NewPhongBan()
         Dim canBo As Integer = HrTestData.NewStaff(pb)

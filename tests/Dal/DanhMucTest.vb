@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DanhMucTest
     <Fact>
     Public Sub Catalogs_AreReadAndWrittenByTableName_AndReportHeadingsKeptPerUnit()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DanhMuc_DAL()
         Dim prog As Integer() = StudentOfficeTestData.NewProgramme()
         Dim lop As Integer = StudentOfficeTestData.NewLop(prog, 2032)
@@ -16,14 +16,14 @@ Public Class DanhMucTest
         Assert.Equal(1, dal.DanhMuc_Khoa_Load(prog(0), 2032).Rows.Count)
         Assert.Equal(1, dal.DanhSachSinhVien_Load(prog(0).ToString(), "2032", "", prog(2).ToString()).Rows.Count)
         ' The generic catalog writer on the ethnic-group table.
-        Dim ma As String = StudentOfficeTestData.FreshCode("DT")
+        Dim ma As String = FreshCode("DT")
         Assert.False(dal.DanhMuc_CheckName("svDanToc", "Ma_dan_toc", ma))
         dal.DanhMuc_Insert("svDanToc", "Ma_dan_toc", ma, "Dan_toc", "Mường")
         Assert.True(dal.DanhMuc_CheckName("svDanToc", "Ma_dan_toc", ma))
         dal.DanhMuc_Update("svDanToc", "Ma_dan_toc", ma, "Dan_toc", "Khơ Mú")
         Assert.Equal("Khơ Mú", dal.DanhMuc_Load("svDanToc", "Ma_dan_toc", "Dan_toc", "Ma_dan_toc", ma).Rows(0)("Dan_toc").ToString())
         UDB.Execute("DELETE FROM svDanToc WHERE Ma_dan_toc='" & ma & "'")
-        Dim dv As String = StudentOfficeTestData.FreshCode("")
+        Dim dv As String = FreshCode("")
         Assert.False(dal.CheckTieuDe_BaoCao(dv, 3))
         dal.InsertTieuDe_BaoCao(dv, 3, "BỘ GIÁO DỤC", "TRƯỜNG ĐẠI HỌC", "Hiệu trưởng", "", "", "", "A", "", "", "", "Hà Nội")
         Assert.True(dal.CheckTieuDe_BaoCao(dv, 3))

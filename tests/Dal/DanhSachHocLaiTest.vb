@@ -6,7 +6,7 @@ Imports Xunit
 Public Class DanhSachHocLaiTest
     <Fact>
     Public Sub RestudyList_IsKeptPerClassAndCountedPerFaculty()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim prog As Integer() = NewProgramme()
         Dim lop As Integer = NewLop(prog)
         Dim sv As Integer() = {NewStudent(lop, "An"), NewStudent(lop, "Bình")}

@@ -6,7 +6,7 @@ Imports Xunit
 Public Class DanhSachNganh2Test
     <Fact>
     Public Sub SecondMajorStudents_AreEnrolledMovedStoppedAndRemoved()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DanhSachNganh2_DAL()
         Dim prog As Integer() = StudentOfficeTestData.NewProgramme()
         Dim lop As Integer = StudentOfficeTestData.NewLop(prog)
@@ -37,14 +37,14 @@ Public Class DanhSachNganh2Test
 
     <Fact>
     Public Sub OnlineSignUpPeriods_AreOpenedClosedAndRemoved()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DanhSachNganh2_DAL()
-        Dim nam As String = StudentOfficeTestData.FreshCode("")
+        Dim nam As String = FreshCode("")
         Dim loai As Integer = New Random().Next(1000000, 2000000000)
         Assert.Equal(1, dal.Insert_DanhSachNganh2QuyDinhDangKy(1, nam, New Date(2030, 9, 1), New Date(2030, 9, 30), 2028, 2030, True, loai))
         Assert.True(CBool(dal.Load_DanhSachNganh2QuyDinhDangKy_List(loai).Rows(0)("Cho_dang_ky")))
         ' Closing for another term and year shuts this period.
-        dal.Update_DanhSachNganh2QuyDinhDangKy_TrangThai(2, StudentOfficeTestData.FreshCode(""))
+        dal.Update_DanhSachNganh2QuyDinhDangKy_TrangThai(2, FreshCode(""))
         Assert.False(CBool(dal.Load_DanhSachNganh2QuyDinhDangKy_List(loai).Rows(0)("Cho_dang_ky")))
         Assert.Equal(1, dal.Delete_DanhSachNganh2QuyDinhDangKy(1, nam, loai))
         Assert.Equal(0, dal.Load_DanhSachNganh2QuyDinhDangKy_List(loai).Rows.Count)

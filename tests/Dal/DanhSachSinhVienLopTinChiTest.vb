@@ -6,7 +6,7 @@ Imports Xunit
 Public Class DanhSachSinhVienLopTinChiTest
     <Fact>
     Public Sub CreditClassLists_ShowRegisteredStudentsAndThoseStillToPlaceInAnExam()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim prog As Integer() = NewProgramme()
         Dim lop As Integer = NewLop(prog)
         Dim mon As Integer = NewMon()

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DanhSachThiCaiThienTest
     <Fact>
     Public Sub ImprovementSittingList_IsKeptPerTermStudentAndCourse()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim lop As Integer = NewLop()
         Dim sv As Integer() = {NewStudent(lop, "An"), NewStudent(lop, "Bình")}
         Dim mon As Integer = NewMon()

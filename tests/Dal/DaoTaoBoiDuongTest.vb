@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DaoTaoBoiDuongTest
     <Fact>
     Public Sub Courses_AreAddedCheckedByCertificateTypeChangedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DaoTaoBoiDuong_DAL()
         Dim canBo As Integer = HrTestData.NewStaff()
         Dim vanBang As Integer = New Random().Next(1000000, 2000000000)

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DaoTaoChuyenMonTest
     <Fact>
     Public Sub Degrees_AreAddedCheckedByLevelAndMajorChangedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DaoTaoChuyenMon_DAL()
         Dim canBo As Integer = HrTestData.NewStaff()
         Dim trinhDo As Integer = New Random().Next(1000000, 2000000000)

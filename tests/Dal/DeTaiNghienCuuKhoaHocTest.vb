@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DeTaiNghienCuuKhoaHocTest
     <Fact>
     Public Sub ResearchProjects_AreAddedListedCheckedChangedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DeTaiNghienCuuKhoaHoc_DAL()
         Dim canBo As Integer = HrTestData.NewStaff()
         For i As Integer = 1 To 2

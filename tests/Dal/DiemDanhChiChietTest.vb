@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DiemDanhChiChietTest
     <Fact>
     Public Sub Absences_AreSummedPerStudentAndClassAndListedInDetail()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim lop As Integer = NewLop()
         Dim sv As Integer() = {NewStudent(lop, "An"), NewStudent(lop, "Bình")}
         Dim mon As Integer = NewMon()

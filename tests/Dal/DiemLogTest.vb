@@ -5,13 +5,13 @@ Imports Xunit
 Public Class DiemLogTest
     <Fact>
     Public Sub MarkLog_ShowsAddedChangedAndDeletedMarks_AndTheExportListsTheCohortsMarks()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim prog As Integer() = NewProgramme()
         Dim lop As Integer = NewLop(prog)
         Dim sv As Integer = NewStudent(lop, "An")
         Dim ma As String = UDB.SelectTable("SELECT Ma_sv FROM svHoSoSinhVien WHERE ID_sv = " & sv).Rows(0)(0).ToString()
         Dim mon As Integer = NewMon()
-        UDB.Execute("INSERT INTO svThanhPhanMon (Ky_hieu, Ten_thanh_phan, Ty_le, ID_he) VALUES ('" & NewCode("TP") & "', N'Chuyên cần', 10, " & prog(0) & ")")
+        UDB.Execute("INSERT INTO svThanhPhanMon (Ky_hieu, Ten_thanh_phan, Ty_le, ID_he) VALUES ('" & FreshCode("TP") & "', N'Chuyên cần', 10, " & prog(0) & ")")
         Dim tp As Integer = IdOf("SELECT MAX(ID_thanh_phan) FROM svThanhPhanMon")
         UDB.Execute("INSERT INTO svDiem (ID_sv, ID_mon, ID_dt, Hoc_ky, Nam_hoc) VALUES (" & sv & ", " & mon & ", 0, 1, '2030-2031')")
         Dim diem As Integer = IdOf("SELECT ID_diem FROM svDiem WHERE ID_sv = " & sv)

@@ -7,7 +7,7 @@ Imports Xunit
 Public Class DiemTest
     <Fact>
     Public Sub Marks_AreEnteredListedSummedLockedMovedAndCheckedForGraduation()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim prog As Integer() = NewProgramme()
         Dim lop As Integer = NewLop(prog)
         Dim sv As Integer = NewStudent(lop, "An")
@@ -16,7 +16,7 @@ Public Class DiemTest
         UDB.Execute("INSERT INTO svChuongTrinhDaoTao (ID_he, Ten_chuong_trinh) VALUES (" & prog(0) & ", 'D" & lop & "')")
         Dim dt As Integer = IdOf("SELECT ID_dt FROM svChuongTrinhDaoTao WHERE Ten_chuong_trinh = 'D" & lop & "'")
         UDB.Execute("INSERT INTO svChuongTrinhDaoTaoChiTiet (ID_dt, ID_mon, Ky_thu, So_hoc_trinh) VALUES (" & dt & ", " & mon & ", 1, 3)")
-        UDB.Execute("INSERT INTO svThanhPhanMon (Ky_hieu, Ten_thanh_phan, Ty_le, ID_he) VALUES ('" & NewCode("TP") & "', N'Giữa kỳ', 30, " & prog(0) & ")")
+        UDB.Execute("INSERT INTO svThanhPhanMon (Ky_hieu, Ten_thanh_phan, Ty_le, ID_he) VALUES ('" & FreshCode("TP") & "', N'Giữa kỳ', 30, " & prog(0) & ")")
         Dim tp As Integer = IdOf("SELECT MAX(ID_thanh_phan) FROM svThanhPhanMon")
         Dim dal As New Diem_DAL()
         Dim d As New Diem()

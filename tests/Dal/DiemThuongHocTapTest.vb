@@ -11,7 +11,7 @@ Public Class DiemThuongHocTapTest
 
     <Fact>
     Public Sub StudyBonuses_PerTerm_AreListedPerClassAndLocked()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DiemThuongHocTap_DAL()
         Dim lop As Integer = StudentOfficeTestData.NewLop()
         Dim sv1 As Integer = StudentOfficeTestData.NewStudent(lop, "Ngô Văn Em")

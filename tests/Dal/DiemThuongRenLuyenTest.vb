@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DiemThuongRenLuyenTest
     <Fact>
     Public Sub ConductBonuses_PerTerm_AreListedPerClass()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DiemThuongRenLuyen_DAL()
         Dim lop As Integer = StudentOfficeTestData.NewLop()
         Dim sv1 As Integer = StudentOfficeTestData.NewStudent(lop, "Vũ Văn Hải")

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DiemThuongToanKhoaTest
     <Fact>
     Public Sub CourseBonuses_OnePerStudent_AreListedPerClass()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DiemThuongToanKhoa_DAL()
         Dim lop As Integer = StudentOfficeTestData.NewLop()
         Dim sv1 As Integer = StudentOfficeTestData.NewStudent(lop, "Bùi Văn Khánh")

@@ -6,7 +6,7 @@ Imports Xunit
 Public Class DiemTraCuuTest
     <Fact>
     Public Sub ImportAndGraduationLookUps_FindTheStudentProgrammeDisciplineCertificateAndRanking()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim prog As Integer() = NewProgramme()
         Dim lop As Integer = NewLop(prog)
         Dim sv As Integer = NewStudent(lop, "An")
@@ -19,7 +19,7 @@ Public Class DiemTraCuuTest
         UDB.Execute("INSERT INTO svDanhSachNganh2 (ID_sv, ID_dt) VALUES (" & sv & ", " & dt2 & ")")
         Assert.Equal(dt2, dal.getID_DT2_DiemExcel(mon, ma))
         Assert.Equal(sv, CInt(dal.getSinhVienInfor_DiemExcel(mon, ma).Rows(0)("ID_sv")))
-        Assert.Equal(0, dal.getSinhVienInfor_DiemExcel(mon, NewCode("SV")).Rows.Count)
+        Assert.Equal(0, dal.getSinhVienInfor_DiemExcel(mon, FreshCode("SV")).Rows.Count)
         UDB.Execute("INSERT INTO svKyLuat (ID_sv, Muc_xu_ly) VALUES (" & sv & ", 2)")
         Assert.True(dal.CheckMucKyLuat_HaLoaiTotNghiep(sv, 2))
         Assert.False(dal.CheckMucKyLuat_HaLoaiTotNghiep(sv, 3))

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DoiBuGioTest
     <Fact>
     Public Sub HourChangeRequests_AreListedApprovedAndCarriedIntoTheTimetable()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim prog As Integer() = NewProgramme()
         Dim lop As Integer = NewLop(prog)
         Dim gv As Integer = NewGiaoVien(prog(1))

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class DoiTuongChinhSachTest
     <Fact>
     Public Sub PolicyStatus_PerTerm_IsSetThenOnlyItsDecisionChanged()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DoiTuongChinhSach_DAL()
         Dim lop As Integer = StudentOfficeTestData.NewLop()
         Dim sv1 As Integer = StudentOfficeTestData.NewStudent(lop, "Đinh Văn Minh")

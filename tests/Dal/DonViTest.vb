@@ -5,9 +5,9 @@ Imports Xunit
 Public Class DonViTest
     <Fact>
     Public Sub Units_AreAddedCheckedChangedAndRemovedOnceEmpty()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New DonVi_DAL()
-        Dim codes() As String = {HrTestData.FreshCode("DV"), HrTestData.FreshCode("DV")}
+        Dim codes() As String = {FreshCode("DV"), FreshCode("DV")}
         For Each code As String In codes
             Dim obj As New DonVi()
             obj.Ma_don_vi = code : obj.Ten_don_vi = "Đơn vị " & code : obj.Ma_so_thue_don_vi = "0101"
@@ -22,7 +22,7 @@ Public Class DonViTest
         Assert.Equal(1, dal.Update_DonVi(upd, id2))
         ' A unit reached through a department of the access list; a unit with departments is not deleted.
         Dim pb As New PhongBan()
-        pb.ID_don_vi = id2 : pb.Ma_phong_ban = HrTestData.FreshCode("PB") : pb.Ten_phong_ban = "Phòng đào tạo"
+        pb.ID_don_vi = id2 : pb.Ma_phong_ban = FreshCode("PB") : pb.Ten_phong_ban = "Phòng đào tạo"
         Dim pbDal As New PhongBan_DAL()
         pbDal.Insert_PhongBan(pb)
         Dim idPb As Integer = CInt(pbDal.Load_DonViPhongBan_List_ID_dv(id2).Rows(0)("ID_phong_ban"))

@@ -6,7 +6,7 @@ Imports Xunit
 Public Class DotTuyenSinhDangKyTest
     <Fact>
     Public Sub SignUpRounds_AreKeyedByYearRoundAndMethod()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New TuyenSinhDotDangky_DAL()
         Dim nam As Integer = New Random().Next(100000, 2000000000)
         Dim obj As New TuyenSinhDotDangky()
@@ -30,7 +30,7 @@ Public Class DotTuyenSinhDangKyTest
 
     <Fact>
     Public Sub SubjectCombinations_AreCheckedForCopyingAndForUse()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New TuyenSinhToHopXetTuyen_DAL()
         Dim nam As Integer = New Random().Next(100000, 2000000000)
         Dim nganh As Integer = New Random().Next(1000000, 2000000000)

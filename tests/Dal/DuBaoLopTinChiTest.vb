@@ -6,7 +6,7 @@ Imports Xunit
 Public Class DuBaoLopTinChiTest
     <Fact>
     Public Sub Forecast_CountsFirstTimeRetakeAndLateStudents_AndIsStoredPerClass()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim prog As Integer() = NewProgramme()
         Dim lop As Integer = NewLop(prog)
         Dim dt As Integer = IdOf("SELECT ID_dt FROM svLop WHERE ID_lop = " & lop)

@@ -5,7 +5,7 @@ Imports Xunit
 Public Class GiaoVienChuNhiemLopTest
     <Fact>
     Public Sub HomeroomTeachers_AreSetPerClass_AndTermsOfOfficeKept()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New GiaoVienChuNhiemLop_DAL()
         Dim prog As Integer() = StudentOfficeTestData.NewProgramme()
         Dim lop1 As Integer = StudentOfficeTestData.NewLop(prog)

@@ -5,9 +5,9 @@ Imports Xunit
 Public Class HinhThucBoNhiemTest
     <Fact>
     Public Sub AppointmentTypes_AreAddedCheckedRenamedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New HinhThucBoNhiem_DAL()
-        Dim names() As String = {HrTestData.FreshCode("HTBN"), HrTestData.FreshCode("HTBN")}
+        Dim names() As String = {FreshCode("HTBN"), FreshCode("HTBN")}
         For Each name As String In names
             Dim obj As New HinhThucBoNhiem()
             obj.Hinh_thuc_bo_nhiem = name

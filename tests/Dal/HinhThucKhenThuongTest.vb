@@ -5,9 +5,9 @@ Imports Xunit
 Public Class HinhThucKhenThuongTest
     <Fact>
     Public Sub AwardTypes_AreAddedCheckedRenamedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New HinhThucKhenThuong_DAL()
-        Dim names() As String = {HrTestData.FreshCode("HTKT"), HrTestData.FreshCode("HTKT")}
+        Dim names() As String = {FreshCode("HTKT"), FreshCode("HTKT")}
         For Each name As String In names
             Dim obj As New HinhThucKhenThuong()
             obj.Hinh_thuc_khen_thuong = name

@@ -5,9 +5,9 @@ Imports Xunit
 Public Class HinhThucKyLuatTest
     <Fact>
     Public Sub DisciplineTypes_AreAddedCheckedRenamedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New HinhThucKyLuat_DAL()
-        Dim names() As String = {HrTestData.FreshCode("HTKL"), HrTestData.FreshCode("HTKL")}
+        Dim names() As String = {FreshCode("HTKL"), FreshCode("HTKL")}
         For Each name As String In names
             Dim obj As New HinhThucKyLuat()
             obj.Hinh_thuc_ky_luat = name

@@ -5,9 +5,9 @@ Imports Xunit
 Public Class HinhThucTuyenDungTest
     <Fact>
     Public Sub RecruitmentTypes_AreAddedCheckedRenamedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New HinhThucTuyenDung_DAL()
-        Dim names() As String = {HrTestData.FreshCode("HTTD"), HrTestData.FreshCode("HTTD")}
+        Dim names() As String = {FreshCode("HTTD"), FreshCode("HTTD")}
         For Each name As String In names
             Dim obj As New HinhThucTuyenDung()
             obj.Hinh_thuc_tuyen_dung = name

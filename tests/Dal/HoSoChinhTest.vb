@@ -5,7 +5,7 @@ Imports Xunit
 Public Class HoSoChinhTest
     <Fact>
     Public Sub StaffRecords_AreAddedCheckedChangedMovedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New HoSoChinh_DAL()
         Dim pb1 As Integer = HrTestData.NewPhongBan(), pb2 As Integer = HrTestData.NewPhongBan()
         Dim id1 As Integer = HrTestData.NewStaff(pb1), id2 As Integer = HrTestData.NewStaff(pb1)

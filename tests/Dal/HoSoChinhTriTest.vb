@@ -5,7 +5,7 @@ Imports Xunit
 Public Class HoSoChinhTriTest
     <Fact>
     Public Sub PoliticalRecords_AreAddedWholeOrHistoryOnlyChangedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New HoSoChinhTri_DAL()
         Dim canBo1 As Integer = HrTestData.NewStaff(), canBo2 As Integer = HrTestData.NewStaff()
         Assert.False(dal.CheckExist_HoSoChinhTri(canBo1))

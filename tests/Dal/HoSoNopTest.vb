@@ -6,11 +6,11 @@ Imports Xunit
 Public Class HoSoNopTest
     <Fact>
     Public Sub StudentPapers_AreHandedInReturnedAndRemoved()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New HoSoNop_DAL()
         Dim lop As Integer = StudentOfficeTestData.NewLop()
         Dim sv As Integer = StudentOfficeTestData.NewStudent(lop, "Nông Văn Đức")
-        Dim ten As String = StudentOfficeTestData.FreshCode("Giấy ")
+        Dim ten As String = FreshCode("Giấy ")
         UDB.Execute("INSERT INTO svLoaiGiayTo (Ten_giay_to) VALUES (N'" & ten & " 1'), (N'" & ten & " 2')")
         Dim kinds As DataRow() = dal.Load_LoaiGiayTo_List().Select("Ten_giay_to LIKE '" & ten & "*'", "Ten_giay_to")
         Dim g1 As Integer = CInt(kinds(0)("ID_giay_to")), g2 As Integer = CInt(kinds(1)("ID_giay_to"))

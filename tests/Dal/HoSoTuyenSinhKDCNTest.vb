@@ -6,17 +6,17 @@ Imports Xunit
 Public Class HoSoTuyenSinhKDCNTest
     <Fact>
     Public Sub DeskFiles_AreNumberedCheckedEnrolledAndTransferred()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New HoSoTuyenSinhKDCN_DAL()
         Dim nam As Integer = New Random().Next(100000, 2000000000)
         Dim so As DataTable = dal.Get_so_ho_so_sinh_ma_vach(nam, 2)
         Assert.Equal(2, so.Rows.Count)
-        Dim cmnd As String = StudentOfficeTestData.FreshCode("")
-        Dim ma As String = StudentOfficeTestData.FreshCode("SV")
+        Dim cmnd As String = FreshCode("")
+        Dim ma As String = FreshCode("SV")
         Assert.False(dal.Load_HoSoTuyenSinh_KDCN_CMND_Exits(cmnd))
         For i As Integer = 0 To 1
             Dim obj As New HoSoTuyenSinhKDCN()
-            obj.Ma_ho_so = StudentOfficeTestData.FreshCode("HS") : obj.Ho_ten = "Thí sinh " & i : obj.Ngay_sinh = New Date(2012, 1, 1)
+            obj.Ma_ho_so = FreshCode("HS") : obj.Ho_ten = "Thí sinh " & i : obj.Ngay_sinh = New Date(2012, 1, 1)
             obj.So_ho_so = so.Rows(i)("So_ho_so").ToString() : obj.Ma_vach = so.Rows(i)("Ma_vach").ToString()
             obj.Nam_tuyen_sinh = nam : obj.CMND = If(i = 0, cmnd, "") : obj.CreateUserName = "admin"
             Assert.Equal(1, dal.Insert_HoSoTuyenSinh_KDCN(obj))
@@ -56,9 +56,9 @@ Public Class HoSoTuyenSinhKDCNTest
 
     <Fact>
     Public Sub EnrolmentPlaces_AreAddedAndChanged()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New HoSoTuyenSinhKDCN_DAL()
-        Dim name As String = StudentOfficeTestData.FreshCode("Cơ sở ")
+        Dim name As String = FreshCode("Cơ sở ")
         Assert.Equal(1, dal.Insert_DiaDiemNhapHoc_KDCN(name, "Số 1 Đại Cồ Việt", "7h30"))
         Dim id As Integer = CInt(dal.Load_DiaDiemNhapHoc_KDCN_List().Select("Dia_diem_nhap_hoc = '" & name & "'")(0)("ID_dia_diem_nhap_hoc"))
         Assert.Equal(1, dal.Update_DiaDiemNhapHoc_KDCN(id, name, "Số 2 Đại Cồ Việt", "8h00"))

@@ -6,18 +6,18 @@ Imports Xunit
 Public Class HoSoTuyenSinhTest
     Private Shared Function File(ByVal nam As Integer, ByVal ten As String, ByVal cmnd As String) As HoSoTuyenSinh
         Dim obj As New HoSoTuyenSinh()
-        obj.Ma_ho_so = StudentOfficeTestData.FreshCode("HS") : obj.Ho_ten = ten : obj.Ngay_sinh = New Date(2012, 3, 4) : obj.CMND = cmnd
+        obj.Ma_ho_so = FreshCode("HS") : obj.Ho_ten = ten : obj.Ngay_sinh = New Date(2012, 3, 4) : obj.CMND = cmnd
         obj.Nam_tuyen_sinh = nam : obj.Ngay_tiep_nhan = Date.Today : obj.CreateDate = Date.Now : obj.ModifyDate = Date.Now
         Return obj
     End Function
 
     <Fact>
     Public Sub Applicants_AreScoredAcceptedAndTransferredIntoStudentRecords()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New HoSoTuyenSinh_DAL()
         Dim nam As Integer = New Random().Next(100000, 2000000000)
         Dim prog As Integer() = StudentOfficeTestData.NewProgramme()
-        Assert.Equal(1, dal.Insert_HoSoTuyenSinh(File(nam, "Hà Văn Bắc", StudentOfficeTestData.FreshCode(""))))
+        Assert.Equal(1, dal.Insert_HoSoTuyenSinh(File(nam, "Hà Văn Bắc", FreshCode(""))))
         Assert.Equal(1, dal.Insert_HoSoTuyenSinh(File(nam, "Giang Thị Cúc", "")))
         Dim list As DataTable = dal.Load_HoSoTuyenSinh_List(nam)
         Assert.Equal(2, list.Rows.Count)
@@ -56,7 +56,7 @@ Public Class HoSoTuyenSinhTest
 
     <Fact>
     Public Sub AdmissionMethods_AreKeyedByYearSystemAndSpecialisation()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New HoSoTuyenSinh_DAL()
         Dim nam As Integer = New Random().Next(100000, 2000000000)
         Assert.False(dal.CheckExist_svXetTuyenSinh(nam, 1, 2))

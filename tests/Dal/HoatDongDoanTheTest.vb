@@ -5,7 +5,7 @@ Imports Xunit
 Public Class HoatDongDoanTheTest
     <Fact>
     Public Sub UnionActivities_AreListedPerClassAndTerm()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New HoatDongDoanThe_DAL()
         Dim lop As Integer = StudentOfficeTestData.NewLop()
         Dim sv1 As Integer = StudentOfficeTestData.NewStudent(lop, "Mai Văn Phúc")

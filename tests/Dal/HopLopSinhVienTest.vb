@@ -5,7 +5,7 @@ Imports Xunit
 Public Class HopLopSinhVienTest
     <Fact>
     Public Sub ClassMeetings_AreRecordedCheckedAndListed()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New HopLopSinhVien_DAL()
         Dim lop As Integer = StudentOfficeTestData.NewLop()
         StudentOfficeTestData.NewStudent(lop, "Kiều Văn Sơn")

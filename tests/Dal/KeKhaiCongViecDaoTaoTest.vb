@@ -5,9 +5,9 @@ Imports Xunit
 Public Class KeKhaiCongViecDaoTaoTest
     <Fact>
     Public Sub ExamWork_IsDeclaredOncePerCourseAndFaculty()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New KeKhaiCongViecDaoTao_DAL()
-        Dim nam As String = StudentOfficeTestData.FreshCode("")
+        Dim nam As String = FreshCode("")
         Dim obj As New KeKhaiCongViecDaoTao()
         obj.Hoc_ky = 1 : obj.Nam_hoc = nam : obj.ID_cong_viec = 1 : obj.ID_mon = 5 : obj.ID_khoa = 2 : obj.Ten_mon = "Giải tích"
         obj.So_lop_tc = 3 : obj.So_phong_thi = 4 : obj.Tien_ra_de = 200000 : obj.Tien_coi_thi = 300000

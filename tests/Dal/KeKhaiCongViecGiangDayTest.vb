@@ -13,9 +13,9 @@ Public Class KeKhaiCongViecGiangDayTest
 
     <Fact>
     Public Sub TeachingHours_AreTotalledAndPaidPerLecturer()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New KeKhaiCongViecGiangDay_DAL()
-        Dim nam As String = StudentOfficeTestData.FreshCode("")
+        Dim nam As String = FreshCode("")
         Assert.Equal(0, dal.CheckExist_KeKhaiCongViecGiangDay(1, nam, 100, 1))
         Assert.Equal(1, dal.Insert_KeKhaiCongViecGiangDay(Entry(nam, 7, 100, 30, 0)))
         Assert.Equal(1, dal.Insert_KeKhaiCongViecGiangDay(Entry(nam, 7, 101, 15, 10)))
@@ -49,9 +49,9 @@ Public Class KeKhaiCongViecGiangDayTest
 
     <Fact>
     Public Sub Rates_AreKeyedByTermRankAndClassType_AndCopiedToANewTerm()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New KeKhaiCongViecGiangDay_DAL()
-        Dim nam As String = StudentOfficeTestData.FreshCode("") : Dim nam2 As String = StudentOfficeTestData.FreshCode("")
+        Dim nam As String = FreshCode("") : Dim nam2 As String = FreshCode("")
         Dim obj As New KeKhaiDonGia()
         obj.Hoc_ky = 1 : obj.Nam_hoc = nam : obj.ID_hoc_ham = 1 : obj.ID_loai_lop = 2 : obj.Don_gia = 90000 : obj.Don_gia_thuc_hanh = 60000
         Assert.False(dal.CheckExist_DonGia(1, nam, 1, 2))

@@ -7,8 +7,8 @@ Public Class LichSuBanThanTest
     <Fact>
     Public Sub LichSuBanThan_ManagesTheParagraphs()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
         Dim dal As New LichSuBanThan_DAL()
         Assert.Equal(1, dal.Insert_LichSuBanThan(New LichSuBanThan_New With {.ID_can_bo = cb, .Thoi_gian1 = "1988-1992", .Lich_su_ban_than1 = "Sinh vien"}))
         Assert.Equal(1, dal.Insert_LichSuBanThan(New LichSuBanThan_New With {.ID_can_bo = cb, .Thoi_gian1 = "1992-2000", .Lich_su_ban_than1 = "Giang vien"}))
@@ -20,6 +20,6 @@ Public Class LichSuBanThanTest
         Assert.Equal(1, dal.Delete_LichSuBanThan(id))
         Assert.Equal(1, dal.Delete_LichSuBanThan(CInt(dt.Rows(1)("ID_lich_su_ban_than"))))
         Assert.Equal(0, dal.Load_LichSuBanThan_List(cb).Rows.Count)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -8,7 +8,7 @@ Public Class LoaiBoiDuongTest
     Public Sub LoaiBoiDuong_ManagesTheList()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim dal As New LoaiBoiDuong_DAL()
-        Dim k As String = UniqueKey("K")
+        Dim k As String = FreshCode("K")
         Assert.Equal(0, dal.CheckExist_LoaiBoiDuong(k))
         Assert.Equal(1, dal.Insert_LoaiBoiDuong(New LoaiBoiDuong With {.Loai_boi_duong = k}))
         Assert.Equal(1, dal.Insert_LoaiBoiDuong(New LoaiBoiDuong With {.Loai_boi_duong = k & "b"}))

@@ -8,7 +8,7 @@ Public Class LoaiHopDongTest
     Public Sub LoaiHopDong_ManagesTheList()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim dal As New LoaiHopDong_DAL()
-        Dim k As String = UniqueKey("K")
+        Dim k As String = FreshCode("K")
         Assert.Equal(0, dal.CheckExist_LoaiHopDong(k))
         Assert.Equal(1, dal.Insert_LoaiHopDong(New LoaiHopDong With {.Loai_hop_dong = k, .Dai_han = True}))
         Assert.Equal(1, dal.Insert_LoaiHopDong(New LoaiHopDong With {.Loai_hop_dong = k & "b", .Dai_han = False}))

@@ -8,7 +8,7 @@ Public Class LoaiNgachLuongTest
     Public Sub LoaiNgachLuong_ManagesTheList()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim dal As New LoaiNgachLuong_DAL()
-        Dim k As String = UniqueKey("K")
+        Dim k As String = FreshCode("K")
         Assert.Equal(0, dal.CheckExist_LoaiNgachLuong(k))
         Assert.Equal(1, dal.Insert_LoaiNgachLuong(New LoaiNgachLuong With {.Loai_ngach_luong = k}))
         Assert.Equal(1, dal.Insert_LoaiNgachLuong(New LoaiNgachLuong With {.Loai_ngach_luong = k & "b"}))

@@ -8,7 +8,7 @@ Public Class LoaiPhuCapTest
     Public Sub LoaiPhuCap_ManagesTheList()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim dal As New LoaiPhuCap_DAL()
-        Dim k As String = UniqueKey("K")
+        Dim k As String = FreshCode("K")
         Assert.Equal(0, dal.CheckExist_LoaiPhuCap(k))
         Assert.Equal(1, dal.Insert_LoaiPhuCap(New LoaiPhuCap With {.Ma_phu_cap = k, .Ten_phu_cap = "Chuc vu", .He_so_phu_cap = 0.3, .Chuc_vu = True}))
         Assert.Equal(1, dal.Insert_LoaiPhuCap(New LoaiPhuCap With {.Ma_phu_cap = k & "b", .Ten_phu_cap = "Uu dai", .Uu_dai = True}))

@@ -9,7 +9,7 @@ Public Class LoaiVanBangTest
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim loai As New LoaiBoiDuong_DAL()
         Dim dal As New LoaiVanBang_DAL()
-        Dim k As String = UniqueKey("V")
+        Dim k As String = FreshCode("V")
         loai.Insert_LoaiBoiDuong(New LoaiBoiDuong With {.Loai_boi_duong = k})
         Dim idLoai As Integer = CInt(loai.Load_LoaiBoiDuong_List().Select("Loai_boi_duong = '" & k & "'")(0)("ID_loai_boi_duong"))
         Assert.Equal(0, dal.CheckExist_LoaiVanBang(k & "a"))

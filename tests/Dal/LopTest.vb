@@ -4,7 +4,7 @@ Imports Xunit
 Public Class LopTest
     <Fact>
     Public Sub Classes_OfAProgramme_AreListedCountedMovedAndRemoved()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New Lop_DAL()
         Dim prog As Integer() = StudentOfficeTestData.NewProgramme()
         Dim lop1 As Integer = StudentOfficeTestData.NewLop(prog)

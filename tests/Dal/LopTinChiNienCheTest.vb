@@ -5,7 +5,7 @@ Imports Xunit
 Public Class LopTinChiNienCheTest
     <Fact>
     Public Sub ClassesAttendingCreditClasses_AreLinkedPlannedPerViewAndNoted()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim prog As Integer() = NewProgramme()
         Dim lops As Integer() = {NewLop(prog), NewLop(prog)}
         Dim ky As Integer = New Random().Next(100000, 2000000000)

@@ -7,8 +7,8 @@ Public Class LuongDaXetTest
     <Fact>
     Public Sub LuongDaXet_ManagesTheRaises()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
         Dim dal As New LuongDaXet_DAL()
         Dim buoc2 As New LuongDaXet With {.ID_can_bo = cb, .ID_ngach_luong = 7, .Bac_luong_cu = 2, .Bac_luong_moi = 3, .He_so_luong_moi = 3.0, .Ngay_huong_luong_moi = #1/1/2023#, .Nam_xet = 2023, .Thang_xet = 1, .Dot_xet = 1}
         Assert.False(dal.CheckExist_LuongDaXet(buoc2))
@@ -22,6 +22,6 @@ Public Class LuongDaXetTest
         Assert.Equal("Du thoi gian", CStr(dal.Load_LuongDaXet(cb).Rows(0)("Ly_do_len_luong")))
         Assert.Equal(2, dal.Delete_LuongDaXet(cb, 7))
         Assert.False(dal.CheckExist_LuongDaXet(buoc2))
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -8,8 +8,8 @@ Public Class LuongQuaTrinhTest
     <Fact>
     Public Sub LuongQuaTrinh_ManagesTheHistory()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
         Dim dal As New LuongQuaTrinh_DAL()
         Assert.Equal(1, dal.Insert_LuongQuaTrinh(New LuongQuaTrinh With {.ID_can_bo = cb, .Tu_ngay_luong_qua_trinh = #1/1/2017#, .Den_ngay_luong_qua_trinh = #12/31/2019#, .ID_ngach_luong_qua_trinh = 7, .Bac_luong_qua_trinh = 2, .He_so_luong_qua_trinh = 2.67, .Phan_tram_huong_luong_qua_trinh = 100}))
         Assert.Equal(1, dal.Insert_LuongQuaTrinh(New LuongQuaTrinh With {.ID_can_bo = cb, .Tu_ngay_luong_qua_trinh = #1/1/2020#, .ID_ngach_luong_qua_trinh = 7, .Bac_luong_qua_trinh = 3, .He_so_luong_qua_trinh = 3.0, .Phan_tram_huong_luong_qua_trinh = 100}))
@@ -27,6 +27,6 @@ Public Class LuongQuaTrinhTest
         Assert.Equal(1, dal.Delete_LuongQuaTrinh(id))
         Assert.Equal(1, dal.Delete_LuongQuaTrinh(CInt(dt.Rows(0)("ID_luong_qua_trinh"))))
         Assert.Equal(0, dal.Load_LuongQuaTrinh(cb).Rows.Count)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -8,10 +8,10 @@ Public Class LuongTest
     <Fact>
     Public Sub Luong_ManagesTheSalary()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
-        Dim cb2 As Integer = NewTestStaff(pb, "Tran Thi B")
-        Dim ng As Integer = CInt(UDB.SelectTable("INSERT INTO hrNgachLuong (Ma_ngach_luong, Ten_ngach_luong) VALUES ('" & UniqueKey("L") & "', 'Giang vien'); SELECT LAST_INSERT_ID()").Rows(0)(0))
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
+        Dim cb2 As Integer = NewStaff(pb, "Tran Thi B")
+        Dim ng As Integer = CInt(UDB.SelectTable("INSERT INTO hrNgachLuong (Ma_ngach_luong, Ten_ngach_luong) VALUES ('" & FreshCode("L") & "', 'Giang vien'); SELECT LAST_INSERT_ID()").Rows(0)(0))
         Dim dal As New Luong_DAL()
         Assert.False(dal.CheckExist_Luong(cb))
         Assert.Equal(1, dal.Insert_Luong(New Luong With {.ID_can_bo = cb, .ID_ngach_luong = ng, .Bac_luong = 3, .He_so_luong = 3.0, .Phan_tram_huong_luong = 100, .Ngay_huong_luong = #1/1/2020#}))
@@ -25,6 +25,6 @@ Public Class LuongTest
         Assert.Equal(1, dal.Delete_Luong(cb2))
         Assert.False(dal.CheckExist_Luong(cb))
         UDB.Execute("DELETE FROM hrNgachLuong WHERE ID_ngach_luong = " & ng)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -7,9 +7,9 @@ Public Class LuongThangTest
     <Fact>
     Public Sub LuongThang_WorksOutTheMonth()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
-        Dim cb2 As Integer = NewTestStaff(pb, "Tran Thi B")
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
+        Dim cb2 As Integer = NewStaff(pb, "Tran Thi B")
         Dim luong As New Luong_DAL()
         luong.Insert_Luong(New Luong With {.ID_can_bo = cb, .Bac_luong = 3, .He_so_luong = 3.0, .Phan_tram_huong_luong = 100})
         Dim dal As New LuongThang_DAL()
@@ -30,6 +30,6 @@ Public Class LuongThangTest
         Assert.Equal(1, dal.Delete_LuongThang(lt.ID_luong_thang))
         Assert.False(dal.CheckExist_LuongThang(cb, 5, 2026))
         luong.Delete_Luong(cb)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -6,9 +6,9 @@ Imports Xunit
 Public Class MessageTest
     <Fact>
     Public Sub Messages_AreSentToTheirRecipient_ThenEditedAndDeleted()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New Message_DAL()
-        Dim from As String = StudentOfficeTestData.FreshCode("u")
+        Dim from As String = FreshCode("u")
         Dim obj As New Message()
         obj.FromUser = from : obj.ToUser = "nhan1" : obj.Title = "Lịch họp" : obj.Content = "Thứ hai"
         Assert.Equal(1, dal.Insert_Message(obj))

@@ -8,9 +8,9 @@ Public Class MienNhiemChucVuTest
     <Fact>
     Public Sub MienNhiemChucVu_ManagesTheDismissals()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
-        Dim cv As Integer = CInt(UDB.SelectTable("INSERT INTO hrChucVu (Ma_chuc_vu, Ten_chuc_vu) VALUES ('" & UniqueKey("V") & "', 'Truong khoa'); SELECT LAST_INSERT_ID()").Rows(0)(0))
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
+        Dim cv As Integer = CInt(UDB.SelectTable("INSERT INTO hrChucVu (Ma_chuc_vu, Ten_chuc_vu) VALUES ('" & FreshCode("V") & "', 'Truong khoa'); SELECT LAST_INSERT_ID()").Rows(0)(0))
         Dim bn1 As Integer = CInt(UDB.SelectTable("INSERT INTO hrBoNhiemChucVu (ID_can_bo, ID_chuc_vu, Tu_ngay_bo_nhiem) VALUES (" & cb & ", " & cv & ", '2015-01-01'); SELECT LAST_INSERT_ID()").Rows(0)(0))
         Dim bn2 As Integer = CInt(UDB.SelectTable("INSERT INTO hrBoNhiemChucVu (ID_can_bo, ID_chuc_vu, Tu_ngay_bo_nhiem) VALUES (" & cb & ", " & cv & ", '2018-01-01'); SELECT LAST_INSERT_ID()").Rows(0)(0))
         Dim dal As New MienNhiemChucVu_DAL()
@@ -30,6 +30,6 @@ Public Class MienNhiemChucVuTest
         Assert.False(dal.CheckExist_MienNhiemChucVu(bn1))
         UDB.Execute("DELETE FROM hrBoNhiemChucVu WHERE ID_can_bo = " & cb)
         UDB.Execute("DELETE FROM hrChucVu WHERE ID_chuc_vu = " & cv)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -4,7 +4,7 @@ Imports Xunit
 Public Class MonHocTuongDuongTest
     <Fact>
     Public Sub EquivalentCourses_ArePairedCheckedBothWaysChangedAndRemoved()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim a As Integer = NewMon(), b As Integer = NewMon(), c As Integer = NewMon()
         Dim dal As New MonHocTuongDuong_DAL()
         Assert.Equal(1, dal.Insert_MonHocTuongDuong(a, b, 3, 3))

@@ -10,7 +10,7 @@ Public Class NgachLuongTest
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim loai As New LoaiNgachLuong_DAL()
         Dim dal As New NgachLuong_DAL()
-        Dim k As String = UniqueKey("N")
+        Dim k As String = FreshCode("N")
         loai.Insert_LoaiNgachLuong(New LoaiNgachLuong With {.Loai_ngach_luong = k})
         Dim idLoai As Integer = CInt(loai.Load_LoaiNgachLuong_List().Select("Loai_ngach_luong = '" & k & "'")(0)("ID_loai_ngach_luong"))
         Assert.False(dal.CheckExist_NgachLuong(k))

@@ -7,9 +7,9 @@ Public Class NgayCongThangTest
     <Fact>
     Public Sub NgayCongThang_ManagesTheDays()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
-        Dim cb2 As Integer = NewTestStaff(pb, "Tran Thi B")
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
+        Dim cb2 As Integer = NewStaff(pb, "Tran Thi B")
         Dim dal As New NgayCongThang_DAL()
         Assert.Equal(0, dal.CheckExist_NgayCongThang(cb, 5, 2026))
         Assert.Equal(1, dal.Insert_NgayCongThang(New NgayCongThang With {.ID_can_bo = cb, .Thang = 5, .Nam = 2026, .So_ngay_cong_thang = 22, .So_ngay_cong_thuc_te = 20}))
@@ -25,6 +25,6 @@ Public Class NgayCongThangTest
         Assert.Equal(2, dal.Load_NgayCongThang_Load_List_All().Select("ID_phong_ban = " & pb).Length)
         Assert.Equal(1, dal.Delete_NgayCongThang(id))
         Assert.Equal(1, dal.Delete_NgayCongThang(dal.CheckExist_NgayCongThang(cb2, 6, 2026)))
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

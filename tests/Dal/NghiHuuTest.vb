@@ -8,11 +8,11 @@ Public Class NghiHuuTest
     <Fact>
     Public Sub NghiHuu_ManagesTheRetirements()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb, "Nguyen Van A", "1960-01-01")
-        Dim cb2 As Integer = NewTestStaff(pb, "Tran Thi B", "1965-01-01")
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb, "Nguyen Van A", "1960-01-01")
+        Dim cb2 As Integer = NewStaff(pb, "Tran Thi B", "1965-01-01")
         Dim tt As New TrangThaiLamViec_DAL()
-        Dim k As String = UniqueKey("H")
+        Dim k As String = FreshCode("H")
         tt.Insert_TrangThaiLamViec(New TrangThaiLamViec With {.Trang_thai_lam_viec = k, .Ve_huu = True})
         Dim dal As New NghiHuu_DAL()
         Assert.False(dal.CheckExist_NghiHuu(cb))
@@ -28,7 +28,7 @@ Public Class NghiHuuTest
         Assert.Equal(1, dal.Delete_NghiHuu(cb))
         Assert.Equal(1, dal.Delete_NghiHuu(cb2))
         Assert.False(dal.CheckExist_NghiHuu(cb))
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
         tt.Delete_TrangThaiLamViec(CInt(tt.Load_TrangThaiLamViec_List().Select("Trang_thai_lam_viec = '" & k & "'")(0)("ID_trang_thai_lam_viec")))
     End Sub
 End Class

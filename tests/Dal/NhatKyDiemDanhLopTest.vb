@@ -6,7 +6,7 @@ Imports Xunit
 Public Class NhatKyDiemDanhLopTest
     <Fact>
     Public Sub SessionLog_IsWrittenCheckedChangedSummedPerLecturerAndRemoved()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim prog As Integer() = NewProgramme()
         Dim lop As Integer = NewLop(prog)
         Dim gv As Integer = NewGiaoVien(prog(1))

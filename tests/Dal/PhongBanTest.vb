@@ -5,13 +5,13 @@ Imports Xunit
 Public Class PhongBanTest
     <Fact>
     Public Sub Departments_OfAUnit_AreAddedFilteredCheckedChangedAndRemoved()
-        HrTestData.Connect()
+        TestDatabase.Connect()
         Dim dv As New DonVi()
-        dv.Ma_don_vi = HrTestData.FreshCode("DV") : dv.Ten_don_vi = "Trường thử"
+        dv.Ma_don_vi = FreshCode("DV") : dv.Ten_don_vi = "Trường thử"
         Call New DonVi_DAL().Insert_DonVi(dv)
         Dim idDv As Integer = CInt(New DonVi_DAL().Load_DonVi_List().Select("Ma_don_vi = '" & dv.Ma_don_vi & "'")(0)("ID_don_vi"))
         Dim dal As New PhongBan_DAL()
-        Dim codes() As String = {HrTestData.FreshCode("PB"), HrTestData.FreshCode("PB")}
+        Dim codes() As String = {FreshCode("PB"), FreshCode("PB")}
         For Each code As String In codes
             Dim obj As New PhongBan()
             obj.ID_don_vi = idDv : obj.Ma_phong_ban = code : obj.Ten_phong_ban = "Phòng " & code : obj.Hien_thi = True

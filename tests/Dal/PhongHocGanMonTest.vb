@@ -5,7 +5,7 @@ Imports Xunit
 Public Class PhongHocGanMonTest
     <Fact>
     Public Sub CoursesOfARoom_AreAssignedListedAndRemoved()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim phong As Integer = NewPhong()
         Dim mons As Integer() = {NewMon(), NewMon()}
         Dim dal As New PhongHocGanMon_DAL()

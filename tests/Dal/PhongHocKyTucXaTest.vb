@@ -5,7 +5,7 @@ Imports Xunit
 Public Class PhongHocKyTucXaTest
     <Fact>
     Public Sub DormRooms_AreUniquePerFloor()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New PhongHocKyTucXa_DAL()
         Dim nha As Integer = New Random().Next(1000000, 2000000000)
         Dim obj As New PhongKyTucXa()

@@ -8,9 +8,9 @@ Public Class PhuCapQuaTrinhTest
     <Fact>
     Public Sub PhuCapQuaTrinh_ManagesTheHistory()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
-        Dim lpc As Integer = CInt(UDB.SelectTable("INSERT INTO hrLoaiPhuCap (Ma_phu_cap, Ten_phu_cap) VALUES ('" & UniqueKey("A") & "', 'Khu vuc'); SELECT LAST_INSERT_ID()").Rows(0)(0))
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
+        Dim lpc As Integer = CInt(UDB.SelectTable("INSERT INTO hrLoaiPhuCap (Ma_phu_cap, Ten_phu_cap) VALUES ('" & FreshCode("A") & "', 'Khu vuc'); SELECT LAST_INSERT_ID()").Rows(0)(0))
         Dim dal As New PhuCapQuaTrinh_DAL()
         Assert.Equal(1, dal.Insert_PhuCapQuaTrinh(New PhuCapQuaTrinh With {.ID_can_bo = cb, .ID_loai_phu_cap = lpc, .Tu_ngay_phu_cap_qua_trinh = #1/1/2015#, .Den_ngay_phu_cap_qua_trinh = #12/31/2019#, .He_so_phu_cap_qua_trinh = 0.2, .Phan_tram_huong_phu_cap_qua_trinh = 100}))
         Assert.Equal(1, dal.Insert_PhuCapQuaTrinh(New PhuCapQuaTrinh With {.ID_can_bo = cb, .ID_loai_phu_cap = lpc, .Tu_ngay_phu_cap_qua_trinh = #1/1/2020#, .Den_ngay_phu_cap_qua_trinh = Nothing, .He_so_phu_cap_qua_trinh = 0.3, .Phan_tram_huong_phu_cap_qua_trinh = 100}))
@@ -27,6 +27,6 @@ Public Class PhuCapQuaTrinhTest
         Assert.Equal(1, dal.Delete_PhuCapQuaTrinh(id))
         Assert.Equal(1, dal.Delete_PhuCapQuaTrinh(CInt(dt.Rows(1)("ID_phu_cap_qua_trinh"))))
         UDB.Execute("DELETE FROM hrLoaiPhuCap WHERE ID_loai_phu_cap = " & lpc)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

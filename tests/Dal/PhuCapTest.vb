@@ -8,10 +8,10 @@ Public Class PhuCapTest
     <Fact>
     Public Sub PhuCap_ManagesTheAllowances()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
         Dim loai As New LoaiPhuCap_DAL()
-        Dim k As String = UniqueKey("A")
+        Dim k As String = FreshCode("A")
         loai.Insert_LoaiPhuCap(New LoaiPhuCap With {.Ma_phu_cap = k & "1", .Ten_phu_cap = "Chuc vu", .Chuc_vu = True})
         loai.Insert_LoaiPhuCap(New LoaiPhuCap With {.Ma_phu_cap = k & "2", .Ten_phu_cap = "Trach nhiem", .Trach_nhiem = True})
         Dim types() As DataRow = loai.Load_LoaiPhuCap_List().Select("Ma_phu_cap LIKE '" & k & "*'", "Ma_phu_cap")
@@ -30,6 +30,6 @@ Public Class PhuCapTest
         Assert.Equal(1, dal.Delete_PhuCap(CInt(dt.Rows(1)("ID_phu_cap"))))
         Assert.False(dal.CheckExist_PhuCap(cv, cb))
         loai.Delete_LoaiPhuCap(cv) : loai.Delete_LoaiPhuCap(tn)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -8,8 +8,8 @@ Public Class PhuCapThamNienQuaTrinhTest
     <Fact>
     Public Sub PhuCapThamNienQuaTrinh_ManagesTheHistory()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
         Dim dal As New PhuCapThamNienQuaTrinh_DAL()
         Assert.Equal(1, dal.Insert_PhuCapThamNienQuaTrinh(New PhuCapThamNienHienTai With {.ID_can_bo = cb, .ID_chuc_danh = 3, .Tu_ngay_phu_cap_tham_nien_qua_trinh = #2/1/2019#, .Den_ngay_phu_cap_tham_nien_qua_trinh = #1/31/2020#, .He_so_phu_cap_tham_nien_qua_trinh = 11}))
         Assert.Equal(1, dal.Insert_PhuCapThamNienQuaTrinh(New PhuCapThamNienHienTai With {.ID_can_bo = cb, .ID_chuc_danh = 3, .Tu_ngay_phu_cap_tham_nien_qua_trinh = #2/1/2020#, .Den_ngay_phu_cap_tham_nien_qua_trinh = Nothing, .He_so_phu_cap_tham_nien_qua_trinh = 12}))
@@ -24,6 +24,6 @@ Public Class PhuCapThamNienQuaTrinhTest
         Assert.Equal(1, dal.Delete_PhuCapThamNienQuaTrinh(id))
         Assert.Equal(1, dal.Delete_PhuCapThamNienQuaTrinh(CInt(dt.Rows(0)("ID_phu_cap_tham_nien_qua_trinh"))))
         Assert.False(dal.CheckExist_PhuCapThamNienQuaTrinh(cb, 3, 11))
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

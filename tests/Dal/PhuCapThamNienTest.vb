@@ -8,9 +8,9 @@ Public Class PhuCapThamNienTest
     <Fact>
     Public Sub PhuCapThamNien_ManagesTheAllowance()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
-        Dim cd As Integer = CInt(UDB.SelectTable("INSERT INTO hrChucDanh (Ma_chuc_danh, Ten_chuc_danh) VALUES ('" & UniqueKey("D") & "', 'Giang vien'); SELECT LAST_INSERT_ID()").Rows(0)(0))
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
+        Dim cd As Integer = CInt(UDB.SelectTable("INSERT INTO hrChucDanh (Ma_chuc_danh, Ten_chuc_danh) VALUES ('" & FreshCode("D") & "', 'Giang vien'); SELECT LAST_INSERT_ID()").Rows(0)(0))
         Dim dal As New PhuCapThamNien_DAL()
         Assert.Equal(1, dal.Insert_PhuCapThamNien(New PhuCapThamNien With {.ID_can_bo = cb, .ID_chuc_danh = cd, .He_so_phu_cap_tham_nien = 12, .Ngay_huong_phu_cap_tham_nien = #2/1/2020#}))
         Assert.Equal(1, dal.Insert_PhuCapThamNien(New PhuCapThamNien With {.ID_can_bo = cb, .He_so_phu_cap_tham_nien = 5, .Ngay_huong_phu_cap_tham_nien = #2/1/2010#}))
@@ -27,6 +27,6 @@ Public Class PhuCapThamNienTest
         Assert.Equal(1, dal.Delete_PhuCapThamNien_TheoCanBo(cb))
         Assert.Equal(0, dal.Load_PhuCapThamNien(cb).Rows.Count)
         UDB.Execute("DELETE FROM hrChucDanh WHERE ID_chuc_danh = " & cd)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -7,10 +7,10 @@ Public Class QuanHeGiaDinhTest
     <Fact>
     Public Sub QuanHeGiaDinh_ManagesTheFamily()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
         Dim qh As New QuanHe_DAL()
-        Dim k As String = UniqueKey("R")
+        Dim k As String = FreshCode("R")
         qh.Insert_QuanHe(New QuanHe With {.Quan_he = k})
         Dim idQh As Integer = CInt(qh.Load_QuanHe_List().Select("Quan_he = '" & k & "'")(0)("ID_quan_he"))
         Dim dal As New QuanHeGiaDinh_DAL()
@@ -32,6 +32,6 @@ Public Class QuanHeGiaDinhTest
         Assert.Equal(1, dal.Delete_QuanHeGiaDinh(CInt(dt.Rows(1)("ID_quan_he_gia_dinh"))))
         Assert.False(dal.CheckExist_QuanHeGiaDinh(id))
         qh.Delete_QuanHe(idQh)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

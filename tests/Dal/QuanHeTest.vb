@@ -8,7 +8,7 @@ Public Class QuanHeTest
     Public Sub QuanHe_ManagesTheList()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim dal As New QuanHe_DAL()
-        Dim k As String = UniqueKey("K")
+        Dim k As String = FreshCode("K")
         Assert.Equal(0, dal.CheckExist_QuanHe(k))
         Assert.Equal(1, dal.Insert_QuanHe(New QuanHe With {.Quan_he = k}))
         Assert.Equal(1, dal.Insert_QuanHe(New QuanHe With {.Quan_he = k & "b"}))

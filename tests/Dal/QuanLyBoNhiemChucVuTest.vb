@@ -7,10 +7,10 @@ Public Class QuanLyBoNhiemChucVuTest
     <Fact>
     Public Sub QuanLyBoNhiemChucVu_ListsAndSetsInForce()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim khac As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb), cb2 As Integer = NewTestStaff(pb, "Tran Thi B"), cb3 As Integer = NewTestStaff(khac)
-        Dim cv As Integer = CInt(UDB.SelectTable("INSERT INTO hrChucVu (Ma_chuc_vu, Ten_chuc_vu) VALUES ('" & UniqueKey("V") & "', 'Pho khoa'); SELECT LAST_INSERT_ID()").Rows(0)(0))
+        Dim pb As Integer = NewPhongBan()
+        Dim khac As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb), cb2 As Integer = NewStaff(pb, "Tran Thi B"), cb3 As Integer = NewStaff(khac)
+        Dim cv As Integer = CInt(UDB.SelectTable("INSERT INTO hrChucVu (Ma_chuc_vu, Ten_chuc_vu) VALUES ('" & FreshCode("V") & "', 'Pho khoa'); SELECT LAST_INSERT_ID()").Rows(0)(0))
         UDB.Execute("INSERT INTO hrBoNhiemChucVu (ID_can_bo, ID_chuc_vu, Tu_ngay_bo_nhiem, Trang_thai_hieu_luc) VALUES (" & cb & ", " & cv & ", '2019-01-01', 1), (" &
                     cb2 & ", " & cv & ", '2020-01-01', 1), (" & cb3 & ", " & cv & ", '2020-01-01', 1)")
         Dim dal As New QuanLyBoNhiemChucVu_DAL()
@@ -23,6 +23,6 @@ Public Class QuanLyBoNhiemChucVuTest
         Assert.Equal(3, dal.Load_QuanLy_BoNhiemChucVu(pb & ", " & khac).Rows.Count)
         UDB.Execute("DELETE FROM hrBoNhiemChucVu WHERE ID_chuc_vu = " & cv)
         UDB.Execute("DELETE FROM hrChucVu WHERE ID_chuc_vu = " & cv)
-        DropTestDepartment(pb) : DropTestDepartment(khac)
+        DropPhongBan(pb) : DropPhongBan(khac)
     End Sub
 End Class

@@ -7,8 +7,8 @@ Public Class QuanLyDangVienTest
     <Fact>
     Public Sub QuanLyDangVien_ListsTheMembers()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb), cb2 As Integer = NewTestStaff(pb, "Tran Thi B"), cb3 As Integer = NewTestStaff(pb, "Le Van C")
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb), cb2 As Integer = NewStaff(pb, "Tran Thi B"), cb3 As Integer = NewStaff(pb, "Le Van C")
         UDB.Execute("INSERT INTO hrHoSoChinhTri (ID_can_bo, Dang_vien, Ngay_vao_dang, Doan_vien) VALUES (" & cb & ", 1, '2000-05-19', 1), (" &
                     cb2 & ", 1, '2005-02-03', 0), (" & cb3 & ", 0, NULL, 1)")
         Dim dal As New QuanLyDangVien_DAL()
@@ -18,6 +18,6 @@ Public Class QuanLyDangVienTest
         Assert.Equal(2, dal.Load_QuanLyDoanVien_List(pb.ToString()).Rows.Count)
         Assert.Equal(0, dal.Load_QuanLyDoanVien_List(pb.ToString()).Select("ID_can_bo = " & cb2).Length)
         UDB.Execute("DELETE FROM hrHoSoChinhTri WHERE ID_can_bo IN (" & cb & ", " & cb2 & ", " & cb3 & ")")
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -7,8 +7,8 @@ Public Class QuanLyDaoTaoChuyenMonTest
     <Fact>
     Public Sub QuanLyDaoTaoChuyenMon_ListsTheDegrees()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb), cb2 As Integer = NewTestStaff(pb, "Tran Thi B")
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb), cb2 As Integer = NewStaff(pb, "Tran Thi B")
         Dim ths As Integer = CInt(UDB.SelectTable("INSERT INTO hrTrinhDoDaoTao (Trinh_do_dao_tao, Thu_tu_trinh_do_dao_tao) VALUES ('Thac si', 2); SELECT LAST_INSERT_ID()").Rows(0)(0))
         Dim dh As Integer = CInt(UDB.SelectTable("INSERT INTO hrTrinhDoDaoTao (Trinh_do_dao_tao, Thu_tu_trinh_do_dao_tao) VALUES ('Dai hoc', 1); SELECT LAST_INSERT_ID()").Rows(0)(0))
         UDB.Execute("INSERT INTO hrDaoTaoChuyenMon (ID_can_bo, Tu_thang_nam_dao_tao, ID_trinh_do_dao_tao, Ten_truong_dao_tao) VALUES (" &
@@ -20,6 +20,6 @@ Public Class QuanLyDaoTaoChuyenMonTest
         Assert.Equal("Thac si", CStr(cao.Select("ID_can_bo = " & cb)(0)("Trinh_do_dao_tao")))
         UDB.Execute("DELETE FROM hrDaoTaoChuyenMon WHERE ID_can_bo IN (" & cb & ", " & cb2 & ")")
         UDB.Execute("DELETE FROM hrTrinhDoDaoTao WHERE ID_trinh_do_dao_tao IN (" & ths & ", " & dh & ")")
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -8,13 +8,13 @@ Public Class QuanLyLuongVaPhuCapTest
     <Fact>
     Public Sub QuanLyLuongVaPhuCap_RecomputesAndLists()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
-        Dim cb2 As Integer = NewTestStaff(pb, "Tran Thi B")
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
+        Dim cb2 As Integer = NewStaff(pb, "Tran Thi B")
         Dim luong As New Luong_DAL()
         luong.Insert_Luong(New Luong With {.ID_can_bo = cb, .Bac_luong = 3, .He_so_luong = 3.0, .Phan_tram_huong_luong = 100, .Phan_tram_vuot_khung = 5})
         luong.Insert_Luong(New Luong With {.ID_can_bo = cb2, .Bac_luong = 1, .He_so_luong = 2.0, .Phan_tram_huong_luong = 85})
-        Dim lpc As Integer = CInt(UDB.SelectTable("INSERT INTO hrLoaiPhuCap (Ma_phu_cap, Ten_phu_cap, Chuc_vu) VALUES ('" & UniqueKey("A") & "', 'Chuc vu', 1); SELECT LAST_INSERT_ID()").Rows(0)(0))
+        Dim lpc As Integer = CInt(UDB.SelectTable("INSERT INTO hrLoaiPhuCap (Ma_phu_cap, Ten_phu_cap, Chuc_vu) VALUES ('" & FreshCode("A") & "', 'Chuc vu', 1); SELECT LAST_INSERT_ID()").Rows(0)(0))
         Dim pc As New PhuCap_DAL()
         pc.Insert_PhuCap(New PhuCap With {.ID_can_bo = cb, .ID_loai_phu_cap = lpc, .He_so_phu_cap = 0.3})
         Dim dal As New QuanLyLuongVaPhuCap_DAL()
@@ -27,6 +27,6 @@ Public Class QuanLyLuongVaPhuCapTest
         pc.Delete_PhuCap(CInt(pc.Load_PhuCap(cb).Rows(0)("ID_phu_cap")))
         luong.Delete_Luong(cb) : luong.Delete_Luong(cb2)
         UDB.Execute("DELETE FROM hrLoaiPhuCap WHERE ID_loai_phu_cap = " & lpc)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

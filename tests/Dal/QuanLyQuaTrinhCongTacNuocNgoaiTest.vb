@@ -7,9 +7,9 @@ Public Class QuanLyQuaTrinhCongTacNuocNgoaiTest
     <Fact>
     Public Sub QuanLyQuaTrinhCongTacNuocNgoai_ListsTheTrips()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment(), khac As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb), cb2 As Integer = NewTestStaff(khac)
-        Dim qg As Integer = CInt(UDB.SelectTable("INSERT INTO hrQuocGia (Ma_quoc_gia, Ten_quoc_gia) VALUES ('" & UniqueKey("Q") & "', 'Nhat Ban'); SELECT LAST_INSERT_ID()").Rows(0)(0))
+        Dim pb As Integer = NewPhongBan(), khac As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb), cb2 As Integer = NewStaff(khac)
+        Dim qg As Integer = CInt(UDB.SelectTable("INSERT INTO hrQuocGia (Ma_quoc_gia, Ten_quoc_gia) VALUES ('" & FreshCode("Q") & "', 'Nhat Ban'); SELECT LAST_INSERT_ID()").Rows(0)(0))
         UDB.Execute("INSERT INTO hrCongTacNuocNgoai (ID_can_bo, Tu_ngay_cong_tac_NN, ID_quoc_gia_cong_tac_NN) VALUES (" & cb & ", '2019-03-01', " & qg &
                     "), (" & cb & ", '2021-03-01', " & qg & "), (" & cb2 & ", '2021-03-01', " & qg & ")")
         Dim dt As DataTable = New QuanLyQuaTrinhCongTacNuocNgoai_DAL().Load_QuaTrinhCongTacNuocNgoai_List(pb.ToString())
@@ -17,6 +17,6 @@ Public Class QuanLyQuaTrinhCongTacNuocNgoaiTest
         Assert.Equal("Nhat Ban", CStr(dt.Rows(0)("Ten_quoc_gia")))
         UDB.Execute("DELETE FROM hrCongTacNuocNgoai WHERE ID_can_bo IN (" & cb & ", " & cb2 & ")")
         UDB.Execute("DELETE FROM hrQuocGia WHERE ID_quoc_gia = " & qg)
-        DropTestDepartment(pb) : DropTestDepartment(khac)
+        DropPhongBan(pb) : DropPhongBan(khac)
     End Sub
 End Class

@@ -7,8 +7,8 @@ Public Class QuanLyQuaTrinhKhenThuongTest
     <Fact>
     Public Sub QuanLyQuaTrinhKhenThuong_ListsTheAwards()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment(), khac As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb), cb2 As Integer = NewTestStaff(khac)
+        Dim pb As Integer = NewPhongBan(), khac As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb), cb2 As Integer = NewStaff(khac)
         Dim ht As Integer = CInt(UDB.SelectTable("INSERT INTO hrHinhThucKhenThuong (Hinh_thuc_khen_thuong) VALUES ('Bang khen'); SELECT LAST_INSERT_ID()").Rows(0)(0))
         UDB.Execute("INSERT INTO hrKhenThuong (ID_can_bo, ID_hinh_thuc_khen_thuong, Ngay_khen_thuong) VALUES (" & cb & ", " & ht & ", '2019-05-01'), (" &
                     cb & ", " & ht & ", '2021-05-01'), (" & cb2 & ", " & ht & ", '2021-05-01')")
@@ -17,6 +17,6 @@ Public Class QuanLyQuaTrinhKhenThuongTest
         Assert.Equal("Bang khen", CStr(dt.Rows(0)("Hinh_thuc_khen_thuong")))
         UDB.Execute("DELETE FROM hrKhenThuong WHERE ID_hinh_thuc_khen_thuong = " & ht)
         UDB.Execute("DELETE FROM hrHinhThucKhenThuong WHERE ID_hinh_thuc_khen_thuong = " & ht)
-        DropTestDepartment(pb) : DropTestDepartment(khac)
+        DropPhongBan(pb) : DropPhongBan(khac)
     End Sub
 End Class

@@ -7,8 +7,8 @@ Public Class QuanLyQuaTrinhKyLuatTest
     <Fact>
     Public Sub QuanLyQuaTrinhKyLuat_ListsTheMeasures()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment(), khac As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb), cb2 As Integer = NewTestStaff(khac)
+        Dim pb As Integer = NewPhongBan(), khac As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb), cb2 As Integer = NewStaff(khac)
         Dim ht As Integer = CInt(UDB.SelectTable("INSERT INTO hrHinhThucKyLuat (Hinh_thuc_ky_luat) VALUES ('Khien trach'); SELECT LAST_INSERT_ID()").Rows(0)(0))
         UDB.Execute("INSERT INTO hrKyLuat (ID_can_bo, ID_hinh_thuc_ky_luat, Ngay_ky_luat) VALUES (" & cb & ", " & ht & ", '2019-05-01'), (" &
                     cb & ", " & ht & ", '2021-05-01'), (" & cb2 & ", " & ht & ", '2021-05-01')")
@@ -17,6 +17,6 @@ Public Class QuanLyQuaTrinhKyLuatTest
         Assert.Equal("Khien trach", CStr(dt.Rows(0)("Hinh_thuc_ky_luat")))
         UDB.Execute("DELETE FROM hrKyLuat WHERE ID_hinh_thuc_ky_luat = " & ht)
         UDB.Execute("DELETE FROM hrHinhThucKyLuat WHERE ID_hinh_thuc_ky_luat = " & ht)
-        DropTestDepartment(pb) : DropTestDepartment(khac)
+        DropPhongBan(pb) : DropPhongBan(khac)
     End Sub
 End Class

@@ -7,8 +7,8 @@ Public Class QuanLyTuyenDungHopDongTest
     <Fact>
     Public Sub QuanLyTuyenDungHopDong_ListsHiringAndContract()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb), cb2 As Integer = NewTestStaff(pb, "Tran Thi B")
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb), cb2 As Integer = NewStaff(pb, "Tran Thi B")
         Dim lh As Integer = CInt(UDB.SelectTable("INSERT INTO hrLoaiHopDong (Loai_hop_dong, Dai_han) VALUES ('Khong xac dinh thoi han', 1); SELECT LAST_INSERT_ID()").Rows(0)(0))
         UDB.Execute("INSERT INTO hrTuyenDung (ID_can_bo, Ngay_tuyen_dung) VALUES (" & cb & ", '2010-09-01')")
         UDB.Execute("INSERT INTO hrBienCheHopDong (ID_can_bo, ID_loai_hop_dong, Ngay_bat_dau_hop_dong, Hieu_luc_hop_dong) VALUES (" &
@@ -23,6 +23,6 @@ Public Class QuanLyTuyenDungHopDongTest
         UDB.Execute("DELETE FROM hrBienCheHopDong WHERE ID_can_bo = " & cb)
         UDB.Execute("DELETE FROM hrTuyenDung WHERE ID_can_bo = " & cb)
         UDB.Execute("DELETE FROM hrLoaiHopDong WHERE ID_loai_hop_dong = " & lh)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -8,7 +8,7 @@ Public Class QuocGiaTest
     Public Sub QuocGia_ManagesTheList()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim dal As New QuocGia_DAL()
-        Dim k As String = UniqueKey("K")
+        Dim k As String = FreshCode("K")
         Assert.Equal(0, dal.CheckExist_QuocGia(k))
         Assert.Equal(1, dal.Insert_QuocGia(New QuocGia With {.Ma_quoc_gia = k, .Ten_quoc_gia = "Lao"}))
         Assert.Equal(1, dal.Insert_QuocGia(New QuocGia With {.Ma_quoc_gia = k & "b", .Ten_quoc_gia = "Campuchia"}))

@@ -9,11 +9,11 @@ Public Class QuyetDinhTest
     <Fact>
     Public Sub QuyetDinh_ManagesTheDecisions()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim pb2 As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
+        Dim pb As Integer = NewPhongBan()
+        Dim pb2 As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
         Dim tt As New TrangThaiLamViec_DAL()
-        Dim k As String = UniqueKey("Q")
+        Dim k As String = FreshCode("Q")
         tt.Insert_TrangThaiLamViec(New TrangThaiLamViec With {.Trang_thai_lam_viec = k, .Ve_huu = True})
         Dim huu As Integer = CInt(tt.Load_TrangThaiLamViec_List().Select("Trang_thai_lam_viec = '" & k & "'")(0)("ID_trang_thai_lam_viec"))
         Dim dal As New QuyetDinh_DAL()
@@ -42,7 +42,7 @@ Public Class QuyetDinhTest
         Assert.Equal(1, dal.Delete_QuyetDinh(id))
         Assert.Equal(1, dal.Delete_QuyetDinh(CInt(dt.Rows(1)("ID_quyet_dinh"))))
         tt.Delete_TrangThaiLamViec(huu)
-        DropTestDepartment(pb)
-        DropTestDepartment(pb2)
+        DropPhongBan(pb)
+        DropPhongBan(pb2)
     End Sub
 End Class

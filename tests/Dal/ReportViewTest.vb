@@ -5,9 +5,9 @@ Imports Xunit
 Public Class ReportViewTest
     <Fact>
     Public Sub ReportNotes_AreSavedBackedUpAndRestored()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New ReportView_DAL()
-        Dim name As String = StudentOfficeTestData.FreshCode("rpt")
+        Dim name As String = FreshCode("rpt")
         Assert.Equal(0, dal.Load_Report_Note(name).Rows.Count)
         Assert.True(dal.Import_Report_Note(name, "Ghi chú gốc"))
         Assert.True(dal.Backup_Report_Note(name))

@@ -7,8 +7,8 @@ Public Class SachXuatBanTest
     <Fact>
     Public Sub SachXuatBan_ManagesTheBooks()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
         Dim dal As New SachXuatBan_DAL()
         Assert.Equal(1, dal.Insert_SachXuatBan(New SachXuatBan With {.ID_can_bo = cb, .Ten_sach = "Giai tich", .Nam_xuat_ban = "2010", .So_trang = 300}))
         Assert.Equal(1, dal.Insert_SachXuatBan(New SachXuatBan With {.ID_can_bo = cb, .Ten_sach = "Dai so", .Nam_xuat_ban = "2012", .So_trang = 250}))
@@ -22,6 +22,6 @@ Public Class SachXuatBanTest
         Assert.Equal(1, dal.Delete_SachXuatBan(id))
         Assert.Equal(1, dal.Delete_SachXuatBan(CInt(dt.Rows(1)("ID_sach_xuat_ban"))))
         Assert.False(dal.CheckExist_SachXuatBan(id))
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

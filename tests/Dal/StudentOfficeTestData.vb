@@ -4,19 +4,6 @@ Imports GarviLin.Machine
 ''' <summary>Training systems, faculties, majors, classes and students that the student-office,
 ''' admissions and teaching DAL tests (issue 13) hang their rows on.</summary>
 Public Module StudentOfficeTestData
-    ''' <summary>Connects 004 to the test database, as the program does.</summary>
-    Public Sub Connect()
-        Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-    End Sub
-
-    Public Function FreshCode(ByVal prefix As String) As String
-        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 10)
-    End Function
-
-    Private Function IdOf(ByVal sql As String) As Integer
-        Return CInt(UDB.SelectTable(sql).Rows(0)(0))
-    End Function
-
     ''' <summary>Adds a training system, faculty, major and (through ChuyenNganh_DAL) specialisation;
     ''' returns their IDs: he, khoa, nganh, chuyen nganh.</summary>
     Public Function NewProgramme() As Integer()

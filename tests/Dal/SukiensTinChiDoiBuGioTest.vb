@@ -13,7 +13,7 @@ Public Class SukiensTinChiDoiBuGioTest
 
     <Fact>
     Public Sub CancelledAndMadeUpSessions_AreRecordedPairedListedAndCheckedForClashes()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim khoa As Integer = NewProgramme()(1)
         Dim gv As Integer = NewGiaoVien(khoa)
         Dim phong As Integer = NewPhong()

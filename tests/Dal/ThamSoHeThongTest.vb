@@ -5,9 +5,9 @@ Imports Xunit
 Public Class ThamSoHeThongTest
     <Fact>
     Public Sub Settings_AreReadPerModuleAndUpdated_AndBackupsRecorded()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New ThamSoHeThong_DAL()
-        Dim key As String = StudentOfficeTestData.FreshCode("TS")
+        Dim key As String = FreshCode("TS")
         Dim ph As Integer = New Random().Next(1000000, 2000000000)
         UDB.Execute("INSERT INTO htThamSoHeThong (ID_ph, ID_tham_so, Gia_tri, Nhom_tham_so, Active) VALUES (" & ph & ",'" & key & "','', N'Nhóm A', 0)")
         UDB.Execute("INSERT INTO htThamSoHeThong (ID_ph, ID_tham_so, Gia_tri, Nhom_tham_so) VALUES (" & ph & ",'" & key & "B','5', N'Nhóm A')")

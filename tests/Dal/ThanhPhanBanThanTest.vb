@@ -8,7 +8,7 @@ Public Class ThanhPhanBanThanTest
     Public Sub ThanhPhanBanThan_ManagesTheList()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim dal As New ThanhPhanBanThan_DAL()
-        Dim k As String = UniqueKey("K")
+        Dim k As String = FreshCode("K")
         Assert.Equal(0, dal.CheckExist_ThanhPhanBanThan(k))
         Assert.Equal(1, dal.Insert_ThanhPhanBanThan(New ThanhPhanBanThan With {.Thanh_phan_ban_than = k}))
         Assert.Equal(1, dal.Insert_ThanhPhanBanThan(New ThanhPhanBanThan With {.Thanh_phan_ban_than = k & "b"}))

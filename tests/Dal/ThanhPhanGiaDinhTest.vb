@@ -8,7 +8,7 @@ Public Class ThanhPhanGiaDinhTest
     Public Sub ThanhPhanGiaDinh_ManagesTheList()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim dal As New ThanhPhanGiaDinh_DAL()
-        Dim k As String = UniqueKey("K")
+        Dim k As String = FreshCode("K")
         Assert.Equal(0, dal.CheckExist_ThanhPhanGiaDinh(k))
         Assert.Equal(1, dal.Insert_ThanhPhanGiaDinh(New ThanhPhanGiaDinh With {.Thanh_phan_gia_dinh = k}))
         Assert.Equal(1, dal.Insert_ThanhPhanGiaDinh(New ThanhPhanGiaDinh With {.Thanh_phan_gia_dinh = k & "b"}))

@@ -5,13 +5,13 @@ Imports Xunit
 Public Class ThietBiPhongHocTest
     <Fact>
     Public Sub EquipmentOfARoom_IsPlacedCountedAndRemoved()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim phong As Integer = NewPhong()
         Dim tbDal As New ThietBi_DAL()
         Dim ids As New List(Of Integer)
         For i As Integer = 1 To 2
             Dim tb As New ThietBi()
-            tb.Ma_thiet_bi = NewCode("TB") : tb.Ten_thiet_bi = "Thiết bị " & i
+            tb.Ma_thiet_bi = FreshCode("TB") : tb.Ten_thiet_bi = "Thiết bị " & i
             tbDal.Insert_ThietBi(tb)
             ids.Add(CInt(tbDal.Load_ThietBi_List().Select("Ma_thiet_bi='" & tb.Ma_thiet_bi & "'")(0)("ID_thiet_bi")))
         Next

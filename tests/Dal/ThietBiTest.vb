@@ -5,16 +5,16 @@ Imports Xunit
 Public Class ThietBiTest
     <Fact>
     Public Sub Equipment_IsAddedCheckedChangedAndRemoved()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New ThietBi_DAL()
-        Dim codes As String() = {NewCode("TB"), NewCode("TB")}
+        Dim codes As String() = {FreshCode("TB"), FreshCode("TB")}
         For Each ma As String In codes
             Dim obj As New ThietBi()
             obj.Ma_thiet_bi = ma : obj.Ten_thiet_bi = "Máy chiếu " & ma : obj.Don_vi_tinh = "Chiếc" : obj.CreateUserName = "test"
             Assert.Equal(1, dal.Insert_ThietBi(obj))
         Next
         Assert.True(dal.CheckExist_ThietBi(codes(0)))
-        Assert.False(dal.CheckExist_ThietBi(NewCode("TB")))
+        Assert.False(dal.CheckExist_ThietBi(FreshCode("TB")))
         Dim rows As DataRow() = dal.Load_ThietBi_List().Select("Ma_thiet_bi IN ('" & codes(0) & "','" & codes(1) & "')")
         Assert.Equal(2, rows.Length)
         Dim upd As New ThietBi()

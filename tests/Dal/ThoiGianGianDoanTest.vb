@@ -7,8 +7,8 @@ Public Class ThoiGianGianDoanTest
     <Fact>
     Public Sub ThoiGianGianDoan_ManagesTheInterruptions()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
         Dim dal As New ThoiGianGianDoan_DAL()
         Assert.Equal(1, dal.Insert_ThoiGianGianDoan(New ThoiGianGianDoan With {.ID_can_bo = cb, .Tu_ngay = #1/1/2015#, .Den_ngay = #6/30/2015#, .Noi_dung_gian_doan = "Nghi khong luong", .Khong_xet_len_luong = True}))
         Assert.Equal(1, dal.Insert_ThoiGianGianDoan(New ThoiGianGianDoan With {.ID_can_bo = cb, .Tu_ngay = #1/1/2018#, .Noi_dung_gian_doan = "Di hoc"}))
@@ -22,6 +22,6 @@ Public Class ThoiGianGianDoanTest
         Assert.Equal(1, dal.Delete_ThoiGianGianDoan(id))
         Assert.Equal(1, dal.Delete_ThoiGianGianDoan(CInt(dt.Rows(0)("ID_thoi_gian"))))
         Assert.Equal(0, dal.Load_ThoiGianGianDoan(cb).Rows.Count)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -6,12 +6,12 @@ Imports Xunit
 Public Class ThongKeSinhVienThieuDiemThanhPhanVaDiemThiTest
     <Fact>
     Public Sub MissingComponentAndExamMarks_AreListedPerStudent()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim prog As Integer() = NewProgramme()
         Dim lop As Integer = NewLop(prog)
         Dim sv As Integer() = {NewStudent(lop, "An"), NewStudent(lop, "Bình")}
         Dim mon As Integer = NewMon()
-        UDB.Execute("INSERT INTO svThanhPhanMon (Ky_hieu, Ten_thanh_phan, Ty_le, ID_he) VALUES ('" & NewCode("TP") & "', N'Giữa kỳ', 30, " & prog(0) & ")")
+        UDB.Execute("INSERT INTO svThanhPhanMon (Ky_hieu, Ten_thanh_phan, Ty_le, ID_he) VALUES ('" & FreshCode("TP") & "', N'Giữa kỳ', 30, " & prog(0) & ")")
         Dim tp As Integer = IdOf("SELECT MAX(ID_thanh_phan) FROM svThanhPhanMon")
         For Each s As Integer In sv
             UDB.Execute("INSERT INTO svDiem (ID_sv, ID_mon, ID_dt, Hoc_ky, Nam_hoc) VALUES (" & s & ", " & mon & ", 0, 1, '2030-2031')")

@@ -7,9 +7,9 @@ Public Class ThongTinKhacTest
     <Fact>
     Public Sub ThongTinKhac_ManagesTheRow()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
-        Dim cb2 As Integer = NewTestStaff(pb, "Tran Thi B")
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
+        Dim cb2 As Integer = NewStaff(pb, "Tran Thi B")
         Dim dal As New ThongTinKhac_DAL()
         Assert.Equal(1, dal.Insert_ThongTinKhac(New ThongTinKhac With {.ID_can_bo = cb, .Nha_duoc_cap = "Khong", .Luong_gia_dinh = "5 trieu"}))
         Assert.Equal(1, dal.Insert_ThongTinKhac(New ThongTinKhac With {.ID_can_bo = cb2, .Nha_mua = "Co"}))
@@ -20,6 +20,6 @@ Public Class ThongTinKhacTest
         Assert.Equal(1, dal.Delete_ThongTinKhac(cb))
         Assert.Equal(1, dal.Delete_ThongTinKhac(cb2))
         Assert.Equal(0, dal.Load_ThongTinKhac(cb).Rows.Count)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -7,9 +7,9 @@ Public Class ThongTinLuuTruTest
     <Fact>
     Public Sub ThongTinLuuTru_ManagesTheArchive()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
-        Dim cb2 As Integer = NewTestStaff(pb, "Tran Thi B")
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
+        Dim cb2 As Integer = NewStaff(pb, "Tran Thi B")
         Dim dal As New ThongTinLuuTru_DAL()
         Assert.False(dal.CheckExist_ThongTinLuuTru(cb))
         Assert.Equal(1, dal.Insert_ThongTinLuuTru(New ThongTinLuuTru With {.ID_can_bo = cb, .Ten_kho = "Kho A", .Thong_tin_luu_tru = "Ngan 1"}))
@@ -22,6 +22,6 @@ Public Class ThongTinLuuTruTest
         Assert.Equal(1, dal.Delete_ThongTinLuuTru(cb))
         Assert.Equal(1, dal.Delete_ThongTinLuuTru(cb2))
         Assert.False(dal.CheckExist_ThongTinLuuTru(cb))
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

@@ -7,9 +7,9 @@ Public Class ThuNhapKhacTest
     <Fact>
     Public Sub ThuNhapKhac_ManagesTheIncome()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
-        Dim cb2 As Integer = NewTestStaff(pb, "Tran Thi B")
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
+        Dim cb2 As Integer = NewStaff(pb, "Tran Thi B")
         Dim dal As New ThuNhapKhac_DAL()
         Assert.Equal(1, dal.Insert_ThuNhapKhac(New ThuNhapKhac With {.ID_can_bo = cb, .cac_nguon_khac = "Day them", .nha_mua = "Co"}))
         Assert.Equal(1, dal.Insert_ThuNhapKhac(New ThuNhapKhac With {.ID_can_bo = cb2, .luong_gia_dinh = "4 trieu"}))
@@ -20,6 +20,6 @@ Public Class ThuNhapKhacTest
         Assert.Equal(1, dal.Delete_ThuNhapKhac(cb))
         Assert.Equal(1, dal.Delete_ThuNhapKhac(cb2))
         Assert.Equal(0, dal.Load_ThuNhapKhac(cb).Rows.Count)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

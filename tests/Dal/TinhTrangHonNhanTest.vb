@@ -8,7 +8,7 @@ Public Class TinhTrangHonNhanTest
     Public Sub TinhTrangHonNhan_ManagesTheList()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim dal As New TinhTrangHonNhan_DAL()
-        Dim k As String = UniqueKey("K")
+        Dim k As String = FreshCode("K")
         Assert.Equal(0, dal.CheckExist_TinhTrangHonNhan(k))
         Assert.Equal(1, dal.Insert_TinhTrangHonNhan(New TinhTrangHonNhan With {.Tinh_trang_hon_nhan = k}))
         Assert.Equal(1, dal.Insert_TinhTrangHonNhan(New TinhTrangHonNhan With {.Tinh_trang_hon_nhan = k & "b"}))

@@ -6,7 +6,7 @@ Imports Xunit
 Public Class TochucThiTest
     <Fact>
     Public Sub Exam_IsOrganisedWithRoomsCandidatesRemarksSplitAndRemarking()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim prog As Integer() = NewProgramme()
         Dim lop As Integer = NewLop(prog)
         Dim mon As Integer = NewMon()

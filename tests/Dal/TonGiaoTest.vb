@@ -8,7 +8,7 @@ Public Class TonGiaoTest
     Public Sub TonGiao_ManagesTheList()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim dal As New TonGiao_DAL()
-        Dim k As String = UniqueKey("K")
+        Dim k As String = FreshCode("K")
         Assert.Equal(0, dal.CheckExist_TonGiao(k))
         Assert.Equal(1, dal.Insert_TonGiao(New TonGiao With {.Ton_giao = k}))
         Assert.Equal(1, dal.Insert_TonGiao(New TonGiao With {.Ton_giao = k & "b"}))

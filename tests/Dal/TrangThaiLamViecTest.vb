@@ -8,7 +8,7 @@ Public Class TrangThaiLamViecTest
     Public Sub TrangThaiLamViec_ManagesTheList()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim dal As New TrangThaiLamViec_DAL()
-        Dim k As String = UniqueKey("K")
+        Dim k As String = FreshCode("K")
         Assert.Equal(0, dal.CheckExist_TrangThaiLamViec(k))
         Assert.Equal(1, dal.Insert_TrangThaiLamViec(New TrangThaiLamViec With {.Trang_thai_lam_viec = k, .Thoi_viec = True}))
         Assert.Equal(1, dal.Insert_TrangThaiLamViec(New TrangThaiLamViec With {.Trang_thai_lam_viec = k & "b", .Ve_huu = True}))

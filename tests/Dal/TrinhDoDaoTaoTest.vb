@@ -8,7 +8,7 @@ Public Class TrinhDoDaoTaoTest
     Public Sub TrinhDoDaoTao_ManagesTheList()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
         Dim dal As New TrinhDoDaoTao_DAL()
-        Dim k As String = UniqueKey("K")
+        Dim k As String = FreshCode("K")
         Assert.Equal(0, dal.CheckExist_TrinhDoDaoTao(k))
         Assert.Equal(1, dal.Insert_TrinhDoDaoTao(New TrinhDoDaoTao With {.Trinh_do_dao_tao = k, .Thu_tu_trinh_do_dao_tao = 1}))
         Assert.Equal(1, dal.Insert_TrinhDoDaoTao(New TrinhDoDaoTao With {.Trinh_do_dao_tao = k & "b", .Thu_tu_trinh_do_dao_tao = 2}))

@@ -6,10 +6,10 @@ Imports Xunit
 Public Class TruongTHPTTest
     <Fact>
     Public Sub Schools_AreKeyedByTheirThreeCodes_AndKnowTheirApplicants()
-        StudentOfficeTestData.Connect()
+        TestDatabase.Connect()
         Dim dal As New TruongTHPT_DAL()
         Dim obj As New TruongTHPT()
-        obj.Ma_truong_THPT = StudentOfficeTestData.FreshCode("T") : obj.Ten_truong_THPT = "THPT Chu Văn An"
+        obj.Ma_truong_THPT = FreshCode("T") : obj.Ten_truong_THPT = "THPT Chu Văn An"
         obj.Ma_tinh_THPT = "01" : obj.Ten_tinh_THPT = "Hà Nội" : obj.Ma_huyen_THPT = "02" : obj.ID_kv_THPT = 3
         Assert.False(dal.CheckExist_TruongTHPT(obj.Ma_truong_THPT, "01", "02"))
         Assert.Equal(1, dal.Insert_TruongTHPT(obj))

@@ -9,9 +9,9 @@ Public Class TuyenDungTest
     <Fact>
     Public Sub TuyenDung_ManagesTheHiring()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
-        Dim cb2 As Integer = NewTestStaff(pb, "Tran Thi B")
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
+        Dim cb2 As Integer = NewStaff(pb, "Tran Thi B")
         Dim ht As Integer = CInt(UDB.SelectTable("INSERT INTO hrHinhThucTuyenDung (Hinh_thuc_tuyen_dung) VALUES ('Thi tuyen'); SELECT LAST_INSERT_ID()").Rows(0)(0))
         Dim dtc As Integer = CInt(UDB.SelectTable("INSERT INTO hrDoiTuongCanBo (Doi_tuong_can_bo) VALUES ('Vien chuc'); SELECT LAST_INSERT_ID()").Rows(0)(0))
         Dim dal As New TuyenDung_DAL()
@@ -35,6 +35,6 @@ Public Class TuyenDungTest
         Assert.Equal(1, dal.Delete_TuyenDung(CInt(dal.Load_TuyenDung(cb2).Rows(0)("ID_tuyen_dung"))))
         UDB.Execute("DELETE FROM hrHinhThucTuyenDung WHERE ID_hinh_thuc_tuyen_dung = " & ht)
         UDB.Execute("DELETE FROM hrDoiTuongCanBo WHERE ID_doi_tuong_can_bo = " & dtc)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

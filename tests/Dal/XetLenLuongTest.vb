@@ -7,8 +7,8 @@ Public Class XetLenLuongTest
     <Fact>
     Public Sub XetLenLuong_ManagesTheReviews()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
         Dim dal As New XetLenLuong_DAL()
         Dim dot1 As New XetLenLuong With {.ID_can_bo = cb, .ID_ngach_luong = 7, .Bac_luong_cu = 2, .He_so_luong_cu = 2.67, .Bac_luong_moi = 3, .He_so_luong_moi = 3.0, .Nam_xet = 2026, .Thang_xet = 6, .Dot_xet = 1}
         Assert.False(dal.CheckExist_XetLenLuong(dot1))
@@ -23,6 +23,6 @@ Public Class XetLenLuongTest
         Assert.Equal(1, dal.Delete_XetLenLuong(dot1))
         Assert.False(dal.CheckExist_XetLenLuong(dot1))
         Assert.Equal(1, dal.Delete_XetLenLuong(New XetLenLuong With {.ID_can_bo = cb, .ID_ngach_luong = 7, .Nam_xet = 2026, .Thang_xet = 12, .Dot_xet = 2}))
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

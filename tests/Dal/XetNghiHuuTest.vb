@@ -9,9 +9,9 @@ Public Class XetNghiHuuTest
     <Fact>
     Public Sub XetNghiHuu_ReviewsTheRetirements()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb, "Nguyen Van A", "1962-03-01")
-        Dim cb2 As Integer = NewTestStaff(pb, "Tran Thi B", "1968-05-01")
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb, "Nguyen Van A", "1962-03-01")
+        Dim cb2 As Integer = NewStaff(pb, "Tran Thi B", "1968-05-01")
         UDB.Execute("INSERT INTO hrBaoHiemQuanTrinh (ID_can_bo, Tu_ngay_bao_hiem, Den_ngay_bao_hiem) VALUES (" & cb & ", '1990-01-01', '2000-01-01'), (" & cb & ", '2001-01-01', '2011-07-01')")
         Dim dal As New XetNghiHuu_DAL()
         Dim ds As DataTable = dal.LietKe_DanhSachCanBo_XetNghiHuu_Load_List(pb.ToString())
@@ -36,6 +36,6 @@ Public Class XetNghiHuuTest
         Assert.Equal(1, dal.Delete_XetNghiHuu(CInt(da.Select("ID_can_bo = " & cb2)(0)("ID_xet_nghi_huu"))))
         Assert.False(dal.CheckExist_XetNghiHuu(cb, 2022, 3, 1))
         UDB.Execute("DELETE FROM hrBaoHiemQuanTrinh WHERE ID_can_bo = " & cb)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class

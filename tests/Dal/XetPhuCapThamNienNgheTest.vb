@@ -8,9 +8,9 @@ Public Class XetPhuCapThamNienNgheTest
     <Fact>
     Public Sub XetPhuCapThamNienNghe_ReviewsTheAllowance()
         Call New Connect_data_DALL().ConnectDatabase(TestDatabase.ConnectionString, 0)
-        Dim pb As Integer = NewTestDepartment()
-        Dim cb As Integer = NewTestStaff(pb)
-        Dim cb2 As Integer = NewTestStaff(pb, "Tran Thi B")
+        Dim pb As Integer = NewPhongBan()
+        Dim cb As Integer = NewStaff(pb)
+        Dim cb2 As Integer = NewStaff(pb, "Tran Thi B")
         Dim tn As New PhuCapThamNien_DAL()
         tn.Insert_PhuCapThamNien(New PhuCapThamNien With {.ID_can_bo = cb, .ID_chuc_danh = 3, .He_so_phu_cap_tham_nien = 12, .Ngay_huong_phu_cap_tham_nien = #2/1/2020#})
         tn.Insert_PhuCapThamNien(New PhuCapThamNien With {.ID_can_bo = cb2, .ID_chuc_danh = 3, .He_so_phu_cap_tham_nien = 5, .Ngay_huong_phu_cap_tham_nien = Date.Today})
@@ -30,6 +30,6 @@ Public Class XetPhuCapThamNienNgheTest
         Assert.Equal(1, dal.Delete_XetPhuCapThamNienNghe(id))
         Assert.Equal(1, dal.Delete_XetPhuCapThamNienNghe(CInt(da.Select("ID_can_bo = " & cb2)(0)("ID_xet_phu_cap_tham_nien_nghe"))))
         tn.Delete_PhuCapThamNien_TheoCanBo(cb) : tn.Delete_PhuCapThamNien_TheoCanBo(cb2)
-        DropTestDepartment(pb)
+        DropPhongBan(pb)
     End Sub
 End Class
