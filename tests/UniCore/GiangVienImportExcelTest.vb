@@ -49,4 +49,29 @@ Public Class GiangVienImportExcelTest
             UDB.Execute("DELETE FROM tkbGiaoVien WHERE Ma_cb LIKE '" & code & "%'; DELETE FROM svKhoa WHERE ID_khoa = " & idKhoa)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Template_FilledWithTwoTeachers_ReadsBothAndSkipsTheLabelRow()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        IO.File.Copy("FileMauGiangVienImportExcel.xlsx", file)
+        Try
+            Using package As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(file))
+                Dim sheet As OfficeOpenXml.ExcelWorksheet = package.Workbook.Worksheets(1)
+                sheet.Cells(3, 2).Value = "Nguyen Van A"
+                sheet.Cells(4, 2).Value = "Tran Thi B"
+                package.Save()
+            End Using
+            ' What Mở file and the sheet combo read, and the filter Save applies.
+            Dim excel As New GarviLin.UniLibrary.ExportToExcel()
+            Dim sheetName As String = CStr(excel.GetSheetNameTable(file).Rows(0)("SheetName"))
+            Dim dt As DataTable = excel.GetDataTable(file, sheetName, 1)
+            For Each name As String In {"Ma_can_bo", "Ho_ten", "Ngay_sinh", "Gioi_tinh", "Email", "So_dien_thoai", "Chuc_danh", "Chuc_vu", "Hoc_ham", "Hoc_vi", "Ten_khoa", "Bo_mon", "Thinh_giang"}
+                Assert.True(dt.Columns.Contains(name), name)
+            Next
+            dt.DefaultView.RowFilter = "Ho_ten<>'' AND Ho_ten<>'Họ tên (*)'"
+            Assert.Equal(New String() {"Nguyen Van A", "Tran Thi B"}, dt.DefaultView.Cast(Of DataRowView).Select(Function(r) CStr(r("Ho_ten"))).ToArray())
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
 End Class
