@@ -839,7 +839,7 @@ BEGIN
     FROM hrThoiGianGianDoan t
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = t.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY h.Ho_ten, t.Tu_ngay;
 END$$
 CREATE PROCEDURE sp_hrThoiGianGianDoan_Insert(pID_can_bo INT, pTu_ngay DATETIME, pDen_ngay DATETIME, pNoi_dung_gian_doan VARCHAR(1000), pGhi_chu VARCHAR(500),
@@ -913,7 +913,7 @@ BEGIN
     FROM hrThongTinLuuTru t
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = t.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY h.Ho_ten;
 END$$
 CREATE PROCEDURE sp_hrThongTinLuuTru_Insert(pID_can_bo INT, pTen_kho VARCHAR(200), pDia_chi_kho VARCHAR(500), pThong_tin_luu_tru VARCHAR(1000))
@@ -1161,7 +1161,7 @@ BEGIN
     LEFT JOIN hrPhongBan pbm ON pbm.ID_phong_ban = q.ID_phong_ban_moi
     LEFT JOIN hrTrangThaiLamViec ttc ON ttc.ID_trang_thai_lam_viec = q.ID_trang_thai_lam_viec_cu
     LEFT JOIN hrTrangThaiLamViec ttm ON ttm.ID_trang_thai_lam_viec = q.ID_trang_thai_lam_viec_moi
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY q.Ngay_quyet_dinh DESC, h.Ho_ten;
 END$$
 CREATE PROCEDURE sp_hrQuyetDinh_Insert(pID_can_bo INT, pLoai_quyet_dinh INT, pSo_quyet_dinh VARCHAR(50), pNgay_quyet_dinh DATETIME, pNguoi_ky_quyet_dinh VARCHAR(200),
@@ -1227,7 +1227,7 @@ BEGIN
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = l.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrNgachLuong n ON n.ID_ngach_luong = l.ID_ngach_luong
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY h.Ho_ten;
 END$$
 CREATE PROCEDURE sp_hrLuong_Insert(pID_can_bo INT, pID_ngach_luong INT, pBac_luong INT, pNgay_huong_luong DATETIME, pNgay_xet_luong_lan_sau DATETIME,
@@ -1270,7 +1270,7 @@ END$$
 CREATE PROCEDURE sp_hrQuanLyLuongVaPhuCap_Load_List(pID_phong_ban_list VARCHAR(8000))
 BEGIN
     SELECT v.* FROM v_hrQuanLyLuongVaPhuCap v
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(v.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(v.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY v.Ho_ten;
 END$$
 CREATE PROCEDURE sp_hrLuongQuaTrinh_Load(pID_can_bo INT)
@@ -1370,7 +1370,7 @@ BEGIN
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = x.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrNgachLuong n ON n.ID_ngach_luong = x.ID_ngach_luong
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY x.Nam_xet DESC, x.Thang_xet DESC, x.Dot_xet DESC, h.Ho_ten;
 END$$
 CREATE PROCEDURE sp_hrXetLenLuong_Insert(pID_can_bo INT, pID_ngach_luong INT, pBac_luong_cu INT, pHe_so_luong_cu DOUBLE, pPhan_tram_huong_luong_cu INT,
@@ -1419,7 +1419,7 @@ BEGIN
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = x.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrNgachLuong n ON n.ID_ngach_luong = x.ID_ngach_luong
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY x.Nam_xet DESC, x.Thang_xet DESC, x.Dot_xet DESC, h.Ho_ten;
 END$$
 CREATE PROCEDURE sp_hrLuongDaXet_Insert(pID_ngach_luong INT, pBac_luong_cu INT, pHe_so_luong_cu DOUBLE, pPhan_tram_huong_luong_cu INT, pSo_tien_luong_cu INT,
@@ -1468,7 +1468,7 @@ BEGIN
     FROM hrHoSoChinh h
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrNgayCongThang c ON c.ID_can_bo = h.ID_can_bo AND c.Thang = pThang AND c.Nam = pNam
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY h.Ho_ten;
 END$$
 CREATE PROCEDURE sp_hrNgayCongThang_Load_List_All()
@@ -1511,7 +1511,7 @@ BEGIN
            c.ID_ngay_cong_thang, c.So_ngay_cong_thuc_te, c.So_ngay_cong_thang
     FROM v_hrQuanLyLuongVaPhuCap v
     LEFT JOIN hrNgayCongThang c ON c.ID_can_bo = v.ID_can_bo AND c.Thang = pThang_tinh_luong AND c.Nam = pNam_tinh_luong
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(v.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(v.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
       AND NOT EXISTS (SELECT 1 FROM hrLuongThang t WHERE t.ID_can_bo = v.ID_can_bo
                       AND t.Thang_tinh_luong = pThang_tinh_luong AND t.Nam_tinh_luong = pNam_tinh_luong)
     ORDER BY v.Ho_ten;
@@ -1523,7 +1523,7 @@ BEGIN
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = t.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrNgayCongThang c ON c.ID_ngay_cong_thang = t.ID_ngay_cong_thang
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
       AND t.Thang_tinh_luong = pThang_tinh_luong AND t.Nam_tinh_luong = pNam_tinh_luong
     ORDER BY h.Ho_ten;
 END$$
@@ -1533,7 +1533,7 @@ BEGIN
     FROM hrLuongThang t
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = t.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY t.Nam_tinh_luong DESC, t.Thang_tinh_luong DESC, h.Ho_ten;
 END$$
 CREATE PROCEDURE sp_hrLuongThang_Insert(pID_can_bo INT, pID_phong_ban_luong_thang INT, pID_ngay_cong_thang INT, pThang_tinh_luong INT, pNam_tinh_luong INT,
@@ -1794,7 +1794,7 @@ BEGIN
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = p.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrChucDanh cd ON cd.ID_chuc_danh = p.ID_chuc_danh
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY p.Nam_xet_phu_cap_tham_nien_nghe DESC, p.Thang_xet_phu_cap_tham_nien_nghe DESC, p.Dot_xet_phu_cap_tham_nien_nghe DESC, h.Ho_ten;
 END$$
 -- staff due for the next step of the seniority allowance: a year since the current one; the new coefficient is one point higher
@@ -1809,7 +1809,7 @@ BEGIN
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = p.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrChucDanh cd ON cd.ID_chuc_danh = p.ID_chuc_danh
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
       AND (pID_chuc_danh IS NULL OR pID_chuc_danh = 0 OR p.ID_chuc_danh = pID_chuc_danh)
       AND DATE_ADD(p.Ngay_huong_phu_cap_tham_nien, INTERVAL 1 YEAR) <= NOW()
     ORDER BY h.Ho_ten;
@@ -1854,7 +1854,7 @@ BEGIN
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrChucVu cv ON cv.ID_chuc_vu = n.ID_chuc_vu_truoc_khi_huu
     LEFT JOIN hrQuyetDinh q ON q.ID_quyet_dinh = n.ID_quyet_dinh_nghi_huu
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY n.Ngay_nghi_huu DESC, h.Ho_ten;
 END$$
 CREATE PROCEDURE sp_hrNghiHuu_Insert(pID_can_bo INT, pID_quyet_dinh_nghi_huu INT, pNam_nghi_huu VARCHAR(10), pDot_nghi_huu INT, pNgay_nghi_huu DATETIME,
@@ -1906,7 +1906,7 @@ BEGIN
     FROM hrHoSoChinh h
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrTrangThaiLamViec t ON t.ID_trang_thai_lam_viec = h.ID_trang_thai_lam_viec
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
       AND IFNULL(t.Ve_huu, 0) = 0 AND IFNULL(t.Thoi_viec, 0) = 0
       AND NOT EXISTS (SELECT 1 FROM hrNghiHuu n WHERE n.ID_can_bo = h.ID_can_bo)
       AND NOT EXISTS (SELECT 1 FROM hrXetNghiHuu x WHERE x.ID_can_bo = h.ID_can_bo)
@@ -1923,7 +1923,7 @@ BEGIN
     FROM hrBaoHiemQuanTrinh b
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = b.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0) AND b.Tu_ngay_bao_hiem IS NOT NULL
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0) AND b.Tu_ngay_bao_hiem IS NOT NULL
     GROUP BY h.ID_can_bo, h.Ma_can_bo, h.Ho_ten, h.ID_phong_ban, pb.Ten_phong_ban, h.So_so_BHXH
     ORDER BY h.Ho_ten;
 END$$
@@ -1934,7 +1934,7 @@ BEGIN
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = x.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrChucVu cv ON cv.ID_chuc_vu = x.ID_chuc_vu_truoc_khi_xet_nghi_huu
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY x.Nam_xet_nghi_huu DESC, x.Thang_xet_nghi_huu DESC, x.Dot_xet_nghi_huu DESC, h.Ho_ten;
 END$$
 CREATE PROCEDURE sp_hrXetNghiHuu_Insert(pID_can_bo INT, pNam_xet_nghi_huu INT, pThang_xet_nghi_huu INT, pDot_xet_nghi_huu INT, pLy_do_xet_nghi_huu VARCHAR(500),
@@ -1976,7 +1976,7 @@ BEGIN
     LEFT JOIN hrChucVu cv ON cv.ID_chuc_vu = b.ID_chuc_vu
     LEFT JOIN hrHinhThucBoNhiem ht ON ht.ID_hinh_thuc_bo_nhiem = b.ID_hinh_thuc_bo_nhiem
     LEFT JOIN hrPhongBan pbc ON pbc.ID_phong_ban = b.ID_phong_ban_chuc_vu
-    WHERE (pdsID_phong_ban IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pdsID_phong_ban, ' ', '')) > 0)
+    WHERE (pdsID_phong_ban IS NULL OR pdsID_phong_ban = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pdsID_phong_ban, ' ', '')) > 0)
     ORDER BY h.Ho_ten, b.Tu_ngay_bo_nhiem DESC;
 END$$
 -- sets whether the appointments are in force; the IDs come as a comma-separated string
@@ -1994,7 +1994,7 @@ BEGIN
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrLoaiBoiDuong lb ON lb.ID_loai_boi_duong = d.ID_loai_boi_duong
     LEFT JOIN hrLoaiVanBang vb ON vb.ID_loai_van_bang = d.ID_loai_van_bang_boi_duong
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY h.Ho_ten, d.Tu_thang_nam_boi_duong;
 END$$
 -- each staff member's highest training course: the highest diploma rank (Thu_tu_loai_van_bang), then the latest
@@ -2006,7 +2006,7 @@ BEGIN
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrLoaiBoiDuong lb ON lb.ID_loai_boi_duong = d.ID_loai_boi_duong
     LEFT JOIN hrLoaiVanBang vb ON vb.ID_loai_van_bang = d.ID_loai_van_bang_boi_duong
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
       AND d.ID_boi_duong = (SELECT d2.ID_boi_duong FROM hrDaoTaoBoiDuong d2
                             LEFT JOIN hrLoaiVanBang v2 ON v2.ID_loai_van_bang = d2.ID_loai_van_bang_boi_duong
                             WHERE d2.ID_can_bo = d.ID_can_bo
@@ -2022,7 +2022,7 @@ BEGIN
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrTrinhDoDaoTao td ON td.ID_trinh_do_dao_tao = d.ID_trinh_do_dao_tao
     LEFT JOIN hrQuocGia qg ON qg.ID_quoc_gia = d.ID_quoc_gia_dao_tao
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY h.Ho_ten, d.Tu_thang_nam_dao_tao;
 END$$
 -- each staff member's highest degree: the highest level rank (Thu_tu_trinh_do_dao_tao), then the latest
@@ -2034,7 +2034,7 @@ BEGIN
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrTrinhDoDaoTao td ON td.ID_trinh_do_dao_tao = d.ID_trinh_do_dao_tao
     LEFT JOIN hrQuocGia qg ON qg.ID_quoc_gia = d.ID_quoc_gia_dao_tao
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
       AND d.ID_dao_tao_chuyen_mon = (SELECT d2.ID_dao_tao_chuyen_mon FROM hrDaoTaoChuyenMon d2
                             LEFT JOIN hrTrinhDoDaoTao t2 ON t2.ID_trinh_do_dao_tao = d2.ID_trinh_do_dao_tao
                             WHERE d2.ID_can_bo = d.ID_can_bo
@@ -2048,7 +2048,7 @@ BEGIN
     FROM hrHoSoChinhTri ct
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = ct.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0) AND ct.Dang_vien = 1
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0) AND ct.Dang_vien = 1
     ORDER BY h.Ho_ten;
 END$$
 -- staff of the departments with Doan_vien set in their political record
@@ -2058,7 +2058,7 @@ BEGIN
     FROM hrHoSoChinhTri ct
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = ct.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0) AND ct.Doan_vien = 1
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0) AND ct.Doan_vien = 1
     ORDER BY h.Ho_ten;
 END$$
 -- trips abroad of the staff of the departments
@@ -2069,7 +2069,7 @@ BEGIN
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = c.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrQuocGia qg ON qg.ID_quoc_gia = c.ID_quoc_gia_cong_tac_NN
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY h.Ho_ten, c.Tu_ngay_cong_tac_NN;
 END$$
 CREATE PROCEDURE sp_hrQuanLyQuaTrinhKhenThuong_Load_List(pID_phong_ban_list VARCHAR(8000))
@@ -2079,7 +2079,7 @@ BEGIN
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = k.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrHinhThucKhenThuong ht ON ht.ID_hinh_thuc_khen_thuong = k.ID_hinh_thuc_khen_thuong
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY h.Ho_ten, k.Ngay_khen_thuong;
 END$$
 CREATE PROCEDURE sp_hrQuanLyQuaTrinhKyLuat_Load_List(pID_phong_ban_list VARCHAR(8000))
@@ -2089,7 +2089,7 @@ BEGIN
     INNER JOIN hrHoSoChinh h ON h.ID_can_bo = k.ID_can_bo
     LEFT JOIN hrPhongBan pb ON pb.ID_phong_ban = h.ID_phong_ban
     LEFT JOIN hrHinhThucKyLuat ht ON ht.ID_hinh_thuc_ky_luat = k.ID_hinh_thuc_ky_luat
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY h.Ho_ten, k.Ngay_ky_luat;
 END$$
 -- each staff member of the departments with his hiring and his current (in force, else latest) contract
@@ -2107,7 +2107,7 @@ BEGIN
         (SELECT b2.ID_bien_che_hop_dong FROM hrBienCheHopDong b2 WHERE b2.ID_can_bo = h.ID_can_bo
          ORDER BY b2.Hieu_luc_hop_dong DESC, b2.Ngay_bat_dau_hop_dong DESC, b2.ID_bien_che_hop_dong DESC LIMIT 1)
     LEFT JOIN hrLoaiHopDong lh ON lh.ID_loai_hop_dong = b.ID_loai_hop_dong
-    WHERE (pID_phong_ban_list IS NULL OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
+    WHERE (pID_phong_ban_list IS NULL OR pID_phong_ban_list = '' OR FIND_IN_SET(h.ID_phong_ban, REPLACE(pID_phong_ban_list, ' ', '')) > 0)
     ORDER BY h.Ho_ten;
 END$$
 DELIMITER ;

@@ -20,6 +20,7 @@ Public Class NgayCongThangTest
         Assert.Equal(2, dt.Rows.Count)
         Assert.Equal(20, CDbl(dt.Select("ID_can_bo = " & cb)(0)("So_ngay_cong_thuc_te")))
         Assert.True(IsDBNull(dt.Select("ID_can_bo = " & cb2)(0)("ID_ngay_cong_thang")))
+        Assert.Equal(2, dal.Load_NgayCongThang_Load_List("", 5, 2026).Select("ID_phong_ban = " & pb).Length)
         Assert.Equal(1, dal.Update_NgayCongThang(New NgayCongThang With {.ID_ngay_cong_thang = id, .ID_can_bo = cb, .Thang = 5, .Nam = 2026, .So_ngay_cong_thang = 22, .So_ngay_cong_thuc_te = 21, .CreateUserName = "admin"}))
         Assert.Equal(21, CDbl(dal.Load_NgayCongThang_Load_List(pb.ToString(), 5, 2026).Select("ID_can_bo = " & cb)(0)("So_ngay_cong_thuc_te")))
         Assert.Equal(2, dal.Load_NgayCongThang_Load_List_All().Select("ID_phong_ban = " & pb).Length)

@@ -23,6 +23,7 @@ Public Class QuanLyLuongVaPhuCapTest
         Assert.Equal(2, dt.Rows.Count)
         Assert.Equal(0.3, CDbl(dt.Select("ID_can_bo = " & cb)(0)("Phu_cap_chuc_vu")), 6)
         Assert.Equal(1700000, CInt(dt.Select("ID_can_bo = " & cb2)(0)("So_tien_luong")))
+        Assert.Equal(2, dal.Load_QuanLyLuongVaPhuCap_List("").Select("ID_phong_ban = " & pb).Length)
         Assert.Equal(3150000, CInt(dal.Load_QuanLyLuongVaPhuCap_CanBo(cb).Rows(0)("So_tien_luong")))
         pc.Delete_PhuCap(CInt(pc.Load_PhuCap(cb).Rows(0)("ID_phu_cap")))
         luong.Delete_Luong(cb) : luong.Delete_Luong(cb2)

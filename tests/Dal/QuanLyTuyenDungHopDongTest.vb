@@ -20,6 +20,7 @@ Public Class QuanLyTuyenDungHopDongTest
         Assert.Equal(#9/1/2013#, CDate(r("Ngay_bat_dau_hop_dong")))
         Assert.Equal("Khong xac dinh thoi han", CStr(r("Loai_hop_dong")))
         Assert.True(IsDBNull(dt.Select("ID_can_bo = " & cb2)(0)("ID_bien_che_hop_dong")))
+        Assert.Equal(2, New QuanLyTuyenDungHopDong_DAL().QuanLyTuyenDungHopDong_Load_List("").Select("ID_phong_ban = " & pb).Length)
         UDB.Execute("DELETE FROM hrBienCheHopDong WHERE ID_can_bo = " & cb)
         UDB.Execute("DELETE FROM hrTuyenDung WHERE ID_can_bo = " & cb)
         UDB.Execute("DELETE FROM hrLoaiHopDong WHERE ID_loai_hop_dong = " & lh)

@@ -16,6 +16,7 @@ Public Class ThongTinLuuTruTest
         Assert.Equal(1, dal.Insert_ThongTinLuuTru(New ThongTinLuuTru With {.ID_can_bo = cb2, .Ten_kho = "Kho B"}))
         Assert.True(dal.CheckExist_ThongTinLuuTru(cb))
         Assert.Equal(2, dal.Load_ThongTinLuuTru_List(pb.ToString()).Rows.Count)
+        Assert.Equal(2, dal.Load_ThongTinLuuTru_List("").Select("ID_phong_ban = " & pb).Length)
         Dim id As Integer = CInt(dal.Load_ThongTinLuuTru(cb).Rows(0)("ID_thong_tin_luu_tru"))
         Assert.Equal(1, dal.Update_ThongTinLuuTru(New ThongTinLuuTru With {.ID_thong_tin_luu_tru = id, .ID_can_bo = cb, .Ten_kho = "Kho C"}))
         Assert.Equal("Kho C", CStr(dal.Load_ThongTinLuuTru(cb).Rows(0)("Ten_kho")))
