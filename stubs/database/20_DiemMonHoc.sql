@@ -581,9 +581,11 @@ END$$
 CREATE PROCEDURE sp_svDiemThanhPhan_Delete(IN pID_diem INT, IN pID_thanh_phan INT, IN pHoc_ky_TP INT, IN pNam_hoc_TP VARCHAR(10),
                                            IN pUserName VARCHAR(50), IN pLan_hoc_TP INT, IN pLan_kiem_tra INT)
 BEGIN
+    SET @UserName_xoa = pUserName; -- the delete trigger logs the deleting user
     DELETE FROM svDiemThanhPhan
     WHERE ID_diem = pID_diem AND ID_thanh_phan = pID_thanh_phan AND Hoc_ky_TP = pHoc_ky_TP AND Nam_hoc_TP = pNam_hoc_TP
       AND Lan_hoc_TP = IFNULL(pLan_hoc_TP, 1) AND Lan_kiem_tra = IFNULL(pLan_kiem_tra, 1);
+    SET @UserName_xoa = NULL;
 END$$
 CREATE PROCEDURE sp_svDiemThanhPhan_Locked(IN pID_diem INT, IN pID_thanh_phan INT, IN pHoc_ky_TP INT, IN pNam_hoc_TP VARCHAR(10),
                                            IN pStatus BOOLEAN, IN pLan_hoc_TP INT, IN pLan_kiem_tra INT)
@@ -653,9 +655,11 @@ END$$
 CREATE PROCEDURE sp_svDiemThi_Delete(IN pID_diem INT, IN pHoc_ky_thi INT, IN pNam_hoc_thi VARCHAR(10), IN pLan_thi INT,
                                      IN pUserName VARCHAR(50), IN pLan_hoc_thi INT)
 BEGIN
+    SET @UserName_xoa = pUserName; -- the delete trigger logs the deleting user
     DELETE FROM svDiemThi
     WHERE ID_diem = pID_diem AND Lan_thi = pLan_thi AND Hoc_ky_thi = pHoc_ky_thi AND Nam_hoc_thi = pNam_hoc_thi
       AND Lan_hoc_thi = IFNULL(pLan_hoc_thi, 1);
+    SET @UserName_xoa = NULL;
 END$$
 CREATE PROCEDURE sp_svDiemThi_Locked(IN pID_diem INT, IN pHoc_ky_thi INT, IN pNam_hoc_thi VARCHAR(10), IN pLan_thi INT,
                                      IN pStatus BOOLEAN, IN pLan_hoc_thi INT)

@@ -46,12 +46,13 @@ DELIMITER $$
 CREATE TRIGGER trg_svDiem_Xoa AFTER DELETE ON svDiem FOR EACH ROW
     INSERT INTO svDiemXoa (ID_diem, ID_dv, ID_sv, ID_mon, ID_dt, Hoc_ky, Nam_hoc, UserName, Ngay_xoa)
     VALUES (OLD.ID_diem, OLD.ID_dv, OLD.ID_sv, OLD.ID_mon, OLD.ID_dt, OLD.Hoc_ky, OLD.Nam_hoc, OLD.UserName, NOW())$$
+-- A component or exam mark deleted names the user its delete procedure set in @UserName_xoa, else its last editor
 CREATE TRIGGER trg_svDiemThanhPhan_Xoa AFTER DELETE ON svDiemThanhPhan FOR EACH ROW
     INSERT INTO svDiemThanhPhanXoa (ID_diem_tp, ID_diem, ID_thanh_phan, Lan_kiem_tra, Lan_hoc_TP, Hoc_ky_TP, Nam_hoc_TP, Diem, UserName, Ngay_xoa)
-    VALUES (OLD.ID_diem_tp, OLD.ID_diem, OLD.ID_thanh_phan, OLD.Lan_kiem_tra, OLD.Lan_hoc_TP, OLD.Hoc_ky_TP, OLD.Nam_hoc_TP, OLD.Diem, OLD.UserName, NOW())$$
+    VALUES (OLD.ID_diem_tp, OLD.ID_diem, OLD.ID_thanh_phan, OLD.Lan_kiem_tra, OLD.Lan_hoc_TP, OLD.Hoc_ky_TP, OLD.Nam_hoc_TP, OLD.Diem, IFNULL(@UserName_xoa, OLD.UserName), NOW())$$
 CREATE TRIGGER trg_svDiemThi_Xoa AFTER DELETE ON svDiemThi FOR EACH ROW
     INSERT INTO svDiemThiXoa (ID_diem_thi, ID_diem, Lan_thi, Lan_hoc_thi, Hoc_ky_thi, Nam_hoc_thi, Diem_thi, Ghi_chu, UserName, Ngay_xoa)
-    VALUES (OLD.ID_diem_thi, OLD.ID_diem, OLD.Lan_thi, OLD.Lan_hoc_thi, OLD.Hoc_ky_thi, OLD.Nam_hoc_thi, OLD.Diem_thi, OLD.Ghi_chu, OLD.UserName, NOW())$$
+    VALUES (OLD.ID_diem_thi, OLD.ID_diem, OLD.Lan_thi, OLD.Lan_hoc_thi, OLD.Hoc_ky_thi, OLD.Nam_hoc_thi, OLD.Diem_thi, OLD.Ghi_chu, IFNULL(@UserName_xoa, OLD.UserName), NOW())$$
 -- The transcript rows of tmp_svDiemTH (filled by sp_svDiemTongHop_HocPhan_Chon): the chosen grade of each
 -- course (TBCHP, TBCMH_Max, Diem_so_max, Diem_chu_max), the first sitting of that study (TBCHP1, TBCMH_lan1,
 -- Diem_so_lan1, Diem_chu_lan1), its second sitting (TBCHP2), the latest sitting (TBCMH_KL), and the student;

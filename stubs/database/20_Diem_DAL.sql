@@ -475,15 +475,15 @@ CREATE PROCEDURE sp_svMucKyLuat_Check_HaLoaiTotNghiep(pID_sv INT, pMuc_xu_ly INT
 BEGIN
     SELECT * FROM svKyLuat WHERE ID_sv = pID_sv AND Muc_xu_ly >= pMuc_xu_ly;
 END$$
--- Per class and ranking band (of its training system): how many students' whole-course average falls in it
+-- Per class and ranking band (of its training system): how many students' whole-course 4-point average falls in it
 CREATE PROCEDURE sp_svPhanLoaiKetQuaHocTap_Lop_List(pID_lops VARCHAR(8000))
 BEGIN
     SELECT l.ID_lop, l.Ten_lop, xl.ID_xep_loai, xl.Xep_loai, COUNT(tk.ID_sv) AS So_sv
     FROM svLop l
     JOIN svXepLoaiHocTap xl ON IFNULL(xl.ID_he, l.ID_he) = l.ID_he
     LEFT JOIN svDanhSach ds ON ds.ID_lop = l.ID_lop AND ds.Active = 1
-    LEFT JOIN svDiemToanKhoa tk ON tk.ID_sv = ds.ID_sv AND tk.ID_dt = l.ID_dt AND tk.TBCHT10 >= xl.Tu_diem
-        AND tk.TBCHT10 < xl.Den_diem + 0.0001
+    LEFT JOIN svDiemToanKhoa tk ON tk.ID_sv = ds.ID_sv AND tk.ID_dt = l.ID_dt AND tk.TBCHT4 >= xl.Tu_diem
+        AND tk.TBCHT4 < xl.Den_diem + 0.0001
     WHERE FIND_IN_SET(l.ID_lop, REPLACE(IFNULL(pID_lops, ''), ' ', '')) > 0
     GROUP BY l.ID_lop, l.Ten_lop, xl.ID_xep_loai, xl.Xep_loai, xl.Tu_diem
     ORDER BY l.Ten_lop, xl.Tu_diem DESC;

@@ -60,12 +60,11 @@ BEGIN
     WHERE g.Hoc_ky = pHoc_ky AND g.Nam_hoc = pNam_hoc AND (pID_khoa IS NULL OR pID_khoa = 0 OR g.ID_khoa = pID_khoa)
     ORDER BY g.ID_gv, g.Ten_mon, g.Ten_lop;
 END$$
--- Pay per lecturer: hours times the entry's rates, weighted by the class and session coefficients
+-- Pay per lecturer: the amounts saved on the entries (Thanh_tien)
 CREATE PROCEDURE sp_gdThanhToanGiangDayGiangVien_Load(pHoc_ky INT, pNam_hoc VARCHAR(20), pID_khoa INT)
 BEGIN
     SELECT g.ID_gv, SUM(g.So_gio_LT) AS So_gio_LT, SUM(g.So_gio_TH) AS So_gio_TH, SUM(g.So_gio_phuc_vu_TH) AS So_gio_phuc_vu_TH,
-           SUM(ROUND(g.So_gio_LT * g.He_so_lop * g.He_so_ca * g.Don_gia + g.So_gio_TH * g.Don_gia_thuc_hanh
-               + g.So_gio_phuc_vu_TH * g.Don_gia_phuc_vu_thuc_hanh)) AS Thanh_tien
+           SUM(g.Thanh_tien) AS Thanh_tien
     FROM gdKeKhaiCongViecGiangDay g
     WHERE g.Hoc_ky = pHoc_ky AND g.Nam_hoc = pNam_hoc AND (pID_khoa IS NULL OR pID_khoa = 0 OR g.ID_khoa = pID_khoa)
     GROUP BY g.ID_gv ORDER BY g.ID_gv;

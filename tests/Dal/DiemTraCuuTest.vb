@@ -28,13 +28,15 @@ Public Class DiemTraCuuTest
         UDB.Execute("INSERT INTO svChungChiHocPhan (ID_chung_chi, ID_mon) VALUES (" & cc & ", " & mon & "), (" & cc & ", " & NewMon() & ")")
         Assert.Equal(2, dal.LoaLoaiChungChi_DSMon("", cc).Rows.Count)
         Assert.Equal(1, dal.LoaLoaiChungChi_DSMon(dt2.ToString(), cc).Rows.Count)
-        UDB.Execute("INSERT INTO svXepLoaiHocTap (ID_he, Xep_loai, Tu_diem, Den_diem) VALUES (" & prog(0) & ", N'Giỏi', 8, 10), (" & prog(0) & ", N'Khá', 6.5, 7.99)")
+        ' The ranking bands are on the 4-point scale
+        UDB.Execute("INSERT INTO svXepLoaiHocTap (ID_he, Xep_loai, Tu_diem, Den_diem) VALUES (" & prog(0) & ", N'Giỏi', 3.2, 3.59), (" & prog(0) & ", N'Khá', 2.5, 3.19)")
         Dim dtLop As Integer = IdOf("SELECT ID_dt FROM svLop WHERE ID_lop = " & lop)
-        UDB.Execute("INSERT INTO svDiemToanKhoa (ID_sv, ID_dt, TBCHT10) VALUES (" & sv & ", " & dtLop & ", 8.5)")
+        Dim sv2 As Integer = NewStudent(lop, "Bình")
+        UDB.Execute("INSERT INTO svDiemToanKhoa (ID_sv, ID_dt, TBCHT10, TBCHT4) VALUES (" & sv & ", " & dtLop & ", 8.5, 3.4), (" & sv2 & ", " & dtLop & ", 6.2, 2.6)")
         Dim pl As DataTable = dal.Load_PhanLoaiKetQuaHocTap(lop.ToString())
         Assert.Equal(1, CInt(pl.Select("Xep_loai = 'Giỏi'")(0)("So_sv")))
-        Assert.Equal(0, CInt(pl.Select("Xep_loai = 'Khá'")(0)("So_sv")))
-        UDB.Execute("DELETE FROM svDiemToanKhoa WHERE ID_sv = " & sv)
+        Assert.Equal(1, CInt(pl.Select("Xep_loai = 'Khá'")(0)("So_sv")))
+        UDB.Execute("DELETE FROM svDiemToanKhoa WHERE ID_sv IN (" & sv & ", " & sv2 & ")")
         UDB.Execute("DELETE FROM svXepLoaiHocTap WHERE ID_he = " & prog(0))
     End Sub
 End Class

@@ -25,12 +25,15 @@ Public Class KeKhaiCongViecGiangDayTest
         Assert.Equal(1, lt.Rows.Count)
         Assert.Equal(45.0, CDbl(lt.Rows(0)("So_gio_LT")))
         Assert.Equal(2, dal.TongHopGioGiangDayThucHanhKhoa(1, nam, 3).Rows.Count)
-        ' Pay uses the entry's rate: 30 theory hours at 100 000 for lecturer 7's first class.
+        ' Pay is the sum of the amounts saved on lecturer 7's entries (5 400 000 on 30 hours at 100 000; 1 500 000 without a rate).
         Dim upd As KeKhaiCongViecGiangDay = Entry(nam, 7, 100, 30, 0)
-        upd.Don_gia = 100000
+        upd.Don_gia = 100000 : upd.Thanh_tien = 5400000
         Assert.Equal(1, dal.Update_KeKhaiCongViecGiangDay(upd, id))
+        Dim upd2 As KeKhaiCongViecGiangDay = Entry(nam, 7, 101, 15, 10)
+        upd2.Thanh_tien = 1500000
+        Assert.Equal(1, dal.Update_KeKhaiCongViecGiangDay(upd2, dal.CheckExist_KeKhaiCongViecGiangDay(1, nam, 101, 1)))
         Dim pay As DataTable = dal.Load_ThanhToanGiangDayGiangVien(1, nam, 3)
-        Assert.Equal(3000000, CInt(pay.Select("ID_gv = 7")(0)("Thanh_tien")))
+        Assert.Equal(6900000, CInt(pay.Select("ID_gv = 7")(0)("Thanh_tien")))
         upd.So_tiet_TH = 5 : upd.So_nhom = 2 : upd.So_gio_TH = 5
         Assert.Equal(1, dal.Update_KeKhaiCongViecGiangDayThucHanh(upd, id))
         upd.So_gio_LT = 20 : upd.He_so_lop = 1.2
