@@ -2,7 +2,7 @@
 ' UDB, speaking to the MariaDB database that stands in for SQL Server (stubs/database). Stored
 ' procedures are bound by name, as SQL Server does: each caller parameter @X (or :X) goes to the
 ' procedure parameter pX, a parameter the caller leaves out gets NULL, and a name the procedure
-' lacks is an error.
+' lacks is an error. Text sent to a date parameter is read as SQL Server reads it (month/day/year).
 Imports System.Data.Common
 Imports MySqlConnector
 
@@ -14,6 +14,8 @@ Public Class UDB
     Private Shared mConnectionString As String = ""
     Private Shared mDBType As Integer = 0
     Private Shared ReadOnly mProcParams As New Dictionary(Of String, List(Of String))(StringComparer.OrdinalIgnoreCase)
+    ' "procedure.parameter" of every date/datetime procedure parameter read so far
+    Private Shared ReadOnly mDateParams As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
 
     Public Shared Sub SetConnectionString(ByVal sConnString As String)
         Dim builder As New MySqlConnectionStringBuilder(sConnString)
@@ -119,6 +121,9 @@ Public Class UDB
         For i As Integer = 0 To names.Count - 1
             Dim value As Object = Nothing
             If Not given.TryGetValue(names(i), value) Then value = DBNull.Value
+            If TypeOf value Is String AndAlso mDateParams.Contains(spName & "." & names(i)) Then
+                value = Date.Parse(CStr(value), Globalization.CultureInfo.InvariantCulture)
+            End If
             cmd.Parameters.AddWithValue("@p" & i, value)
             places.Add("@p" & i)
         Next
@@ -146,7 +151,7 @@ Public Class UDB
             Dim names As List(Of String) = Nothing
             If mProcParams.TryGetValue(spName, names) Then Return names
             names = New List(Of String)
-            Using cmd As New MySqlCommand("SELECT r.ROUTINE_NAME, p.PARAMETER_NAME FROM information_schema.ROUTINES r " &
+            Using cmd As New MySqlCommand("SELECT r.ROUTINE_NAME, p.PARAMETER_NAME, p.DATA_TYPE FROM information_schema.ROUTINES r " &
                     "LEFT JOIN information_schema.PARAMETERS p ON p.SPECIFIC_SCHEMA = r.ROUTINE_SCHEMA AND p.SPECIFIC_NAME = r.ROUTINE_NAME " &
                     "WHERE r.ROUTINE_SCHEMA = DATABASE() AND r.ROUTINE_TYPE = 'PROCEDURE' AND r.ROUTINE_NAME = @name ORDER BY p.ORDINAL_POSITION", conn)
                 cmd.Parameters.AddWithValue("@name", spName)
@@ -154,7 +159,9 @@ Public Class UDB
                     Dim found As Boolean = False
                     While reader.Read()
                         found = True
-                        If Not reader.IsDBNull(1) Then names.Add(reader.GetString(1))
+                        If reader.IsDBNull(1) Then Continue While
+                        names.Add(reader.GetString(1))
+                        If reader.GetString(2).StartsWith("date", StringComparison.OrdinalIgnoreCase) Then mDateParams.Add(spName & "." & reader.GetString(1))
                     End While
                     If Not found Then Throw New ArgumentException("Could not find stored procedure '" & spName & "'.")
                 End Using

@@ -4,7 +4,8 @@
 
 -- The "flat mark set": one row per mark fragment of a svDiem (its attendance, component, exam,
 -- practical, not-eligible and course-grade rows), each with that fragment's columns and NULL in the
--- others. A svDiem without fragments gets one row of NULLs (LEFT JOIN in the procedures below).
+-- others; an exam row also carries the course grade of its sitting. A svDiem without fragments gets one
+-- row of NULLs (LEFT JOIN in the procedures below).
 CREATE OR REPLACE VIEW vsvDiemManh AS
 SELECT ID_diem, ID_diem_kt, Lan_hoc_kt, Hoc_ky_kt, Nam_hoc_kt, Khong_thi_lan1, Ly_do_kt, Ky_hieu_khong_thi, Ghi_chu_kt, Duyet,
        NULL AS ID_diem_hp, NULL AS Lan_thi_hp, NULL AS Lan_hoc_hp, NULL AS Hoc_ky_hp, NULL AS Nam_hoc_hp, NULL AS TBCHP,
@@ -43,13 +44,14 @@ SELECT ID_diem, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL,
        NULL, NULL, NULL, NULL, NULL, NULL, NULL
 FROM svDiemThanhPhan
 UNION ALL
-SELECT ID_diem, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL,
-       NULL, NULL, NULL, NULL, NULL, NULL, Diem_chu, NULL, NULL, NULL, NULL, NULL,
+SELECT t.ID_diem, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL,
+       NULL, NULL, NULL, NULL, NULL, hp.TBCHP, IFNULL(hp.Diem_chu, t.Diem_chu), hp.Diem_so, NULL, NULL, NULL, hp.Ghi_chu_hp,
        NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL,
        NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL,
-       ID_diem_thi, Lan_thi, Diem_thi, TBCMH, Ghi_chu, Ghi_chu_khac, Locked, Lan_hoc_thi, Hoc_ky_thi, Nam_hoc_thi,
+       t.ID_diem_thi, t.Lan_thi, t.Diem_thi, t.TBCMH, t.Ghi_chu, t.Ghi_chu_khac, t.Locked, t.Lan_hoc_thi, t.Hoc_ky_thi, t.Nam_hoc_thi,
        NULL, NULL, NULL, NULL, NULL, NULL, NULL
-FROM svDiemThi
+FROM svDiemThi t
+LEFT JOIN svDiemHocPhan hp ON hp.ID_diem = t.ID_diem AND hp.Lan_thi_hp = t.Lan_thi AND hp.Lan_hoc_hp = t.Lan_hoc_thi
 UNION ALL
 SELECT ID_diem, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL,
        NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL,
@@ -59,16 +61,17 @@ SELECT ID_diem, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL,
        ID_diem_thuc_hanh, Lan_thi_thuc_hanh, Diem_thuc_hanh, Locked, Lan_hoc_thuc_hanh, Hoc_ky_thuc_hanh, Nam_hoc_thuc_hanh
 FROM svDiemThucHanh;
 
--- svDiem with its course attributes from the programme detail, joined to its fragments
+-- svDiem with its course attributes from the programme detail, joined to its fragments; every row of a
+-- mark carries its attendance and not-eligible rows (of its latest study)
 CREATE OR REPLACE VIEW vsvDiemTongHop AS
 SELECT d.ID_diem, d.ID_dv, d.ID_sv, d.ID_mon, d.ID_dt, d.Hoc_ky, d.Nam_hoc, d.Diem_thuong_mon, d.Locked AS Locked_diem,
        ct.Mon_thuc_hanh, ct.Mon_ly_thuyet_thuc_hanh, ct.Tong_so_tiet AS So_tiet, ct.Ly_thuyet, ct.Thuc_hanh,
        ct.So_hoc_trinh, ct.So_hoc_trinh_thuc_hanh,
-       f.ID_diem_kt, f.Lan_hoc_kt, f.Hoc_ky_kt, f.Nam_hoc_kt, f.Khong_thi_lan1, f.Ly_do_kt, f.Ky_hieu_khong_thi, f.Ghi_chu_kt, f.Duyet,
+       kt.ID_diem_kt, kt.Lan_hoc_kt, kt.Hoc_ky_kt, kt.Nam_hoc_kt, kt.Khong_thi_lan1, kt.Ly_do_kt, kt.Ky_hieu_khong_thi, kt.Ghi_chu_kt, kt.Duyet,
        f.ID_diem_hp, f.Lan_thi_hp, f.Lan_hoc_hp, f.Hoc_ky_hp, f.Nam_hoc_hp, f.TBCHP, f.Diem_chu, f.Diem_so, f.ID_diem_goc,
        f.Cong_thuc_tinh_diem, f.Du_lieu_tinh_diem, f.Ghi_chu_hp,
-       f.ID_diem_danh, f.Lan_hoc_dd, f.Hoc_ky_dd, f.Nam_hoc_dd, f.So_tiet_nghi, f.So_tiet_nghi_TH, f.Thieu_bai_thuc_hanh,
-       f.Khong_thi_lan, f.Ghi_chu_dd, f.Locked_dd,
+       dd.ID_diem_danh, dd.Lan_hoc_dd, dd.Hoc_ky_dd, dd.Nam_hoc_dd, dd.So_tiet_nghi, dd.So_tiet_nghi_TH, dd.Thieu_bai_thuc_hanh,
+       dd.Khong_thi_lan, dd.Ghi_chu AS Ghi_chu_dd, dd.Locked_dd,
        f.ID_diem_tp, f.ID_thanh_phan, f.Ty_le, f.Diem, f.Ly_do, f.Locked_tp, f.Lan_kiem_tra, f.Lan_hoc_TP, f.Hoc_ky_TP, f.Nam_hoc_TP,
        f.Nhom_thanh_phan, f.Ty_le_nhom,
        f.ID_diem_thi, f.Lan_thi, f.Diem_thi, f.TBCMH, f.Ghi_chu, f.Ghi_chu_khac, f.Locked_thi, f.Lan_hoc_thi, f.Hoc_ky_thi, f.Nam_hoc_thi,
@@ -76,7 +79,11 @@ SELECT d.ID_diem, d.ID_dv, d.ID_sv, d.ID_mon, d.ID_dt, d.Hoc_ky, d.Nam_hoc, d.Di
        f.Nam_hoc_thuc_hanh
 FROM svDiem d
 LEFT JOIN svChuongTrinhDaoTaoChiTiet ct ON ct.ID_dt = d.ID_dt AND ct.ID_mon = d.ID_mon
-LEFT JOIN vsvDiemManh f ON f.ID_diem = d.ID_diem;
+LEFT JOIN vsvDiemManh f ON f.ID_diem = d.ID_diem
+LEFT JOIN svDiemDanh dd ON dd.ID_diem_danh = (SELECT x.ID_diem_danh FROM svDiemDanh x WHERE x.ID_diem = d.ID_diem
+                                              ORDER BY x.Lan_hoc_dd DESC, x.ID_diem_danh DESC LIMIT 1)
+LEFT JOIN svDiemKhongThi kt ON kt.ID_diem_kt = (SELECT x.ID_diem_kt FROM svDiemKhongThi x WHERE x.ID_diem = d.ID_diem
+                                                ORDER BY x.Lan_hoc_kt DESC, x.ID_diem_kt DESC LIMIT 1);
 
 -- Students of a class list, with the columns the mark screens read
 CREATE OR REPLACE VIEW vsvSinhVienLop AS
@@ -155,7 +162,8 @@ END$$
 CREATE PROCEDURE sp_svDanhSachNganh2_Load_List(IN pID_dt INT)
 BEGIN
     SELECT v.ID_sv, v.Ma_sv, v.Ho_ten, v.HoTenOrder, v.Ngay_sinh, v.Gioi_tinh, v.ID_lop, v.Ten_lop, v.ID_dt, n2.ID_dt AS ID_dt2,
-           v.ID_he, v.ID_khoa, v.Ten_khoa, v.Khoa_hoc, 0 AS ID_lop_tc, '' AS Ten_lop_tc
+           v.ID_he, v.ID_khoa, v.Ten_khoa, v.Khoa_hoc, 0 AS ID_lop_tc, '' AS Ten_lop_tc, n2.Hoc_ky, n2.Nam_hoc, n2.So_QD, n2.Ngay_QD,
+           n2.Noi_dung, n2.Ngung_hoc, n2.Khoa_hoc2
     FROM svDanhSachNganh2 n2
     INNER JOIN vsvSinhVienLop v ON v.ID_sv = n2.ID_sv AND v.Active = 1
     WHERE n2.ID_dt = pID_dt AND n2.Ngung_hoc = 0 AND n2.Thoi_hoc = 0
@@ -164,14 +172,15 @@ END$$
 -- Candidates of an exam room
 CREATE PROCEDURE sp_svTochucThiChiTiet_Load_List(IN pID_thi INT, IN pID_phong_thi INT)
 BEGIN
-    SELECT tc.ID_thi, tc.ID_phong_thi, tc.Tui_so, tc.SBD, t.ID_mon, t.Hoc_ky, t.Nam_hoc, t.Lan_thi, t.Ngay_thi,
+    SELECT tc.ID_ds_thi, tc.ID_thi, tc.ID_phong_thi, tc.Tui_so, tc.So_bao_danh AS SBD, tc.So_bao_danh, tc.So_phach, tc.Ghi_chu_thi,
+           t.ID_mon, t.Hoc_ky, t.Nam_hoc, t.Lan_thi, t.Ngay_thi,
            v.ID_sv, v.Ma_sv, v.Ho_ten, v.HoTenOrder, v.Ngay_sinh, v.Gioi_tinh, v.ID_lop, v.Ten_lop, v.ID_dt, v.ID_dt2, v.ID_he,
            v.ID_khoa, v.Ten_khoa, v.Khoa_hoc
     FROM svToChucThiChiTiet tc
     INNER JOIN svToChucThi t ON t.ID_thi = tc.ID_thi
     INNER JOIN vsvSinhVienLop v ON v.ID_sv = tc.ID_sv AND v.Active = 1
     WHERE tc.ID_thi = pID_thi AND (IFNULL(pID_phong_thi, 0) = 0 OR tc.ID_phong_thi = pID_phong_thi)
-    ORDER BY tc.Tui_so, tc.SBD, v.HoTenOrder;
+    ORDER BY tc.Tui_so, tc.So_bao_danh, v.HoTenOrder;
 END$$
 -- Term and training system of a credit class (from its students' classes)
 CREATE PROCEDURE sp_tkbLopTinChi_Load_ThongTinLop(IN pID_lop_tc INT)

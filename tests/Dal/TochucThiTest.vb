@@ -35,6 +35,8 @@ Public Class TochucThiTest
             Assert.Equal(1, dal.Insert_TochucThiChiTiet(c))
         Next
         Assert.True(dal.CheckExist_svTochucThiChiTiet(thi, sv(0)))
+        Dim room1 As DataTable = dal.Load_DanhsachSinhVien_PhongThi(thi, phongThi)
+        Assert.Equal(New String() {"SBD0", "SBD1"}, room1.Select("", "SBD").Select(Function(r) r("SBD").ToString()).ToArray())
         Assert.Equal(2, dal.Load_Danhsach_SinhVien_MonThiTinChi_DaThi(mon, 2, nh, 0).Rows.Count)
         Assert.Equal(2, CInt(dal.Load_DanhsachTochucThi(2, nh, 0, prog(1)).Rows(0)("So_sv")))
         Assert.Equal(2, dal.Load_Danhsach_KeHoach_TochucThi(2, nh, lop.ToString()).Rows(0)("So_sv"))

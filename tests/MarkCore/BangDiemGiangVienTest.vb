@@ -33,16 +33,43 @@ Public Class BangDiemGiangVienTest
             sheet = New DiemMonHoc().Load_DanhSachBangDiem_GiangVien(data.ID_mon, ltc, 1, MarkCoreData.Nam_hoc, 1, 1, 1, 0)
             Dim first As StudentCredit = sheet.Data.First(Function(s) s.ID_sv = data.ID_sv(0))
             Assert.Equal(8.3, first.TBCBP)
+            ' The barred student still shows his absences and the bar, and keeps the bar on the next save.
+            Dim barred As StudentCredit = sheet.Data.First(Function(s) s.ID_sv = data.ID_sv(2))
+            Assert.Equal(New Integer?(10), barred.SoTietNghi)
+            Assert.NotEqual("", barred.Khong_du_dieu_kien_thi)
             first.Diem_thi = 7
+            sheet.Data.First(Function(s) s.ID_sv = data.ID_sv(1)).Diem_thi = 2
             request.Data = sheet.Data
             Assert.Equal("Lưu điểm thành công !", New DiemMonHoc().LuuBangDiem_GiangVien(request, 1, 1, "gv", True, 1))
             Assert.Equal(7.5, CDbl(data.CourseGrade(0, "TBCHP")))
             Assert.Equal("B", data.CourseGrade(0, "Diem_chu"))
+            Assert.Equal("K", MarkCoreData.Value("SELECT Ky_hieu_khong_thi FROM svDiemKhongThi kt JOIN svDiem d ON d.ID_diem = kt.ID_diem WHERE d.ID_sv = " & data.ID_sv(2)))
+            ' The resit sheet of this first-time class lists the failed student only.
+            Dim resit As ResponseStudentsCreditList = New DiemMonHoc().Load_DanhSachBangDiem_GiangVien(data.ID_mon, ltc, 1, MarkCoreData.Nam_hoc, 1, 2, 1, 0)
+            Assert.Equal(New Integer() {data.ID_sv(1)}, resit.Data.Select(Function(s) s.ID_sv).ToArray())
             ' The credit class's marks object sees the same grades.
             Dim students As DataTable = New DiemMonHoc().Load_DanhSachSinhVienLopTinChi_List(monTc, ltc)
             Dim grid As DataView = New DiemMonHoc(data.ID_he, 1, 1, MarkCoreData.Nam_hoc, data.ID_mon, monTc, ltc, students).Load_DanhSachDiemThi(1)
             grid.RowFilter = "ID_sv = " & data.ID_sv(0)
             Assert.Equal("B", grid(0)("Diem_chu").ToString())
+        Finally
+            data.Remove()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ApprovingNoAbsence_RemovesThatStudentsAttendanceRowOnly()
+        Dim data As New MarkCoreData()
+        Try
+            Dim dm As New DiemMonHoc()
+            Dim rows As String = "SELECT COUNT(*) FROM svDiemDanh dd JOIN svDiem d ON d.ID_diem = dd.ID_diem WHERE d.ID_sv = "
+            For i As Integer = 0 To 1
+                Assert.True(dm.DuyetDiemDanh_GiangVien(1, MarkCoreData.Nam_hoc, 1, data.ID_sv(i), data.ID_mon, data.ID_dt, 12, 0, 0, "gv"))
+            Next
+            Assert.Equal(12, CInt(MarkCoreData.Value("SELECT dd.So_tiet_nghi FROM svDiemDanh dd JOIN svDiem d ON d.ID_diem = dd.ID_diem WHERE d.ID_sv = " & data.ID_sv(0))))
+            Assert.True(dm.DuyetDiemDanh_GiangVien(1, MarkCoreData.Nam_hoc, 1, data.ID_sv(0), data.ID_mon, data.ID_dt, 0, 0, 0, "gv"))
+            Assert.Equal(0, CInt(MarkCoreData.Value(rows & data.ID_sv(0))))
+            Assert.Equal(1, CInt(MarkCoreData.Value(rows & data.ID_sv(1))))
         Finally
             data.Remove()
         End Try

@@ -38,6 +38,9 @@ Public Class TongHopHocPhiTest
             dt.DefaultView.RowFilter = "ID_sv = " & data.ID_sv(2)
             Assert.Equal(300000.0, CDbl(dt.DefaultView(0)("Thieu_thua_cuoi_cung")))
             Assert.Equal("1", dt.DefaultView(0)("Thoi_hoc"))
+            ' The whole-course debt as the graduation review asks for it, its dates sent as text.
+            Dim toanKhoa As DataTable = New DiemTongHop().TongHop_No_HocPhi_KinhPhiDT_ToanKhoa(data.ID_lop.ToString())
+            Assert.Equal(700000.0, CDbl(toanKhoa.Select("ID_sv = " & data.ID_sv(0))(0)("Thieu_thua")))
             ' Receipts dated outside the dates do not count.
             dt = New TongHopHocPhi_BLL().TongHop_No_HocPhi_KinhPhiDT_TrongKy(data.ID_he, data.ID_lop.ToString(), 2, MarkCoreData.Nam_hoc, 0, 1, 0, #3/1/2027#, #6/30/2027#)
             dt.DefaultView.RowFilter = "ID_sv = " & data.ID_sv(0)

@@ -41,6 +41,10 @@ Public Class XetHocBongTest
             Assert.Equal("XS", saved.Rows(0)("Ma_xep_loai"))
             Assert.Equal(3000000.0, CDbl(saved.Rows(0)("HB_HT")))
             Assert.Equal("GI", saved.Rows(1)("Ma_xep_loai"))
+            ' A quota that covers every eligible student saves them all.
+            hb.So_xuat_hb = 3
+            hb.XetDuyetHocBong(1, 1, MarkCoreData.Nam_hoc, hb.Load_DanhSachSinhVien_XetHocBong(1, 1, MarkCoreData.Nam_hoc, lop, False), lop.dsID_lop)
+            Assert.Equal(3, CInt(MarkCoreData.Value("SELECT COUNT(*) FROM svDanhSachHocBong WHERE Hoc_ky = 1 AND ID_sv IN (" & String.Join(",", data.ID_sv) & ")")))
         Finally
             Cleanup(data)
         End Try

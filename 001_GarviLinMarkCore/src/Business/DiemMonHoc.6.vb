@@ -141,7 +141,8 @@ Namespace Business
             End Try
             ' This runs after the Try block, so it also runs on an error. With Lan_hoc > 1, a
             ' resit keeps only retaking students and a first sitting drops them. With Lan_hoc = 1,
-            ' a resit keeps only students flagged Hoc_lai, and a first sitting keeps everyone.
+            ' a resit keeps only students flagged Thi_lai by Check_DiemThiLai, and a first sitting
+            ' keeps everyone.
             If Lan_hoc > 1 Then
                 If Lan_thi > 1 Then
                     Data.Data = Data.Data.Where(Function(p) p.Hoc_lai = True).Select(Function(s) s).ToList
@@ -150,7 +151,7 @@ Namespace Business
                 End If
             Else
                 If Lan_thi > 1 Then
-                    Data.Data = Data.Data.Where(Function(p) p.Hoc_lai = True).Select(Function(s) s).ToList
+                    Data.Data = Data.Data.Where(Function(p) p.Thi_lai = True).Select(Function(s) s).ToList
                 End If
             End If
             Return Data

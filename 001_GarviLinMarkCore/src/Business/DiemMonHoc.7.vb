@@ -359,9 +359,8 @@ Partial Public Class DiemMonHoc
                 End If
             Else
                 If ktraExistDiemDanh > 0 Then
-                    ' The value from CheckExist_DiemDanh is passed directly to Delete_DiemDanh as
-                    ' the row to remove.
-                    Delete_DiemDanh(ktraExistDiemDanh)
+                    ' CheckExist_DiemDanh returns a row count, so the row goes by the mark's key.
+                    Delete_DiemDanh(objDiem.ID_diem, Lan_hoc, Hoc_ky, Nam_hoc)
                 End If
             End If
             Return True

@@ -174,8 +174,9 @@ Namespace Business
                 End If
             Next
             ' The tie pass starts at the last accepted row and compares against the kept score
-            ' pair. It runs only if that row's scores equal the pair, and it ignores Ma_xep_loai.
-            If so_sv_cuoi > 0 Then
+            ' pair. It runs only when the loop stopped at a refused row (so the pair is that
+            ' row's), and only if the last accepted row's scores equal it; it ignores Ma_xep_loai.
+            If so_sv_cuoi > 0 AndAlso so_sv_cuoi < dvDanhSachHB.Count Then
                 If Lay_nhieu_hon Then
                     For j = so_sv_cuoi - 1 To dvDanhSachHB.Count - 1
                         If KiemTraSinhVienBangDiemNhau(dvDanhSachHB(j).Row, TBCHT, TongDiemRL) Then
