@@ -1,5 +1,7 @@
 -- MariaDB stand-in for the product's SQL Server database (not part of the product): the staff
 -- (hr*) data access procedures, second half (LichSuBanThan_DAL ... XetPhuCapThamNienNghe_DAL).
+-- A department list (ID_phong_ban_list) is a comma-separated string of ID_phong_ban values; NULL or ''
+-- means every department, as in 20_hr1.sql.
 -- Current salary and allowances of every staff member (QuanLyLuongVaPhuCap_DAL reads it as given inline SQL)
 CREATE OR REPLACE VIEW v_hrQuanLyLuongVaPhuCap AS
 SELECT h.ID_can_bo, h.Ma_can_bo, h.Ho_ten, h.ID_phong_ban, pb.Ten_phong_ban, h.ID_trang_thai_lam_viec,
