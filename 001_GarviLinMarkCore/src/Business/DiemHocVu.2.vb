@@ -48,8 +48,8 @@ Namespace Business
                 ' This is the same DefaultView object, so the condition appended below also
                 ' filters the view that is returned.
                 Dim dvThanhTich As DataView = dvKetQua
-                ' Nam_hoc is compared as text, so <= follows string order.
-                dvThanhTich.RowFilter = dvKetQua.RowFilter & " AND ((Hoc_ky>=" & Hoc_ky.ToString & " AND Nam_hoc='" & Nam_hoc & "') OR Nam_hoc<='" & Nam_hoc & "')"
+                ' Nam_hoc is compared as text, so < follows string order.
+                dvThanhTich.RowFilter = dvKetQua.RowFilter & " AND ((Hoc_ky>=" & Hoc_ky.ToString & " AND Nam_hoc='" & Nam_hoc & "') OR Nam_hoc<'" & Nam_hoc & "')"
                 Return dtbSinhvienKienTruc.DefaultView
             Catch ex As Exception
                 ' After the message the function returns Nothing.
