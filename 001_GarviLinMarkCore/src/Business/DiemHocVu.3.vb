@@ -134,6 +134,7 @@ Namespace Business
                 Dim drv As DanhSachXetDoAnKhoaLuan = New DanhSachXetDoAnKhoaLuan
                 Dim objDiemTongHopSinhVien As New DiemTongHopSinhVien
                 So_ky_da_hoc = 0
+                strNoHocPhan = ""
                 ' Reset per student, because the check at 148 and both eligibility tests read it.
                 So_mon_tieu_luan_da_dat_trong_chuong_trinh_dao_tao = 0
                 ' The filter is rebuilt for each student. ID_sv and ID_dt are inserted without
@@ -193,9 +194,9 @@ Namespace Business
 
                 If strNam_hoc_bat_dau <> "" And strNam_hoc_ket_thuc <> "" Then
                     ' Allowed years is the scoring year's first four characters minus the start
-                    ' year's. For example, years four apart give 4, and 8 terms at the next step.
+                    ' year's, plus one. For example, years four apart give 5, and 10 terms at the next step.
                     ' CInt throws if either prefix is not a number.
-                    So_nam_hoc_cho_phep = CInt(Left(strNam_hoc_ket_thuc, 4)) - CInt(Left(strNam_hoc_bat_dau, 4))
+                    So_nam_hoc_cho_phep = CInt(Left(strNam_hoc_ket_thuc, 4)) - CInt(Left(strNam_hoc_bat_dau, 4)) + 1
                 Else
                     ' If either year is missing, the allowance falls back to 1 year, which is 2
                     ' terms.
@@ -310,21 +311,21 @@ Namespace Business
                         strNoGiayTo = KiemTraNoGiayTo(drDanhSachXetTotNghiep("ID_sv").ToString, dtNoGiayTo)
                         If strNoGiayTo <> "" Then
                             dicKetQuaXet("Ket_qua_xet") = 0
-                            objDiemTongHopSinhVien.Danh_sach_hoc_phan_no = objDiemTongHopSinhVien.Danh_sach_hoc_phan_no & "; " & strNoGiayTo
+                            objDiemTongHopSinhVien.Danh_sach_hoc_phan_no_xet_luanvan = objDiemTongHopSinhVien.Danh_sach_hoc_phan_no_xet_luanvan & "; " & strNoGiayTo
                         End If
                     End If
                     If DieuKienThiTotNghiep.Khong_no_hoc_phi_thi_tot_nghiep Then
                         strNoHocPhi = KiemTraNoHocPhi(drDanhSachXetTotNghiep("ID_sv").ToString, dtNoHocPhi)
                         If strNoHocPhi <> "" Then
                             dicKetQuaXet("Ket_qua_xet") = 0
-                            objDiemTongHopSinhVien.Danh_sach_hoc_phan_no = objDiemTongHopSinhVien.Danh_sach_hoc_phan_no & "; " & strNoHocPhi
+                            objDiemTongHopSinhVien.Danh_sach_hoc_phan_no_xet_luanvan = objDiemTongHopSinhVien.Danh_sach_hoc_phan_no_xet_luanvan & "; " & strNoHocPhi
                         End If
                     End If
                     If DieuKienThiTotNghiep.Khong_no_khac_thi_tot_nghiep Then
                         strNoKhac = KiemTraNoKhac(drDanhSachXetTotNghiep("ID_sv").ToString, dtNoKhac)
                         If strNoKhac <> "" Then
                             dicKetQuaXet("Ket_qua_xet") = 0
-                            objDiemTongHopSinhVien.Danh_sach_hoc_phan_no = objDiemTongHopSinhVien.Danh_sach_hoc_phan_no & "; " & strNoKhac
+                            objDiemTongHopSinhVien.Danh_sach_hoc_phan_no_xet_luanvan = objDiemTongHopSinhVien.Danh_sach_hoc_phan_no_xet_luanvan & "; " & strNoKhac
                         End If
                     End If
 
@@ -336,7 +337,7 @@ Namespace Business
 
                             dicKetQuaXet("Ket_qua_xet") = 0
 
-                            objDiemTongHopSinhVien.Danh_sach_hoc_phan_no = objDiemTongHopSinhVien.Danh_sach_hoc_phan_no & "; Đã quá thời gian học theo quy định CTĐT tối đa là " & So_ky_da_hoc.ToString & " kỳ"
+                            objDiemTongHopSinhVien.Danh_sach_hoc_phan_no_xet_luanvan = objDiemTongHopSinhVien.Danh_sach_hoc_phan_no_xet_luanvan & "; Đã quá thời gian học theo quy định CTĐT tối đa là " & So_ky_da_hoc.ToString & " kỳ"
                         End If
                     End If
 
@@ -349,7 +350,8 @@ Namespace Business
                     If dicKetQuaXet("Ket_qua_xet") = 2 Then
                         Insert_DanhSachThiTotNghiep(drv)
                     Else
-                        drv.Ly_do = objDiemTongHopSinhVien.Danh_sach_hoc_phan_no_xet_luanvan & "; " & strNoLuanVan
+                        drv.Ly_do = objDiemTongHopSinhVien.Danh_sach_hoc_phan_no_xet_luanvan
+                        If strNoHocPhan <> "" Then drv.Ly_do = drv.Ly_do & "; " & strNoHocPhan
                         Insert_DanhSachNoTotNghiep(drv)
                     End If
 
@@ -378,6 +380,7 @@ Namespace Business
                 drv.TBCHT10 = dr("TBCHT10")
                 drv.ID_xep_loai10 = dr("ID_xep_loai10")
                 drv.TBCHT4 = dr("TBCHT4")
+                drv.ID_xep_loai4 = dr("ID_xep_loai4")
                 drv.Dieu_kien_xet = dr("Dieu_kien_xet")
                 drv.Du_lieu_xet = dr("Du_lieu_xet")
                 drv.Ghi_chu = "Người dùng chuyển từ thi tốt nghiệp sang làm đồ án/khóa luận"
@@ -405,6 +408,7 @@ Namespace Business
                 drv.TBCHT10 = dr("TBCHT10")
                 drv.ID_xep_loai10 = dr("ID_xep_loai10")
                 drv.TBCHT4 = dr("TBCHT4")
+                drv.ID_xep_loai4 = dr("ID_xep_loai4")
                 drv.Dieu_kien_xet = dr("Dieu_kien_xet")
                 drv.Du_lieu_xet = dr("Du_lieu_xet")
                 drv.Ghi_chu = "Người dùng chuyển từ làm đồ án/khóa luận sang thi tốt nghiệp"
