@@ -199,9 +199,9 @@ Namespace Business
                     ' passed in.
                     If Don_vi_su_dung = "CDYTHT" AndAlso objDiemSV.So_lan_thi_lai_mon_tot_nghiep_ha_xep_loai > 0 AndAlso (QC.Quy_che = 41 Or QC.Quy_che = 42) Then
                         If objDiemSV.So_lan_thi_lai_mon_tot_nghiep_ha_xep_loai = 1 Then
-                            objXepHang10 = XepHangTotNghiepThang10LoaiKha(objTotNghiep.TBCHT_Tot_nghiep, objXepHang10, 3)
+                            objXepHang10 = XepHangTotNghiepThang10LoaiKha(objTotNghiep.TBCHT_Tot_nghiep10, objXepHang10, 3)
                         Else
-                            objXepHang10 = XepHangTotNghiepThang10LoaiTrungBinh(objTotNghiep.TBCHT_Tot_nghiep, objXepHang10, 5)
+                            objXepHang10 = XepHangTotNghiepThang10LoaiTrungBinh(objTotNghiep.TBCHT_Tot_nghiep10, objXepHang10, 5)
                         End If
                     End If
                     ' Applies under QC.Quy_che 91 or 92 with graduation-subject downgrading
@@ -210,13 +210,13 @@ Namespace Business
                     ' saved as Ly_do.
                     If objDiemSV.So_lan_thi_lai_mon_tot_nghiep_ha_xep_loai > 0 AndAlso QC.Ha_bac_tot_nghiep_mon_tot_nghiep = 1 AndAlso (QC.Quy_che = 91 Or QC.Quy_che = 92) Then
                         If objDiemSV.So_lan_thi_lai_mon_tot_nghiep_ha_xep_loai = 1 Then
-                            objXepHang10 = XepHangTotNghiepThang10LoaiKha(objTotNghiep.TBCHT_Tot_nghiep, objXepHang10, QC.Ha_bac_tot_nghiep_no01_mon_tot_nghiep)
+                            objXepHang10 = XepHangTotNghiepThang10LoaiKha(objTotNghiep.TBCHT_Tot_nghiep10, objXepHang10, QC.Ha_bac_tot_nghiep_no01_mon_tot_nghiep)
                             objXepHang10.Ghi_chu = "Hạ bậc tốt nghiệp áp dụng Có 01 môn thi tốt nghiệp phải thi lại một lần thì xếp loại tốt nghiệp cao nhất là loại khá"
                         ElseIf objDiemSV.So_lan_thi_lai_mon_tot_nghiep_ha_xep_loai = 2 Then
-                            objXepHang10 = XepHangTotNghiepThang10LoaiTrungBinhKha(objTotNghiep.TBCHT_Tot_nghiep, objXepHang10, QC.Ha_bac_tot_nghiep_no02_mon_tot_nghiep)
+                            objXepHang10 = XepHangTotNghiepThang10LoaiTrungBinhKha(objTotNghiep.TBCHT_Tot_nghiep10, objXepHang10, QC.Ha_bac_tot_nghiep_no02_mon_tot_nghiep)
                             objXepHang10.Ghi_chu = "Hạ bậc tốt nghiệp áp dụng Có 02 môn thi tốt nghiệp phải thi lại một lần hoặc có một môn thi tốt nghiệp phải thi lại hai lần hoặc bảo vệ lại chuyên đề, khóa luận tốt nghiệp thì xếp loại tốt nghiệp cao nhất là trung bình khá"
                         Else
-                            objXepHang10 = XepHangTotNghiepThang10LoaiTrungBinh(objTotNghiep.TBCHT_Tot_nghiep, objXepHang10, QC.Ha_bac_tot_nghiep_no03_mon_tot_nghiep)
+                            objXepHang10 = XepHangTotNghiepThang10LoaiTrungBinh(objTotNghiep.TBCHT_Tot_nghiep10, objXepHang10, QC.Ha_bac_tot_nghiep_no03_mon_tot_nghiep)
                             objXepHang10.Ghi_chu = "Hạ bậc tốt nghiệp áp dụng Có lớn hơn 2 môn thi tốt nghiệp phải thi lại một lần hoặc có một môn thi tốt nghiệp phải thi lại hai lần hoặc bảo vệ lại chuyên đề, khóa luận tốt nghiệp thì xếp loại tốt nghiệp cao nhất là trung bình khá"
                         End If
                     End If
