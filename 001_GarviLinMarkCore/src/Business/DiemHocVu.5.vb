@@ -138,7 +138,7 @@ Namespace Business
 
                 ' For DHKTNA, a student with no semester data is warned as if the semester average
                 ' were 0.
-                If DiemTongHopHocKy.Count = 0 AndAlso Don_vi_su_dung = "DHKTNA" Then
+                If DiemTongHopHocKy.Count = 0 AndAlso Don_vi_su_dung = "DHKTNA" AndAlso QC.KyBatKy_TBCTL > 0 Then
                     sCBKy = "Điểm TBC là 0 đạt dưới " & QC.KyBatKy_TBCTL.ToString & " đối với các học kỳ tiếp theo"
                 End If
                 XetCanhBaoData.Add("KyDau_TBCTL", QC.KyDau_TBCTL)
@@ -268,7 +268,7 @@ Namespace Business
                 Case "DHLDXH"
                     ' For DHLDXH, this message replaces the general consecutive-warning message
                     ' and names the semesters involved.
-                    If So_lan_canh_bao_lien_tiep >= QC.Canh_bao_lien_tiep Then
+                    If QC.Canh_bao_lien_tiep > 0 AndAlso So_lan_canh_bao_lien_tiep >= QC.Canh_bao_lien_tiep Then
                         LyDoTemp1 = "Sinh viên bị buộc thôi học vì " & QC.Canh_bao_lien_tiep.ToString & " lần cảnh báo liên tiếp " & Ky_canh_bao_lien_tiep
                     End If
 
@@ -310,7 +310,7 @@ Namespace Business
             If LyDo <> "" Then LyDo = Left(LyDo, LyDo.Length - 2)
 
             'Dữ liệu sẽ trả về
-            dataCanhbao.Add("So_lan_canh_bao_quy_che", So_lan_canh_bao)
+            dataCanhbao.Add("So_lan_canh_bao_quy_che", QC.So_lan_canh_bao)
             BuocThoihoc.Add("Ly_do", LyDo)
             BuocThoihoc.Add("Du_lieu_xet", ConvertDulieu(dataCanhbao))
 
