@@ -323,6 +323,10 @@ Namespace Business
                 Ket_qua += Ket_qua_thoi_hoc_TBCHT_Khoa + "; "
             End If
 
+            If (Ket_qua_thoi_hoc_so_ky_hoc <> "") Then
+                Ket_qua += Ket_qua_thoi_hoc_so_ky_hoc + "; "
+            End If
+
             ' A dismissal reason outranks any suspension reason, so status 2 is returned even when
             ' suspension reasons were also found. Status 1 is used only when the dismissal list is
             ' empty. With neither list filled the student gets status 0 with empty content.
