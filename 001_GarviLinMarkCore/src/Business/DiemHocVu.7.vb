@@ -198,12 +198,12 @@ Namespace Business
                 Du_lieu.Add("TBCHT4_mon_chuyen_nganh", objDiemTHSV.TBCHT4_mon_chuyen_nganh.ToString)
             End If
             If DieuKienDoAnKhoaLuan.Tong_so_tin_chi_duoc_no_do_an_khoa_luan > 0 Then
-                If objDiemTHSV.Tong_so_tin_chi_no + Tong_so_tin_chi_chua_hoc < DieuKienDoAnKhoaLuan.Tong_so_tin_chi_duoc_no_do_an_khoa_luan Then Dieu_kien_dat = False
+                If objDiemTHSV.Tong_so_tin_chi_no + Tong_so_tin_chi_chua_hoc > DieuKienDoAnKhoaLuan.Tong_so_tin_chi_duoc_no_do_an_khoa_luan Then Dieu_kien_dat = False
                 Dieu_kien_xet &= "Tong_so_tin_chi_duoc_no_do_an_khoa_luan<=" & DieuKienDoAnKhoaLuan.Tong_so_tin_chi_duoc_no_do_an_khoa_luan.ToString & "; "
                 Du_lieu.Add("Tong_so_tin_chi_duoc_no_do_an_khoa_luan", objDiemTHSV.Tong_so_tin_chi_no.ToString)
             End If
             If DieuKienDoAnKhoaLuan.Tong_so_tin_chi_duoc_no_chuyen_nganh_do_an_khoa_luan > 0 Then
-                If objDiemTHSV.Tong_so_tin_chi_no_chuyen_nganh < DieuKienDoAnKhoaLuan.Tong_so_tin_chi_duoc_no_chuyen_nganh_do_an_khoa_luan Then Dieu_kien_dat = False
+                If objDiemTHSV.Tong_so_tin_chi_no_chuyen_nganh > DieuKienDoAnKhoaLuan.Tong_so_tin_chi_duoc_no_chuyen_nganh_do_an_khoa_luan Then Dieu_kien_dat = False
                 Dieu_kien_xet &= "Tong_so_tin_chi_duoc_no_chuyen_nganh_do_an_khoa_luan<=" & DieuKienDoAnKhoaLuan.Tong_so_tin_chi_duoc_no_chuyen_nganh_do_an_khoa_luan.ToString & "; "
                 Du_lieu.Add("Tong_so_tin_chi_duoc_no_chuyen_nganh_do_an_khoa_luan", objDiemTHSV.Tong_so_tin_chi_no_chuyen_nganh.ToString)
             End If
@@ -273,12 +273,12 @@ Namespace Business
                 Du_lieu.Add("TBCHT4", objDiemTHSV.TBCHT4.ToString)
             End If
             If DieuKienThiTotNghiep.Tong_so_tin_chi_duoc_no_thi_tot_nghiep > 0 Then
-                If objDiemTHSV.Tong_so_tin_chi_no + Tong_so_tin_chi_chua_hoc < DieuKienThiTotNghiep.Tong_so_tin_chi_duoc_no_thi_tot_nghiep Then Dieu_kien_dat = False
+                If objDiemTHSV.Tong_so_tin_chi_no + Tong_so_tin_chi_chua_hoc > DieuKienThiTotNghiep.Tong_so_tin_chi_duoc_no_thi_tot_nghiep Then Dieu_kien_dat = False
                 Dieu_kien_xet &= "Tong_so_tin_chi_duoc_no_thi_tot_nghiep<=" & DieuKienThiTotNghiep.Tong_so_tin_chi_duoc_no_thi_tot_nghiep.ToString & "; "
                 Du_lieu.Add("Tong_so_tin_chi_duoc_no_thi_tot_nghiep", objDiemTHSV.Tong_so_tin_chi_no.ToString)
             End If
             If DieuKienThiTotNghiep.Tong_so_tin_chi_duoc_no_chuyen_nganh_thi_tot_nghiep > 0 Then
-                If objDiemTHSV.Tong_so_tin_chi_no_chuyen_nganh < DieuKienThiTotNghiep.Tong_so_tin_chi_duoc_no_chuyen_nganh_thi_tot_nghiep Then Dieu_kien_dat = False
+                If objDiemTHSV.Tong_so_tin_chi_no_chuyen_nganh > DieuKienThiTotNghiep.Tong_so_tin_chi_duoc_no_chuyen_nganh_thi_tot_nghiep Then Dieu_kien_dat = False
                 Dieu_kien_xet &= "Tong_so_tin_chi_duoc_no_chuyen_nganh_thi_tot_nghiep<=" & DieuKienThiTotNghiep.Tong_so_tin_chi_duoc_no_chuyen_nganh_thi_tot_nghiep.ToString & "; "
                 Du_lieu.Add("Tong_so_tin_chi_duoc_no_chuyen_nganh_thi_tot_nghiep", objDiemTHSV.Tong_so_tin_chi_no_chuyen_nganh.ToString)
             End If
@@ -320,6 +320,7 @@ Namespace Business
                 ' as back to back across a year boundary.
                 ky_lien_tiep = Right(dvCanhBao(0)("Nam_hoc").ToString, 4) + CInt(dvCanhBao(0)("Hoc_ky"))
                 dem_canh_bao_lien_tiep = 1
+                If CDbl(dvCanhBao(0)("TBC_ky_xet").ToString) = 0 Then Dem_diem_hoc_ky_khong += 1
             End If
             ' Row 0 is handled before the loop and starts the run at 1, so the loop starts at row
             ' 1. An empty or single-row view leaves the consecutive count at 0 or 1.
@@ -346,8 +347,8 @@ Namespace Business
                 End If
                 Nam_hoc = dvCanhBao(i)("Nam_hoc").ToString
                 ky_lien_tiep = Right(dvCanhBao(i)("Nam_hoc").ToString, 4) + CInt(dvCanhBao(i)("Hoc_ky"))
-                ' A term average of 0 is counted separately. Row 0 goes through the block above
-                ' and is not tested here.
+                ' A term average of 0 is counted separately. Row 0 is tested in the block above
+                ' before the loop.
                 If CDbl(dvCanhBao(i)("TBC_ky_xet").ToString) = 0 Then Dem_diem_hoc_ky_khong += 1
             Next
             ' The last run never reaches the reset branch, so it is compared with the maximum
