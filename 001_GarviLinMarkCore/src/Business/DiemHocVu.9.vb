@@ -306,7 +306,7 @@ Partial Public Class DiemHocVu
             End If
         Next
         If mDon_vi_su_dung = "DHLDXH" Then
-            dtCTDT.DefaultView.RowFilter = "Nhom_tu_chon>0"
+            dtCTDT.DefaultView.RowFilter = "Nhom_tu_chon>0 AND ID_dt=" & ID_dt.ToString
             ' ToTable with distinct True gives one row per distinct pair of group and required
             ' count. A group listed with two different counts is therefore checked twice.
             dtNhomTuChon = dtCTDT.DefaultView.ToTable(True, "Nhom_tu_chon", "So_mon_tu_chon")
