@@ -92,7 +92,7 @@ Namespace Business
                     Dim Nam_hoc_xet_ky As String = Nam_hoc
                     Dim So_nam_dao_tao As Integer
                     Dim Hoc_ky_hien_tai As Integer
-                    If Nam_hoc_xet_ky <> "" And Nam_hoc_xet_ky <> "" Then
+                    If Nam_hoc_dau <> "" And Nam_hoc_xet_ky <> "" Then
 
                         'Kiểm tra xem năm cuối là 0 hay "", thì lấy năm hiện tại trong khóa đào tạo
                         So_nam_dao_tao = CInt(Left(Nam_hoc_xet_ky, 4)) - CInt(Left(Nam_hoc_dau, 4)) + 1
@@ -232,7 +232,7 @@ Namespace Business
                 Nam_hoc_cuoi = drSV("Nam_hoc_cuoi").ToString
                 If Nam_hoc_dau <> "" And Nam_hoc_cuoi <> "" Then
                     'Kiểm tra xem năm cuối là 0 hay "", thì lấy năm hiện tại trong khóa đào tạo
-                    So_nam_dao_tao = CInt(Left(Nam_hoc_cuoi, 4)) - CInt(Left(Nam_hoc_dau, 4))
+                    So_nam_dao_tao = CInt(Left(Nam_hoc_cuoi, 4)) - CInt(Left(Nam_hoc_dau, 4)) + 1
                 Else
                     So_nam_dao_tao = 1
                 End If
@@ -279,12 +279,13 @@ Namespace Business
                 Nam_hoc_dau = drSV("Nam_hoc_dau").ToString
                 Nam_hoc_cuoi = drSV("Nam_hoc_cuoi").ToString
                 ' So_nam_dao_tao is declared outside the loop. When either year label is four
-                ' characters or shorter, it keeps the previous student's value, or 0 for the first
-                ' student.
+                ' characters or shorter, it is taken as 1.
                 Select Case Nam_hoc_dau.Length > 4 And Nam_hoc.Length > 4
                     Case True
                         'Kiểm tra xem năm cuối là 0 hay "", thì lấy năm hiện tại trong khóa đào tạo
                         So_nam_dao_tao = CInt(Left(Nam_hoc, 4)) - CInt(Left(Nam_hoc_dau, 4)) + 1
+                    Case Else
+                        So_nam_dao_tao = 1
                 End Select
                 Dim So_ky_da_hoc As Integer = So_nam_dao_tao * 2
                 If drSV("Hoc_ky_max").ToString <> "" AndAlso drSV("Hoc_ky_max").ToString = "1" Then
@@ -385,7 +386,7 @@ Namespace Business
                 Dim dvSV_Nganh2 As DataView = dtSV_Nganh2.DefaultView
                 ' The term condition is appended to the base filter set just above. It therefore
                 ' must run after that line.
-                dvSV_Nganh2.RowFilter &= " AND ((Hoc_ky>=" & Hoc_ky.ToString & " AND Nam_hoc='" & Nam_hoc & "') OR Nam_hoc<='" & Nam_hoc & "')"
+                dvSV_Nganh2.RowFilter &= " AND ((Hoc_ky>=" & Hoc_ky.ToString & " AND Nam_hoc='" & Nam_hoc & "') OR Nam_hoc<'" & Nam_hoc & "')"
                 Return dtSV_Nganh2.DefaultView
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -439,7 +440,7 @@ Namespace Business
                 dtSV_Nganh2.DefaultView.RowFilter = "Ngung_hoc=0 AND Thoi_Hoc=0"
 
                 Dim dvSV_Nganh2 As DataView = dtSV_Nganh2.DefaultView
-                dvSV_Nganh2.RowFilter &= " AND ((Hoc_ky>=" & Hoc_ky.ToString & " AND Nam_hoc='" & Nam_hoc & "') OR Nam_hoc<='" & Nam_hoc & "')"
+                dvSV_Nganh2.RowFilter &= " AND ((Hoc_ky>=" & Hoc_ky.ToString & " AND Nam_hoc='" & Nam_hoc & "') OR Nam_hoc<'" & Nam_hoc & "')"
                 Return dtSV_Nganh2.DefaultView
             Catch ex As Exception
                 MsgBox(ex.Message)
