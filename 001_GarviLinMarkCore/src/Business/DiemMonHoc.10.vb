@@ -20,7 +20,7 @@ Partial Public Class DiemMonHoc
             Dim Ty_le_nghi As Double
             Dim Diem_qua_trinh, Diem_thanh_phan, Diem_chuyen_can, Diem_qua_trinh_TH, TB_tong_cac_diem_TP, tb_tong_cac_diem_TP_TH As Double
             Dim Du_diem_thanh_phan As Boolean
-            Dim So_bai_diem_qua_trinh_kem, So_bai_kiem_tra_kem, So_bai_kiem_tra_TP_TH, So_tiet_nghi_TH_NGuyen As Integer
+            Dim So_bai_diem_qua_trinh_kem, So_bai_kiem_tra_kem, So_bai_kiem_tra_TP_TH, So_tiet_nghi_TH_NGuyen, So_bai_thanh_phan As Integer
             Dim Lydo_Le_thi As String
             Dim chuoi_diem_thanh_phan As String
 
@@ -60,7 +60,12 @@ Partial Public Class DiemMonHoc
                 If objDiem.dsDiemDanh(0).So_tiet_nghi > 0 And (objDiem.So_tiet_ly_thuyet > 0 Or objDiem.So_tiet_thuc_hanh > 0) Then
                     Select Case mDon_vi_su_dung
                         Case "CDHH1"
-                            So_tiet_nghi_lt = RoundUp(objDiem.dsDiemDanh(0).So_tiet_nghi / objDiem.So_tiet_ly_thuyet * 100, 2)
+                            If objDiem.So_tiet_ly_thuyet > 0 Then
+                                So_tiet_nghi_lt = RoundUp(objDiem.dsDiemDanh(0).So_tiet_nghi / objDiem.So_tiet_ly_thuyet * 100, 2)
+                            Else
+                                ' Without theory periods the absence is measured against all periods.
+                                So_tiet_nghi_lt = RoundUp(objDiem.dsDiemDanh(0).So_tiet_nghi / (objDiem.So_tiet_ly_thuyet + objDiem.So_tiet_thuc_hanh) * 100, 2)
+                            End If
                         Case "CDDTWHD", "CDCDKT"
                             So_tiet_nghi_lt = RoundUp(objDiem.dsDiemDanh(0).So_tiet_nghi / objDiem.So_tiet * 100, 2)
                         Case Else
@@ -94,11 +99,13 @@ Partial Public Class DiemMonHoc
                     If mCong_thuc_tinh_diem_TBCHP <> "" AndAlso mCong_thuc_tinh_diem_TBCHP.Length > 1 Then
                         If mCong_thuc_tinh_diem_TBCHP.Contains(dsThanhPhan(i).Ky_hieu) Then
                             Diem_qua_trinh = objDiem.dsDiemThanhPhan.Diem_max(dsThanhPhan(i).ID_thanh_phan)
+                            So_bai_thanh_phan += 1
                         Else
                             Diem_qua_trinh = -1
                         End If
                     Else
                         Diem_qua_trinh = objDiem.dsDiemThanhPhan.Diem_max(dsThanhPhan(i).ID_thanh_phan)
+                        So_bai_thanh_phan += 1
                     End If
 
                     ' Negative scores, including the -1 set above, are left out of every count,
@@ -151,7 +158,7 @@ Partial Public Class DiemMonHoc
                 ' B: 8".
                 chuoi_diem_thanh_phan = Left(chuoi_diem_thanh_phan, chuoi_diem_thanh_phan.Length - 2)
             End If
-            If So_bai_kiem_tra > 0 And So_bai_kiem_tra < So_bai_diem_qua_trinh_kem Then
+            If So_bai_kiem_tra > 0 And So_bai_kiem_tra < So_bai_thanh_phan Then
                 Du_diem_thanh_phan = QC.Du_diem_thanh_phan
             End If
 
@@ -263,7 +270,7 @@ Partial Public Class DiemMonHoc
                         If Khong_thi_lan1 = False Then
                             If So_bai_kiem_tra > 0 Then
 
-                                If Diem_chuyen_can < 5 Or Co_diem_khong Then
+                                If (Loc_thi And Diem_chuyen_can < 5) Or Co_diem_khong Then
                                     Khong_thi_lan1 = True
                                 End If
                             End If
@@ -370,7 +377,7 @@ Partial Public Class DiemMonHoc
                             value = objDiemThanhPhan.Diem_max(dsThanhPhan(j).ID_thanh_phan)
                             value = objDiemThanhPhan.Diem_max(dsThanhPhan(j).ID_thanh_phan)
                             If value >= 0 Then
-                                Ty_le_TP_Nhom = Ty_le_TP_Nhom & "TyleTP" & Ky_hieu_TP & "+"
+                                If QC.Tinh_diem_chuyen_can = 1 OrElse dsThanhPhan(j).Chuyen_can = False Then Ty_le_TP_Nhom = Ty_le_TP_Nhom & "TyleTP" & Ky_hieu_TP & "+"
                                 If QC.Tinh_diem_chuyen_can = 1 Then
 
                                     PTTP_Nhom = PTTP_Nhom & Ky_hieu_TP & "*TyleTP" & Ky_hieu_TP & "+"
@@ -393,8 +400,8 @@ Partial Public Class DiemMonHoc
                 Next
                 ' Here Diem_thanh_phan accumulates group weights, not scores. It becomes
                 ' TongTyleNhom.
-                Diem_thanh_phan = Diem_thanh_phan + CDbl(kvp.Value)
                 If PTTP_Nhom <> "" Then
+                    Diem_thanh_phan = Diem_thanh_phan + CDbl(kvp.Value)
                     PTTP_Nhom = Left(PTTP_Nhom, PTTP_Nhom.Length - 1)
                     Ty_le_TP_Nhom = Left(Ty_le_TP_Nhom, Ty_le_TP_Nhom.Length - 1)
                     PTTP_Nhom = "(" & PTTP_Nhom & ")/(" & Ty_le_TP_Nhom & ")"
