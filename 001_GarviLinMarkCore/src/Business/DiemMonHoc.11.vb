@@ -155,6 +155,7 @@ Partial Public Class DiemMonHoc
             End If
         Else
             dsHeSoBienTapDuLieuDiem_.Add("TongTyleNhom", TongTyleNhom)
+            dsHeSoBienTapDuLieuDiem_.Add("TongTyleTP", TongtyleThanhPhan)
             If TongTyleNhom > 0 And Formula_CT_Diem_TK <> "" Then
                 Cong_thuc_tren_excel = "(" & Formula_CT_Diem_TK & ")/TongTyleNhom"
             End If
@@ -254,7 +255,7 @@ Partial Public Class DiemMonHoc
             ' score by practical credits. For example, with 3 credits of which 1 is practical:
             ' (X*2 + TH*1)/3.
             Cong_thuc_tinh_diem_ly_thuyet = "((" & TBC_Thi_Can_gui & ")*So_hoc_trinh_ly_thuyet+DiemThiTH*So_hoc_trinh_thuc_hanh)/So_hoc_trinh"
-            Cong_thuc_tinh_diem_co_tp = "(" & Cong_thuc_tren_excel & "*TBCBP_he_so+TBCDiemThi*Thi_he_so)/(TBCBP_he_so+Thi_he_so)"
+            Cong_thuc_tinh_diem_co_tp = "(" & If(Cong_thuc_tren_excel <> "", Cong_thuc_tren_excel, "TBCBP") & "*TBCBP_he_so+TBCDiemThi*Thi_he_so)/(TBCBP_he_so+Thi_he_so)"
             Cong_thuc_tinh_diem_khong_co_tp = "(TBCBP*TBCBP_he_so+TBCDiemThi*Thi_he_so)/(TBCBP_he_so+Thi_he_so)"
             If Me.mDon_vi_su_dung = "CDASEAN" Then
                 Cong_thuc_tinh_diem_khong_co_tp = "((" & Cong_thuc_tren_excel & "+DiemThiTH)/2*TBCBP_he_so+DiemThiLT*Thi_he_so)/(TBCBP_he_so+Thi_he_so)"
@@ -293,7 +294,7 @@ Partial Public Class DiemMonHoc
             dsHeSoBienTapDuLieuDiem_.Add("DiemThiLT", DiemThiLT)
             If QC.Tinh_theo_ty_le_thanh_phan = 1 Then Cong_thuc_tinh_diem_ly_thuyet = "(" & Formula_TP & "+DiemThiLT*TyleThiLT)/100" Else Cong_thuc_tinh_diem_ly_thuyet = "(" & Formula_CT_Diem_TK & "+DiemThiLT*TyleThiLT)/100"
             Cong_thuc_tinh_diem_co_tp = "(TBCBP*TBCBP_he_so+DiemThiLT*Thi_he_so)/(TBCBP_he_so + Thi_he_so)"
-            Cong_thuc_tinh_diem_khong_co_tp = "((" & Formula_TP & ")*TBCBP_he_so+DiemThiLT*Thi_he_so)/(TongTyleTP*TBCBP_he_so+Thi_he_so)"
+            Cong_thuc_tinh_diem_khong_co_tp = "((" & If(Formula_TP <> "", Formula_TP, "0") & ")*TBCBP_he_so+DiemThiLT*Thi_he_so)/(TongTyleTP*TBCBP_he_so+Thi_he_so)"
 
             If DiemThiLT >= 0 Then
 
@@ -434,7 +435,7 @@ Partial Public Class DiemMonHoc
 
         ' Marks entered out of 100 are brought to the 10-point scale before rounding, so 85
         ' becomes 8.5.
-        If Thang_nhap_diem = 100 Then TBCHP = TBCHP / 10
+        If Thang_nhap_diem = 100 AndAlso TBCHP <> -1 Then TBCHP = TBCHP / 10
 
         ' Graduation rounding wins over quarter-point rounding, which wins over the normal
         ' rounding.
