@@ -108,11 +108,13 @@ Namespace Business
             Dim str_rowfilter As String
             ' A scale applies when the year lies in Tu_nam_hoc..Den_nam_hoc with the term inside
             ' Tu_hoc_ky..Den_hoc_ky, or when it began in an earlier year and Den_hoc_ky is not
-            ' before the term, or when the year lies strictly inside the range. Years are compared
+            ' before the term, or when the year lies strictly inside the range, or when it began in
+            ' this year at or before the term and ends in a later year. Years are compared
             ' as strings, so every year value must share one fixed-width format.
             str_rowfilter = "((Tu_hoc_ky<=" & mHoc_ky.ToString & " AND Den_hoc_ky>=" & mHoc_ky.ToString & " AND Tu_nam_hoc<='" & mNam_hoc & "' AND Den_nam_hoc>='" & mNam_hoc & "')"
             str_rowfilter = str_rowfilter & " OR (Den_hoc_ky>=" & mHoc_ky.ToString & " AND Tu_nam_hoc<'" & mNam_hoc & "' AND Den_nam_hoc>='" & mNam_hoc & "')"
-            str_rowfilter = str_rowfilter & " OR (Tu_nam_hoc<'" & mNam_hoc & "' AND Den_nam_hoc>'" & mNam_hoc & "')) AND ID_he=" & mID_he.ToString
+            str_rowfilter = str_rowfilter & " OR (Tu_nam_hoc<'" & mNam_hoc & "' AND Den_nam_hoc>'" & mNam_hoc & "')"
+            str_rowfilter = str_rowfilter & " OR (Tu_hoc_ky<=" & mHoc_ky.ToString & " AND Tu_nam_hoc='" & mNam_hoc & "' AND Den_nam_hoc>'" & mNam_hoc & "')) AND ID_he=" & mID_he.ToString
             dtv.RowFilter = str_rowfilter
             For i As Integer = 0 To dtv.Count - 1
                 Dim ddqd As New DiemQuyDoi
@@ -129,7 +131,8 @@ Namespace Business
 
             str_rowfilter = "((Tu_hoc_ky<=" & mHoc_ky.ToString & " AND Den_hoc_ky>=" & mHoc_ky.ToString & " AND Tu_nam_hoc<='" & mNam_hoc & "' AND Den_nam_hoc>='" & mNam_hoc & "')"
             str_rowfilter = str_rowfilter & " OR (Den_hoc_ky>=" & mHoc_ky.ToString & " AND Tu_nam_hoc<'" & mNam_hoc & "' AND Den_nam_hoc>='" & mNam_hoc & "')"
-            str_rowfilter = str_rowfilter & " OR (Tu_nam_hoc<'" & mNam_hoc & "' AND Den_nam_hoc>'" & mNam_hoc & "')) AND ID_he<>" & mID_he.ToString
+            str_rowfilter = str_rowfilter & " OR (Tu_nam_hoc<'" & mNam_hoc & "' AND Den_nam_hoc>'" & mNam_hoc & "')"
+            str_rowfilter = str_rowfilter & " OR (Tu_hoc_ky<=" & mHoc_ky.ToString & " AND Tu_nam_hoc='" & mNam_hoc & "' AND Den_nam_hoc>'" & mNam_hoc & "')) AND ID_he<>" & mID_he.ToString
             ' The same view is reused, and only the ID_he test is reversed.
             dtv.RowFilter = str_rowfilter
             For i As Integer = 0 To dtv.Count - 1

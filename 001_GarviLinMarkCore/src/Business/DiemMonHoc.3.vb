@@ -200,11 +200,13 @@ Partial Public Class DiemMonHoc
             dvwDiemQuyDoi = DiemMonHoc_DAL.Load_DiemQuyDoi().DefaultView
             ' Keeps conversion rules whose term span covers this term: the span lies within this
             ' year, or it started in an earlier year and runs to this year, or it strictly
-            ' surrounds this year. Years are compared as strings, so the order only holds while
+            ' surrounds this year, or it began in this year at or before the term and ends in a
+            ' later year. Years are compared as strings, so the order only holds while
             ' Nam_hoc values share one fixed format.
             sqlHocKy = "((Tu_hoc_ky<=" & Hoc_ky.ToString & " AND Den_hoc_ky>=" & Hoc_ky.ToString & " AND Tu_nam_hoc<='" & Nam_hoc & "' AND Den_nam_hoc>='" & Nam_hoc & "')"
             sqlHocKy &= " OR (Den_hoc_ky>=" & Hoc_ky.ToString & " AND Tu_nam_hoc<'" & Nam_hoc & "' AND Den_nam_hoc>='" & Nam_hoc & "')"
-            sqlHocKy &= " OR (Tu_nam_hoc<'" & Nam_hoc & "' AND Den_nam_hoc>'" & Nam_hoc & "')) AND ID_he=" & Me.mID_he.ToString
+            sqlHocKy &= " OR (Tu_nam_hoc<'" & Nam_hoc & "' AND Den_nam_hoc>'" & Nam_hoc & "')"
+            sqlHocKy &= " OR (Tu_hoc_ky<=" & Hoc_ky.ToString & " AND Tu_nam_hoc='" & Nam_hoc & "' AND Den_nam_hoc>'" & Nam_hoc & "')) AND ID_he=" & Me.mID_he.ToString
             dvwDiemQuyDoi.RowFilter = sqlHocKy
             For i As Integer = 0 To dvwDiemHocPhanCha.Count - 1
                 ' An empty or zero Tong_mon gives no average: the result is zeroed, the letter
@@ -273,7 +275,8 @@ Partial Public Class DiemMonHoc
             dvwDiemQuyDoi = DiemMonHoc_DAL.Load_DiemQuyDoi().DefaultView
             strHocKy = "((Tu_hoc_ky<=" & Hoc_ky.ToString & " AND Den_hoc_ky>=" & Hoc_ky.ToString & " AND Tu_nam_hoc<='" & Nam_hoc & "' AND Den_nam_hoc>='" & Nam_hoc & "')"
             strHocKy &= " OR (Den_hoc_ky>=" & Hoc_ky.ToString & " AND Tu_nam_hoc<'" & Nam_hoc & "' AND Den_nam_hoc>='" & Nam_hoc & "')"
-            strHocKy &= " OR (Tu_nam_hoc<'" & Nam_hoc & "' AND Den_nam_hoc>'" & Nam_hoc & "')) AND ID_he=" & objLop.ID_he.ToString
+            strHocKy &= " OR (Tu_nam_hoc<'" & Nam_hoc & "' AND Den_nam_hoc>'" & Nam_hoc & "')"
+            strHocKy &= " OR (Tu_hoc_ky<=" & Hoc_ky.ToString & " AND Tu_nam_hoc='" & Nam_hoc & "' AND Den_nam_hoc>'" & Nam_hoc & "')) AND ID_he=" & objLop.ID_he.ToString
             dvwDiemQuyDoi.RowFilter = strHocKy
 
             For i As Integer = 0 To dvwDiemHocPhan.Count - 1
