@@ -138,7 +138,7 @@ Partial Public Class DiemMonHoc
             ' The "0" prefix turns an empty or null value into 0, and "5" becomes "05", which is
             ' 5.
             item.Nhom_thanh_phan = CInt("0" + dr("Nhom_thanh_phan").ToString)
-            item.Ty_le_nhom = CInt("0" + dr("Ty_le_nhom").ToString)
+            item.Ty_le_nhom = CDbl("0" + dr("Ty_le_nhom").ToString)
             Return item
         Catch ex As Exception
             Throw ex
@@ -250,7 +250,7 @@ Partial Public Class DiemMonHoc
                     Dim idx As Integer = dsThanhPhanDiem.Tim_idx(CInt(dtThanhPhanDiem.Rows(i)("ID_thanh_phan")))
                     If idx >= 0 Then
                         ' An empty or non-positive stored ratio falls back to weight 1.
-                        If dtThanhPhanDiem.Rows(i)("Ty_le").ToString <> "" AndAlso CInt(dtThanhPhanDiem.Rows(i)("Ty_le")) > 0 Then
+                        If dtThanhPhanDiem.Rows(i)("Ty_le").ToString <> "" AndAlso CDbl(dtThanhPhanDiem.Rows(i)("Ty_le")) > 0 Then
                             dsThanhPhanDiem(idx).Ty_le = CDbl(dtThanhPhanDiem.Rows(i)("Ty_le"))
                         Else
                             dsThanhPhanDiem(idx).Ty_le = 1
