@@ -206,6 +206,8 @@ Partial Public Class DiemMonHoc
                 objDiem.So_hoc_trinh_thuc_hanh = So_hoc_trinh_thuc_hanh
                 arrDiem.Add(objDiem)
                 idx_diem = arrDiem.Count - 1
+            Else
+                objDiem = arrDiem(idx_diem)
             End If
         Else
             objDiem = arrDiem(idx_diem)
@@ -330,6 +332,7 @@ Partial Public Class DiemMonHoc
         ' same attempt in another term is a separate entry.
         idx_diem_thi_th = CInt(objDiem.dsDiemThucHanh.idx_diem_thuc_hanh(Lan_thi, Lan_hoc, Hoc_ky, Nam_hoc))
         objDiemThiTH.Edited = True
+        objDiemThiTH.Lan_thi_thuc_hanh = Lan_thi
         objDiemThiTH.Lan_hoc_thuc_hanh = Lan_hoc
         objDiemThiTH.Hoc_ky_thuc_hanh = Hoc_ky
         objDiemThiTH.Nam_hoc_thuc_hanh = Nam_hoc
