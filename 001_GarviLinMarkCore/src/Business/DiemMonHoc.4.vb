@@ -136,9 +136,9 @@ Namespace Business
                 lydo_khong_thi = ""
                 Ky_hieu = ""
                 Dim Phan_tram_so_tiet_nghi_thuc_te, Phan_tram_so_tiet_nghi_thuc_hanh_thuc_te As Double
-                If mDon_vi_su_dung = "DHCNDMHN" Then
-                    ' DHCNDMHN measures absence against theory lessons only; other units use
-                    ' theory plus practice. For example, 6 absent lessons out of 30 + 15 gives
+                If mDon_vi_su_dung = "DHCNDMHN" AndAlso objDiem.So_tiet_ly_thuyet > 0 Then
+                    ' DHCNDMHN measures absence against theory lessons only when the module has
+                    ' some; other cases use theory plus practice. For example, 6 absent lessons out of 30 + 15 gives
                     ' 13.33, rounded up to 2 places.
                     Phan_tram_so_tiet_nghi_thuc_te = RoundUp(objDiemDanh.So_tiet_nghi / objDiem.So_tiet_ly_thuyet * 100, 2)
                 Else
