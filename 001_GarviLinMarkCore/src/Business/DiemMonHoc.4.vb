@@ -215,12 +215,13 @@ Namespace Business
                 End If
             Next
 
-            ' objLop.dsID_lop is overwritten and not restored. The caller's object keeps
-            ' dsID_lop_odd after return.
+            ' objLop.dsID_lop is set to each list in turn for the loads and restored afterwards.
+            Dim dsID_lop_goc As String = objLop.dsID_lop
             objLop.dsID_lop = dsID_lop_even
             Dim dtDiemMonHocEven As DataTable = objDB.Load_DanhSachHocPhan_HocCaiThien_ChiTietNhieuMon(ID_dv, objLop, TBCHP_dat, So_lan_thi_lai + 1)
             objLop.dsID_lop = dsID_lop_odd
             Dim dtDiemMonHocOdd As DataTable = objDB.Load_DanhSachHocPhan_HocCaiThien_ChiTietNhieuMon(ID_dv, objLop, TBCHP_dat, So_lan_thi_lai + 1)
+            objLop.dsID_lop = dsID_lop_goc
 
             If dtDiemMonHocOdd.Rows.Count > 0 Then
                 ' When the second query returns no rows, only the first table is returned.

@@ -218,8 +218,8 @@ Partial Public Class DiemMonHoc
                 ID_lop_even &= "," & arr(i)
             End If
         Next
-        ' This overwrites the caller's objLop.dsID_lop. When the function returns, it holds the
-        ' even-position list.
+        ' objLop.dsID_lop is set to each list in turn for the loads and restored afterwards.
+        Dim dsID_lop_goc As String = objLop.dsID_lop
         objLop.dsID_lop = ID_lop_odd
         ' The DAL receives one more than So_lan_thi_lai; for example, 2 is passed as 3. The same
         ' holds in the two detail loaders.
@@ -227,6 +227,7 @@ Partial Public Class DiemMonHoc
 
         objLop.dsID_lop = ID_lop_even
         dtDanhDachThiCaiThien_chan = mDiemMonHoc.Load_DanhSachHocPhan_ThiCaiThien_TongHop(ID_dv, objLop, TBCHP_dat, So_lan_thi_lai + 1)
+        objLop.dsID_lop = dsID_lop_goc
         ' The second result is merged into the first only when it has rows, and the first table's
         ' view is returned.
         If dtDanhDachThiCaiThien_chan.Rows.Count > 0 Then
@@ -360,7 +361,7 @@ Partial Public Class DiemMonHoc
     Public Function Load_DanhSachSinhVienLopTinChi_List(ByVal ID_mon_tc As Integer, ByVal ID_lop_tc As Integer, Optional ByVal ID_mon As Integer = 0, Optional ByVal Hoc_ky As Integer = 0, Optional ByVal Nam_hoc As String = "", Optional ByVal dsID_lop As String = "") As DataTable
         Dim mDiemMonHoc As New DBManager.DiemMonHoc_DAL
         Dim dtSinhVienLopTC As DataTable
-        dtSinhVienLopTC = mDiemMonHoc.Load_DanhSachSinhVienLopTinChi_List(ID_mon_tc, ID_lop_tc, 0, 0, "", "")
+        dtSinhVienLopTC = mDiemMonHoc.Load_DanhSachSinhVienLopTinChi_List(ID_mon_tc, ID_lop_tc, ID_mon, Hoc_ky, Nam_hoc, dsID_lop)
         Return dtSinhVienLopTC
     End Function
 
@@ -620,8 +621,8 @@ Partial Public Class DiemMonHoc
                     objDiem.ID_mon = ID_mon
 
                     ' ID_dt2 replaces ID_dt only when the column exists and holds a value above 0.
-                    ' An empty ID_dt2 cell makes the conversion throw, which ends the import.
-                    If dvDiem.Table.Columns.Contains("ID_dt2") AndAlso CType(dvDiem(i)("ID_dt2").ToString, Double) > 0 Then
+                    ' An empty ID_dt2 cell keeps ID_dt.
+                    If dvDiem.Table.Columns.Contains("ID_dt2") AndAlso dvDiem(i)("ID_dt2").ToString <> "" AndAlso CType(dvDiem(i)("ID_dt2").ToString, Double) > 0 Then
                         objDiem.ID_dt = CType(dvDiem(i)("ID_dt2"), Integer)
                     Else
                         objDiem.ID_dt = CType(dvDiem(i)("ID_dt"), Integer)
@@ -672,14 +673,14 @@ Partial Public Class DiemMonHoc
                                     objDiemThanhPhan.Edited = True
                                     ' An existing component is updated only when
                                     ' Locked_DiemThanhPhan returns True. Otherwise the message
-                                    ' replaces, rather than appends to, the row's earlier
+                                    ' is appended to the row's earlier
                                     ' Loi_du_lieu text.
                                     If CheckExist_DiemThanhPhan(ID_diem, objTPD.ID_thanh_phan, Lan_kiem_tra, Lan_hoc, Hoc_ky, Nam_hoc) Then
                                         If Locked_DiemThanhPhan(ID_diem, objTPD.ID_thanh_phan, Lan_kiem_tra, Lan_hoc, Hoc_ky, Nam_hoc, True) Then
                                             Update_DiemThanhPhan(ID_diem, objDiemThanhPhan)
                                             dem_update += 1
                                         Else
-                                            dvDiem(i)("Loi_du_lieu") = "Đã khóa điểm TP " & objTPD.Ky_hieu
+                                            dvDiem(i)("Loi_du_lieu") = dvDiem(i)("Loi_du_lieu").ToString & "Đã khóa điểm TP " & objTPD.Ky_hieu & ", "
                                         End If
                                     Else
                                         Insert_DiemThanhPhan(ID_diem, objDiemThanhPhan)
