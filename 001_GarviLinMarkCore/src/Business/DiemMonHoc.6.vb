@@ -343,7 +343,7 @@ Namespace Business
                         objTP.Ty_le_nhom = CDbl(dvTP(idx_tp).Item("Ty_le_nhom").ToString)
                         ' Locked_Diem_TP is never reset inside the loop. Once any component is
                         ' locked, this student stays locked for every later component.
-                        objSV.Lock = Locked_Diem_TP Or Locked_Diem_TP_Auto
+                        objSV.Lock = objSV.Lock Or Locked_Diem_TP Or Locked_Diem_TP_Auto
                         objSV.Diems.Add(objTP)
                         ' Only scored components go into Diem_tp, so DiemTBCBP sees only entered
                         ' scores.
