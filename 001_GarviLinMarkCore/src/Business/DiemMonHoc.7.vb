@@ -74,7 +74,7 @@ Partial Public Class DiemMonHoc
                                 objSV.Thi_lai = True
                             End If
                             If Mon_thuc_hanh = False Then
-                                If dvDiem(0).Item("Diem_thi").ToString <> "" AndAlso QuyChe.Diem_thi_dat > 0 AndAlso CDbl(dvDiem(0).Item("Diem_thi")) < QuyChe.Diem_thi_dat And dvDiem(0).Item("Ghi_chu").ToString <> "K" Then
+                                If dvDiem(0).Item("Diem_thi").ToString <> "" AndAlso QuyChe.Diem_thi_dat > 0 AndAlso CDbl(dvDiem(0).Item("Diem_thi")) < QuyChe.Diem_thi_dat And dvDiem(0).Item("Ghi_chu_hp").ToString <> "K" Then
                                     objSV.Thi_lai = True
                                 End If
                             End If
@@ -253,14 +253,14 @@ Partial Public Class DiemMonHoc
                         objDiemThi.Nam_hoc_thi = mNam_hoc
                         objDiemThi.Lan_thi = Lan_thi
                         If .Diem_thi.ToString = "" Then
-                            ' -1 marks a blank exam score. Further down it causes any stored score
-                            ' for this attempt to be deleted instead of saved.
+                            ' -1 marks a blank exam score. Unless a note is given, it causes any
+                            ' stored score for this attempt to be deleted instead of saved.
                             objDiemThi.Diem_thi = -1
                         Else
                             objDiemThi.Diem_thi = .Diem_thi
                         End If
 
-                        If Not .Ghi_chu Is Nothing AndAlso .Ghi_chu.ToString <> "" And objDiemThi.Diem_thi.ToString = "" Then
+                        If Not .Ghi_chu Is Nothing AndAlso .Ghi_chu.ToString <> "" And .Diem_thi.ToString = "" Then
                             objDiemThi.Diem_thi = 0
                         End If
                         If Not .Ghi_chu Is Nothing Then
