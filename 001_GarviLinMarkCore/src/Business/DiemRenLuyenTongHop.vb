@@ -404,7 +404,7 @@ Public Class DiemRenLuyenTongHop
         Dim So_nam_da_cong_rl As Integer
         So_nam_da_cong_rl = 1
         Da_ha_diem_rl_hoc_ky = False
-        Dim So_sv_da_cong_rl As Integer = 0
+        Dim So_sv_da_cong_rl As Double = 0
         Kyluat = ""
         Ky_luat_ky_i = ""
 
@@ -451,9 +451,9 @@ Public Class DiemRenLuyenTongHop
                     If (dr.Table.Columns.Contains("Ky_luat_ky" & Ky_rl_i & "_nam" & So_nam_da_cong_rl.ToString)) Then dr("Ky_luat_ky" & Ky_rl_i & "_nam" & So_nam_da_cong_rl.ToString) = Ky_luat_ky_i
                     Diem_rl_nam_i += Diem_if_nam_rl_hoc_ky
                 Next
-                ' The sum of semester scores is always halved, whatever number of semesters the
-                ' year has. For example, 75 + 82 = 157 is halved to 78.5 and rounded to 79.
-                Diem_rl_nam_i = RoundUp(Diem_rl_nam_i / 2, 0)
+                ' The sum of semester scores is divided by the number of semesters the year
+                ' has. For example, 75 + 82 = 157 is halved to 78.5 and rounded to 79.
+                Diem_rl_nam_i = RoundUp(Diem_rl_nam_i / dvDiemRenLuyen.Count, 0)
                 He_so_nam_i = HeSoDiemRenLuyenNam(dvHeSoRenLuyen, So_nam_da_cong_rl)
                 n_Tong_diem_rl_nam_i += Diem_rl_nam_i * He_so_nam_i
                 If (dr.Table.Columns.Contains("Tong_diem_nam" & So_nam_da_cong_rl.ToString)) Then
@@ -461,7 +461,7 @@ Public Class DiemRenLuyenTongHop
                     dr("He_so_nam" & So_nam_da_cong_rl.ToString) = He_so_nam_i
                 End If
                 So_nam_da_cong_rl += 1
-                ' The same Integer rounding of fractional weights applies to this divisor.
+                ' Fractional weights are added to this divisor unrounded.
                 So_sv_da_cong_rl += He_so_nam_i
             End If
         Next
@@ -508,7 +508,7 @@ Public Class DiemRenLuyenTongHop
         FilterAllKyLUat = dvKyLuat.RowFilter
         Da_ha_diem_rl_hoc_ky = False
         Ky_rl_i = 1
-        Dim So_sv_da_cong_rl As Integer = 0
+        Dim So_sv_da_cong_rl As Double = 0
         Kyluat = ""
         Ky_luat_ky_i = ""
         dvDiemRenLuyen.RowFilter = FilterAllRL
@@ -545,8 +545,8 @@ Public Class DiemRenLuyenTongHop
                 He_so_ky_i = HeSoDiemRenLuyenKy(dvHeSoRenLuyen, Ky_rl_i)
 
                 Tong_diem_rl_ky_i += Diem_if_ky_rl_hoc_ky * He_so_ky_i
-                ' The divisor is an Integer, so each fractional weight is rounded when it is
-                ' added: 0 + 1.5 stores 2.
+                ' The divisor is a Double, so each fractional weight is added unrounded:
+                ' 0 + 1.5 stores 1.5.
                 So_sv_da_cong_rl += He_so_ky_i
                 If (dr.Table.Columns.Contains("Tong_diem_ky" & Ky_rl_i.ToString)) Then
                     dr("Tong_diem_ky" & Ky_rl_i.ToString) = Diem_if_ky_rl_hoc_ky
@@ -556,12 +556,12 @@ Public Class DiemRenLuyenTongHop
                 ' Only the first two ordinals fill the per-semester fields on the result object.
                 If Ky_rl_i = 1 Then
                     objDiemRenLuyenTongHopSV.Tong_diem_rl_ky1 = Diem_if_ky_rl_hoc_ky
-                    objDiemRenLuyenTongHopSV.Ha_diem_rl_ky1 = Not (Diem_if_ky_rl_hoc_ky = 0)
+                    objDiemRenLuyenTongHopSV.Ha_diem_rl_ky1 = Da_ha_diem_rl_hoc_ky
                     objDiemRenLuyenTongHopSV.ID_xep_loai_ky1 = dsXepLoaiRenLuyen.IDXepLoaiRenLuyen(Diem_if_ky_rl_hoc_ky)
                 End If
                 If Ky_rl_i = 2 Then
                     objDiemRenLuyenTongHopSV.Tong_diem_rl_ky2 = Diem_if_ky_rl_hoc_ky
-                    objDiemRenLuyenTongHopSV.Ha_diem_rl_ky2 = Not (Diem_if_ky_rl_hoc_ky = 0)
+                    objDiemRenLuyenTongHopSV.Ha_diem_rl_ky2 = Da_ha_diem_rl_hoc_ky
                     objDiemRenLuyenTongHopSV.ID_xep_loai_ky2 = dsXepLoaiRenLuyen.IDXepLoaiRenLuyen(Diem_if_ky_rl_hoc_ky)
                 End If
                 Ky_rl_i += 1
