@@ -85,7 +85,7 @@ Public Class DiemSinhVien
                 dtDiem.Rows(i)("Diem_rl") = Tong_TBCMH_Max
                 dtDiem.Rows(i)("Xep_loai_rl") = Xep_loai_RL
                 ' -1 in Diem_so marks a grade without a numeric value; it is shown as empty.
-                If dtDiem.Rows(i)("Diem_so").ToString = -1 Then
+                If dtDiem.Rows(i)("Diem_so").ToString = "-1" Then
                     dtDiem.Rows(i)("Diem_so") = DBNull.Value
                 End If
             Next
@@ -124,7 +124,7 @@ Public Class DiemSinhVien
                 dtDiem.Rows(i)("TBCMH_max") = dtDiem.Rows(i)("TBCHP")
                 dtDiem.Rows(i)("Diem_rl") = Tong_TBCMH_Max
                 dtDiem.Rows(i)("Xep_loai_rl") = Xep_loai_RL
-                If dtDiem.Rows(i)("Diem_so").ToString = -1 Then
+                If dtDiem.Rows(i)("Diem_so").ToString = "-1" Then
                     dtDiem.Rows(i)("Diem_so") = DBNull.Value
                 End If
             Next
@@ -154,7 +154,7 @@ Public Class DiemSinhVien
             Dim objTongHopDiem As New DiemTongHop(mID_he, "")
 
             '' Tổng hợp điểm không làm tròn
-            mDiemTongKet = objTongHopDiem.TongHopDiemSinhVien(dtDiem.DefaultView, Muc_ky_luat, False, "", False, 0, Nothing, False)
+            mDiemTongKet = objTongHopDiem.TongHopDiemSinhVien(dtDiem.DefaultView, Muc_ky_luat, False, "", False, 0, dvDiemHocLai_LanCuoi, False)
             If dtDiem.Columns.Contains("Diem_rl") = False Then dtDiem.Columns.Add("Diem_rl")
             If dtDiem.Columns.Contains("Xep_loai_rl") = False Then dtDiem.Columns.Add("Xep_loai_rl")
             If QuyChe.Tinh_theo_he_so_ky = "1" Then
@@ -548,6 +548,8 @@ Public Class DiemSinhVien
                     tong_he_so = tong_dr
                 ElseIf tong_rl > 0 Then
                     tong_he_so = tong_rl
+                Else
+                    Continue For
                 End If
 
                 ' Weight for year N comes from parameter He_so_nam_N. A blank Gia_tri means weight
@@ -961,10 +963,10 @@ Public Class DiemSinhVien
                         If dvCT(0)("Ky_thu").ToString <> "" AndAlso CInt(dvCT(0)("Ky_thu").ToString) > 0 Then
                             Ky_ke_hoach = dvCT(0)("Ky_thu").ToString
 
-                            ' Ky_thu / 2 is a Double, and assigning it to an Integer rounds halves
-                            ' to even. Ky_thu 1 gives 0 (forced to 1 below), 2 gives 1, 3 gives 2,
-                            ' 4 gives 2, 5 gives 2, 6 gives 3, 7 gives 4.
-                            Nam_hk_dt = Ky_ke_hoach / 2
+                            ' (Ky_thu + 1) \ 2 is integer division giving the programme year.
+                            ' Ky_thu 1 gives 1, 2 gives 1, 3 gives 2,
+                            ' 4 gives 2, 5 gives 3, 6 gives 3, 7 gives 4.
+                            Nam_hk_dt = (Ky_ke_hoach + 1) \ 2
                             If Nam_hk_dt = 0 Then
                                 Nam_hk_dt = 1
                             End If
@@ -1280,6 +1282,7 @@ Public Class DiemSinhVien
         Dim diemSinhVienDAL As New DiemSinhVienDAL
         dt = diemSinhVienDAL.Load_DiemXoa(ID_sv, ID_dt)
         dt.DefaultView.AllowDelete = False
+        dt.DefaultView.AllowEdit = False
         dt.DefaultView.AllowNew = False
         Return dt
 
