@@ -9,14 +9,14 @@ Partial Public Class DiemTongHop
     ''' added, so it must already exist.
     ''' </summary>
     Private Sub TongHopDiemHocKy_TuyBienTheoDonVi(ByVal Hoc_ky As Integer, ByVal Nam_hoc As String, ByVal objLop As Lop,
-                                                  ByVal dtDiemHocPhan As DataTable, ByVal dvDiemLanCuoi As DataView)
+                                                  ByVal dtDiemHocPhan As DataTable, ByRef dvDiemLanCuoi As DataView)
         Dim dtDiemMonHoc, dtDiemMonHocThanhPhan As DataTable
         Dim drDiemHocPhan As DataRow
         ' Institutions not listed here leave the tables and view unchanged.
         Select Case Don_vi_su_dung
             Case "HVYDHCTVN", "DHYTOKYO"
-                ' The reassignment only changes this method's copy of the reference, because
-                ' dvDiemLanCuoi is passed ByVal.
+                ' The reassignment reaches the caller's variable, because
+                ' dvDiemLanCuoi is passed ByRef.
                 dvDiemLanCuoi = Load_DiemMonHoc_TongHop_ToanKhoa_HocLanCuoi(ID_dv, objLop, QC.Tinh_diem_cai_thien).DefaultView
             Case "CDYTHT", "CDDTWHD"
                 dtDiemMonHoc = Load_DiemMonHoc_TongHop_HocKy_HocBong_DiemThi(ID_dv, objLop, Hoc_ky, Nam_hoc)
