@@ -36,10 +36,10 @@ Partial Public Class DiemTongHop
                 tencot = "M" & ID_mon.ToString & "_" & So_hoc_trinh.ToString.Replace(",", "_").Replace(".", "_")
                 If Don_vi_su_dung = "ZALRELIO" Or Don_vi_su_dung = "BELVITIX" Then
                     If Not dvDiemLanCuoi Is Nothing Then
-                        ' TBCHP must hold a number here. A score below the pass mark is replaced
+                        ' An empty TBCHP is skipped. A score below the pass mark is replaced
                         ' by this student's row for the same course in dvDiemLanCuoi, using the
                         ' first match. That view's RowFilter is overwritten for each course.
-                        If CDbl(dvDiemHocPhan(i)("TBCHP").ToString) < QuyChe.Diem_hoc_phan_dat Then
+                        If CStr(dvDiemHocPhan(i)("TBCHP").ToString) <> "" AndAlso CDbl(dvDiemHocPhan(i)("TBCHP").ToString) < QuyChe.Diem_hoc_phan_dat Then
                             dvDiemLanCuoi.RowFilter = "ID_sv=" & row("ID_sv").ToString & " AND ID_mon=" & ID_mon.ToString
                             If dvDiemLanCuoi.Count > 0 Then
                                 dvDiemHocPhan(i)("TBCHP") = dvDiemLanCuoi(0)("TBCHP")
@@ -50,7 +50,7 @@ Partial Public Class DiemTongHop
                         ' For BELVITIX, a score above 4 from a second or later sitting is capped
                         ' at 4, 1 and "D". The cap is written back into the source row, so every
                         ' scale below shows the capped value.
-                        If CDbl(dvDiemHocPhan(i)("TBCHP")) > 4 And dvDiemHocPhan.Table.Columns.Contains("TBCHP1") AndAlso CDbl(dvDiemHocPhan(i)("So_lan_thi").ToString) >= 2 Then
+                        If CStr(dvDiemHocPhan(i)("TBCHP").ToString) <> "" AndAlso CDbl(dvDiemHocPhan(i)("TBCHP")) > 4 And dvDiemHocPhan.Table.Columns.Contains("TBCHP1") AndAlso CDbl(dvDiemHocPhan(i)("So_lan_thi").ToString) >= 2 Then
                             dvDiemHocPhan(i)("TBCHP") = 4
                             dvDiemHocPhan(i)("Diem_so") = 1
                             dvDiemHocPhan(i)("Diem_chu") = "D"
@@ -128,13 +128,13 @@ Partial Public Class DiemTongHop
                                 ' If the first sitting passed and the note is "NC" with a higher
                                 ' final score, or the note is "P" with a higher final score, that
                                 ' score moves to the Lan1 column and the main cell is cleared.
-                                If CDbl(dvDiemHocPhan(i)("TBCHP1")) >= QC.Diem_hoc_phan_dat Then
-                                    If CStr(dvDiemHocPhan(i)("Ghi_chu_hp").ToString) = "NC" And CDbl(dvDiemHocPhan(i)("TBCHP")) > CDbl(dvDiemHocPhan(i)("TBCHP1")) Then
+                                If dvDiemHocPhan.Table.Columns.Contains("TBCHP1") AndAlso CStr(dvDiemHocPhan(i)("TBCHP1").ToString) <> "" AndAlso CDbl(dvDiemHocPhan(i)("TBCHP1")) >= QC.Diem_hoc_phan_dat Then
+                                    If CStr(dvDiemHocPhan(i)("Ghi_chu_hp").ToString) = "NC" AndAlso CStr(dvDiemHocPhan(i)("TBCHP").ToString) <> "" AndAlso CDbl(dvDiemHocPhan(i)("TBCHP")) > CDbl(dvDiemHocPhan(i)("TBCHP1")) Then
                                         row(tencot & "Lan1") = FormatSoThapPhan(dvDiemHocPhan(i)("TBCHP"), QC.TBCHP_lam_tron)
                                         row(tencot) = ""
                                     End If
                                 End If
-                                If CStr(dvDiemHocPhan(i)("Ghi_chu_hp").ToString) = "P" And CDbl(dvDiemHocPhan(i)("TBCHP")) > CDbl(dvDiemHocPhan(i)("TBCHP1")) Then
+                                If CStr(dvDiemHocPhan(i)("Ghi_chu_hp").ToString) = "P" AndAlso dvDiemHocPhan.Table.Columns.Contains("TBCHP1") AndAlso CStr(dvDiemHocPhan(i)("TBCHP1").ToString) <> "" AndAlso CStr(dvDiemHocPhan(i)("TBCHP").ToString) <> "" AndAlso CDbl(dvDiemHocPhan(i)("TBCHP")) > CDbl(dvDiemHocPhan(i)("TBCHP1")) Then
                                     row(tencot & "Lan1") = FormatSoThapPhan(dvDiemHocPhan(i)("TBCHP"), QC.TBCHP_lam_tron)
                                     row(tencot) = ""
                                 End If
