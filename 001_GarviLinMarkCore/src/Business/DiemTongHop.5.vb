@@ -201,11 +201,11 @@ Partial Public Class DiemTongHop
                 If row.Table.Columns.Contains("Mon_ly_thuyet_thuc_hanh") Then
                     If row("Mon_ly_thuyet_thuc_hanh").ToString <> "" AndAlso CBool(row("Mon_ly_thuyet_thuc_hanh")) Then
                         If TBCHP >= diem_dat_mon Then
-                            If diem_thi < QuyChe.Diem_thi_dat Then
-                                objDiemTHSV.Tong_so_tc_hoc_lai_LT = so_hoc_trinh - so_hoc_trinh_thuc_hanh
+                            If diem_thi >= 0 AndAlso diem_thi < QuyChe.Diem_thi_dat Then
+                                objDiemTHSV.Tong_so_tc_hoc_lai_LT = objDiemTHSV.Tong_so_tc_hoc_lai_LT + so_hoc_trinh - so_hoc_trinh_thuc_hanh
                             End If
-                            If diem_thi_thuc_hanh < QuyChe.Diem_thi_dat Then
-                                objDiemTHSV.Tong_so_tc_hoc_lai_TH = so_hoc_trinh_thuc_hanh
+                            If diem_thi_thuc_hanh >= 0 AndAlso diem_thi_thuc_hanh < QC.Diem_thi_thuc_hanh_dat Then
+                                objDiemTHSV.Tong_so_tc_hoc_lai_TH = objDiemTHSV.Tong_so_tc_hoc_lai_TH + so_hoc_trinh_thuc_hanh
                             End If
                         End If
                     End If
@@ -229,7 +229,7 @@ Partial Public Class DiemTongHop
     Private Sub Fill_TongHopDiem_HocBong_CDCNKTBL_Update(ByVal objDiemTHSV As Entity.DiemTongHopSinhVien, ByVal row As System.Data.DataRow)
         Dim la_mon_chuyen_nganh As Boolean
         la_mon_chuyen_nganh = False
-        If row.Table.Columns.Contains("Mon_chuyen_nganh") AndAlso CBool(row("Mon_chuyen_nganh").ToString()) Then
+        If row.Table.Columns.Contains("Mon_chuyen_nganh") AndAlso row("Mon_chuyen_nganh").ToString() <> "" AndAlso CBool(row("Mon_chuyen_nganh").ToString()) Then
             la_mon_chuyen_nganh = True
         Else
             la_mon_chuyen_nganh = False
@@ -258,7 +258,7 @@ Partial Public Class DiemTongHop
         Dim TBCHP_lan_1 As Double
         If Not CBool(row("Khong_tinh_TBCHT")) Then
             so_hoc_trinh = row("So_hoc_trinh")
-            If row.Table.Columns.Contains("Diem_thi1") Then
+            If row.Table.Columns.Contains("Diem_thi1") AndAlso row("Diem_thi1").ToString() <> "" Then
                 diem_thi1 = row("Diem_thi1")
             End If
             If row("TBCHP1").ToString() <> "" Then
