@@ -63,7 +63,7 @@ Namespace Business
             End If
             If Not CBool(row("Khong_tinh_TBCHT").ToString) And Not row("Mon_chuyen_nganh").ToString = "" AndAlso CBool(row("Mon_chuyen_nganh")) Then
                 'CDC
-                If TBCHP < QC.Diem_hoc_phan_dat_xethocbong_mon_chuyen_nganh And QC.Diem_hoc_phan_dat_xethocbong_mon_chuyen_nganh > 0 Then
+                If TBCHP < QC.Diem_hoc_phan_dat_xethocbong_mon_chuyen_nganh And QC.Diem_hoc_phan_dat_xethocbong_mon_chuyen_nganh > 0 And Not (TBCHP < Diem_hoc_phan_dat_xethocbong And Diem_hoc_phan_dat_xethocbong > 0) Then
                     objDiemTHSV.Tong_so_mon_khong_dat_tbchp += 1
                     objDiemTHSV.Tong_so_hoc_trinh_khong_dat_tbchp += SoTinChi
                 End If
