@@ -88,6 +88,7 @@ Partial Public Class DiemTongHop
         End If
         If Don_vi_su_dung = "CDKTKTHB" Then
             SoTinChi = Ky2to10(Hoc_ky, Nam_hoc, objLop.Nien_khoa)
+            Hoc_ky_T = SoTinChi
             Load_DanhSachMonHoc_TongHop_ChuongTrinhDaoTao(ID_dv, objLop, SoTinChi, Hoc_ky_T)
         Else
             Load_DanhSachMonHoc_TongHop_HocKy_HocBong(ID_dv, objLop, Hoc_ky, Nam_hoc, DiemKy3VaoKy1)
@@ -138,7 +139,7 @@ Partial Public Class DiemTongHop
             Dim Name As String = "M" & ID_mon.ToString() & "_" & So_hoc_trinh.ToString().Replace(",", "_").Replace(".", "_")
             If Hien_thi_diem_TP Then
                 For k = 0 To dsThanhPhanDiem.Count - 1
-                    dt_TP.DefaultView.RowFilter = "ID_mon=" & ID_mon.ToString() & " AND So_hoc_trinh=" & So_hoc_trinh.ToString() & " AND ID_thanh_phan=" & dsThanhPhanDiem(k).ID_thanh_phan.ToString()
+                    dt_TP.DefaultView.RowFilter = "ID_mon=" & ID_mon.ToString() & " AND So_hoc_trinh=" & So_hoc_trinh.ToString(System.Globalization.CultureInfo.InvariantCulture) & " AND ID_thanh_phan=" & dsThanhPhanDiem(k).ID_thanh_phan.ToString()
                     If dt_TP.DefaultView.Count > 0 Then
                         ' Checked stays True once any subject has a column for that component.
                         ' Nothing in these methods clears it.
@@ -148,11 +149,11 @@ Partial Public Class DiemTongHop
                 Next
                 ' The RowFilter set on each DefaultView in this loop is still in place when the
                 ' views are passed to the Fill methods below.
-                dt_thi.DefaultView.RowFilter = "ID_mon=" & ID_mon.ToString() & " AND So_hoc_trinh=" & So_hoc_trinh.ToString()
+                dt_thi.DefaultView.RowFilter = "ID_mon=" & ID_mon.ToString() & " AND So_hoc_trinh=" & So_hoc_trinh.ToString(System.Globalization.CultureInfo.InvariantCulture)
                 If dt_thi.DefaultView.Count > 0 Then
                     dtDiem.Columns.Add(Name & "_Thi")
                 End If
-                dsDiemThiTH.DefaultView.RowFilter = "ID_mon=" & ID_mon.ToString() & " AND So_hoc_trinh=" & So_hoc_trinh.ToString()
+                dsDiemThiTH.DefaultView.RowFilter = "ID_mon=" & ID_mon.ToString() & " AND So_hoc_trinh=" & So_hoc_trinh.ToString(System.Globalization.CultureInfo.InvariantCulture)
                 If dsDiemThiTH.DefaultView.Count > 0 Then
                     dtDiem.Columns.Add(Name & "_Thi_TH")
                 End If
@@ -240,6 +241,7 @@ Partial Public Class DiemTongHop
         End If
         If Don_vi_su_dung = "CDKTKTHB" Then
             SoTinChi = Ky2to10(Hoc_ky, Nam_hoc, objLop.Nien_khoa)
+            Hoc_ky_T = SoTinChi
             Load_DanhSachMonHoc_TongHop_ChuongTrinhDaoTao(ID_dv, objLop, SoTinChi, Hoc_ky_T)
         Else
             Load_DanhSachMonHoc_TongHop_HocKy(ID_dv, objLop, Hoc_ky, Nam_hoc, DiemKy3VaoKy1)
@@ -264,17 +266,17 @@ Partial Public Class DiemTongHop
             Dim Name As String = "M" & ID_mon.ToString() & "_" & So_hoc_trinh.ToString().Replace(",", "_").Replace(".", "_")
             If Hien_thi_diem_TP Then
                 For k = 0 To dsThanhPhanDiem.Count - 1
-                    dt_TP.DefaultView.RowFilter = "ID_mon=" & ID_mon.ToString() & " AND So_hoc_trinh=" & So_hoc_trinh.ToString() & " AND ID_thanh_phan=" & dsThanhPhanDiem(k).ID_thanh_phan.ToString()
+                    dt_TP.DefaultView.RowFilter = "ID_mon=" & ID_mon.ToString() & " AND So_hoc_trinh=" & So_hoc_trinh.ToString(System.Globalization.CultureInfo.InvariantCulture) & " AND ID_thanh_phan=" & dsThanhPhanDiem(k).ID_thanh_phan.ToString()
                     If dt_TP.DefaultView.Count > 0 Then
                         dsThanhPhanDiem(k).Checked = True
                         dtDiem.Columns.Add(Name & "_" & dsThanhPhanDiem(k).ID_thanh_phan.ToString())
                     End If
                 Next
-                dt_thi.DefaultView.RowFilter = "ID_mon=" & ID_mon.ToString() & " AND So_hoc_trinh=" & So_hoc_trinh.ToString()
+                dt_thi.DefaultView.RowFilter = "ID_mon=" & ID_mon.ToString() & " AND So_hoc_trinh=" & So_hoc_trinh.ToString(System.Globalization.CultureInfo.InvariantCulture)
                 If dt_thi.DefaultView.Count > 0 Then
                     dtDiem.Columns.Add(Name & "_Thi")
                 End If
-                dsDiemThiTH.DefaultView.RowFilter = "ID_mon=" & ID_mon.ToString() & " AND So_hoc_trinh=" & So_hoc_trinh.ToString()
+                dsDiemThiTH.DefaultView.RowFilter = "ID_mon=" & ID_mon.ToString() & " AND So_hoc_trinh=" & So_hoc_trinh.ToString(System.Globalization.CultureInfo.InvariantCulture)
                 If dsDiemThiTH.DefaultView.Count > 0 Then
                     dtDiem.Columns.Add(Name & "_Thi_TH")
                 End If
