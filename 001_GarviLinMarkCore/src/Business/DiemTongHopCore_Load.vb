@@ -237,6 +237,8 @@ Partial Public Class DiemTongHop
 
             So_tin_chi = 0
             So_tin_chi_TB = 0
+            Nam_TC_hien_tai = 1
+            Nam_da_hoc = 1
 
             If dvTonghop(i)("So_tin_chi_dang_ky").ToString <> "" Then
                 So_tin_chi = CDbl(dvTonghop(i)("So_tin_chi_dang_ky").ToString)
