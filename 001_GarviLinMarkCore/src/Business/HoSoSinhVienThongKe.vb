@@ -139,7 +139,11 @@ Public Class HoSoSinhVienThongke
             For i As Integer = 0 To DMLoaiThongKe.Rows.Count - 1
                 ID_loai = DMLoaiThongKe.Rows(i)("ID_loai").ToString
                 If nhomtheo = NhomThongke.TinhTP Or nhomtheo = NhomThongke.QuanHuyen Or nhomtheo = NhomThongke.XaPhuong Then
-                    dvThongke.RowFilter = Add_FillterTinh(dr("ID"), nhomtheo, loai, ID_loai)
+                    If loai = LoaiThongke.TonGiao Then
+                        dvThongke.RowFilter = "ID_loai_thong_ke" & (CInt(loai) + 1).ToString & "='" & ID_loai & "' AND " & Add_FillterTinh(nhomtheo, dr("ID").ToString)
+                    Else
+                        dvThongke.RowFilter = Add_FillterTinh(dr("ID"), nhomtheo, loai, ID_loai)
+                    End If
                 Else
                     dvThongke.RowFilter = Add_Fillter(objLop, nhomtheo, loai, ID_loai)
                 End If
