@@ -132,6 +132,7 @@ Namespace Business
             'Tạo các cột phục vụ cho thống kê
             Add_Columns(dt, thangdiem)
             Dim objLopForDiemHocPhan As Lop
+            mxNameChart.Clear()
             For Each dr As DataRow In dt.Rows
                 objLopForDiemHocPhan = New Lop
                 ' For courses only ID_mon is set, and objLopForDiemHocPhan stays an empty Lop. For
@@ -238,6 +239,7 @@ Namespace Business
             'Tạo các cột phục vụ cho thống kê
             Add_Columns(dt, thangdiem)
             Dim objLopForDiemHocPhan As Lop
+            mxNameChart.Clear()
             For Each dr As DataRow In dt.Rows
                 objLopForDiemHocPhan = New Lop
                 If nhomtheo = NhomThongke.HocPhan Then

@@ -104,6 +104,7 @@ Namespace Business
             ' dsLop must not already hold the XL columns, because Add_Columns adds them without
             ' checking.
             Me.Add_Columns(dsLop)
+            mxNameChart.Clear()
             For Each dr As DataRow In dsLop.Rows
                 ' The loader must supply Tong_so_sv. If Add_Columns had to add that column, the
                 ' value is DBNull and this conversion throws.
@@ -111,8 +112,7 @@ Namespace Business
                 ' objLop is ByVal, so rebinding it to this row's grouping keys leaves the caller's
                 ' object alone. The loads above already used the caller's keys.
                 objLop = Convert_Lop(dr)
-                ' Needs a Ten_lop column. Names append across calls, and this class never clears
-                ' the list.
+                ' Needs a Ten_lop column. The list is cleared before the loop.
                 mxNameChart.Add(dr("Ten_lop"))
                 For i As Integer = 0 To XepLoaiRenLuyen.Count - 1
                     ID_xep_loai = XepLoaiRenLuyen(i).ID_xep_loai

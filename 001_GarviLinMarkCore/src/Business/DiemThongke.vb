@@ -123,14 +123,13 @@ Namespace Business
             tsStart = Date.Now() - StartTime '//tính thoi gian thực hiện
             StartTime = Date.Now
             Add_Columns(dtSV, thangdiem)
-
+            mxNameChart.Clear()
             For Each dr As DataRow In dtSV.Rows
                 Tong_so_sv = 0
                 ' objLop is passed ByVal, so reusing it for the current group leaves the caller's
                 ' reference alone. The loads above have already used the original.
                 objLop = Convert_Lop(dr)
-                ' Labels accumulate across calls on the same instance, one per group row in row
-                ' order; nothing in this class clears the list.
+                ' One label per group row, in row order; the list is cleared before the loop.
                 mxNameChart.Add(dr.Item("Ten_lop"))
                 If thangdiem = ThangDiem.Thang4 Then
                     For i = 0 To XepLoaiHocTap.Count - 1

@@ -156,8 +156,9 @@ Public Class HoSoSinhVienThongke
         ' through the same filter so they line up with the visible rows. The table needs a Ten_lop
         ' column for every grouping.
         dtThongke.DefaultView.RowFilter = "Tong_so_sv>0"
+        mxNameChart.Clear()
         For i As Integer = 0 To dtThongke.DefaultView.Count - 1
-            ' mxNameChart is never cleared here, so repeated calls keep appending names.
+            ' mxNameChart is cleared above, so it holds only this call's names.
             mxNameChart.Add(dtThongke.DefaultView(i).Item("Ten_lop").ToString)
         Next
 

@@ -141,9 +141,8 @@ Public Class KhenThuongThongke
         ' Groups with no students are hidden from the returned view. xNameChart is built from the
         ' same view, so names line up with rows.
         dK.DefaultView.RowFilter = "Tong_so_sv>0"
-
+        mxNameChart.Clear()
         For idr As Integer = 0 To dK.DefaultView.Count - 1
-            ' Names are appended to the instance's list. Entries from earlier calls stay in front.
             mxNameChart.Add(dK.DefaultView(idr)("Ten_lop").ToString)
         Next
         tb2 = DateTime.Now

@@ -126,8 +126,9 @@ Public Class KyLuatThongke
 		' names come from the same filtered view, in the same order, which requires a Ten_lop
 		' column for every grouping.
 		dtChuyenCan.DefaultView.RowFilter = "Tong_so_sv>0"
+		mxNameChart.Clear()
 		For i As Integer = 0 To dtChuyenCan.DefaultView.Count - 1
-			' mxNameChart is not cleared here, so repeated calls append to the same list.
+			' mxNameChart is cleared above, so it holds only the names for this call's rows.
 			mxNameChart.Add(dtChuyenCan.DefaultView.Item(i).Item("Ten_lop").ToString())
 		Next
 
