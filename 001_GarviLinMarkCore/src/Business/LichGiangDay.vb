@@ -9,11 +9,11 @@ Namespace Business
 
             Try
                 Load_LichHoc_Tuan_LopTinChi(resp, lstEvent, Ma_cb, Tu_ngay, Den_ngay)
-                ' The credit-class loader catches its own errors, so a failed load also leaves the
-                ' list empty and falls through to fixed-class sessions.
-                If lstEvent.Count = 0 Then Load_LichHoc_Tuan_LopNienChe(resp, lstEvent, Ma_cb, Tu_ngay, Den_ngay)
-                ' This sets Success regardless of the status the loaders wrote into resp.
-                resp.Status = ResponseBase.StatusID.Success : resp.Message = "Truy vấn lịch giảng viên thành công !"
+                ' The credit-class loader catches its own errors and reports them in resp, so
+                ' fixed-class sessions are loaded only when it succeeded with an empty list.
+                If lstEvent.Count = 0 AndAlso resp.Status = ResponseBase.StatusID.Success Then Load_LichHoc_Tuan_LopNienChe(resp, lstEvent, Ma_cb, Tu_ngay, Den_ngay)
+                ' This keeps any error status the loaders wrote into resp.
+                If resp.Status = ResponseBase.StatusID.Success Then resp.Status = ResponseBase.StatusID.Success : resp.Message = "Truy vấn lịch giảng viên thành công !"
                 resp.Events = lstEvent
             Catch ex As Exception
                 resp.Status = ResponseBase.StatusID.InternalServer : resp.Message = "Có lỗi truy vấn lịch giảng viên như sau: " + ex.Message
@@ -47,17 +47,32 @@ Namespace Business
                         ' that column renders in the current culture.
                         dvLichDayBuDoiPhong.RowFilter = "ID_lop_tc=" + dvLichDayGiangVien(i)("ID_lop_tc").ToString() + " AND ID_phong=" + dvLichDayGiangVien(i)("ID_phong").ToString() + " And Ngay_doi_bu_gio ='" + Tu_ngay.AddDays(Thu - 2).ToString() + "' AND Ca_hoc=" + dvLichDayGiangVien(i)("Ca_hoc").ToString() + " AND Tu_tiet=" + dvLichDayGiangVien(i)("Tu_tiet").ToString()
 
+                        Dim drDoi As DataRow = Nothing
+                        Dim Ngay_doi As DateTime = Tu_ngay.AddDays(Thu - 2)
                         If dvLichDayBuDoiPhong.Count > 0 Then
-                            ' This overwrites the session row itself, so the changed room and
-                            ' study form reach both the event text and the TeachSchedule.
-                            dvLichDayGiangVien(i)("ID_phong") = dvLichDayBuDoiPhong(0)("ID_phong_doi").ToString()
-                            dvLichDayGiangVien(i)("Ten_phong") = dvLichDayBuDoiPhong(0)("Ten_phong").ToString()
+                            ' This changes a copy of the session row, so the changed room and
+                            ' study form reach both the event text and the TeachSchedule of the
+                            ' affected date only.
+                            drDoi = dvLichDayGiangVien(i).Row.Table.NewRow()
+                            drDoi.ItemArray = dvLichDayGiangVien(i).Row.ItemArray
+                            drDoi("ID_phong") = dvLichDayBuDoiPhong(0)("ID_phong_doi").ToString()
+                            drDoi("Ten_phong") = dvLichDayBuDoiPhong(0)("Ten_phong").ToString()
 
-                            dvLichDayGiangVien(i)("ID_hinh_thuc_hoc") = dvLichDayBuDoiPhong(0)("ID_hinh_thuc_hoc").ToString()
-                            dvLichDayGiangVien(i)("Ten_hinh_thuc_hoc") = dvLichDayBuDoiPhong(0)("Ten_hinh_thuc_hoc").ToString()
+                            drDoi("ID_hinh_thuc_hoc") = dvLichDayBuDoiPhong(0)("ID_hinh_thuc_hoc").ToString()
+                            drDoi("Ten_hinh_thuc_hoc") = dvLichDayBuDoiPhong(0)("Ten_hinh_thuc_hoc").ToString()
                         End If
 
+                        Dim So_su_kien As Integer = lstEvent.Count
                         SuKiensLichGiangLopTinChi(lstEvent, dvLichDayGiangVien(i).Row, dvLichNghi)
+                        If drDoi IsNot Nothing Then
+                            For j As Integer = So_su_kien To lstEvent.Count - 1
+                                Dim Ngay_su_kien As DateTime = lstEvent(j).dtSchedule(0).Ngay_giang_day
+                                If Ngay_su_kien.Date = Ngay_doi.Date Then
+                                    dvLichNghi.RowFilter = "ID_lop_tc=" + drDoi("ID_lop_tc").ToString() + " AND Ngay_doi_bu_gio='" + Ngay_su_kien.ToString() + "' AND Ca_hoc=" + drDoi("Ca_hoc").ToString() + " AND Tu_tiet=" + drDoi("Tu_tiet").ToString()
+                                    lstEvent(j) = NoiDungSuKien(drDoi, dvLichNghi, Ngay_su_kien)
+                                End If
+                            Next
+                        End If
                     Next
                 End If
 
