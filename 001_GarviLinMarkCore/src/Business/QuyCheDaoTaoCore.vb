@@ -249,12 +249,12 @@ Namespace Business
         End Function
         ''' <summary>
         ''' Cuts TBCHT down to TBCHT_lam_tron decimals instead of rounding: with 2, 6.789 gives 6.78
-        ''' and 6.999 gives 6.99. No 1E-07 nudge is added here. A product that lands just below a
-        ''' whole number in binary is therefore cut to the step below. Math.Truncate moves toward
-        ''' zero, so negative values move up.
+        ''' and 6.999 gives 6.99. A 1E-07 nudge is added first, as in RoundUp, so a product that
+        ''' lands just below a whole number in binary is not cut to the step below. Math.Truncate
+        ''' moves toward zero, so negative values move up.
         ''' </summary>
         Public Function DiemTBCHT_lay_den(ByVal TBCHT As Double) As Double
-            Dim tbcht1 As Double = TBCHT * (10 ^ TBCHT_lam_tron)
+            Dim tbcht1 As Double = (TBCHT + 1.0E-07) * (10 ^ TBCHT_lam_tron)
             Return Math.Truncate(tbcht1) / (10 ^ TBCHT_lam_tron)
         End Function
         ''' <summary>
