@@ -296,8 +296,8 @@ Public Class TongHopHocPhi_BLL
                 ' Previous-term rows with an empty or zero balance are skipped, so only students
                 ' who still carry an amount are added.
                 If bl_thu_hoc_phi_ky_truoc.Rows(i)("Thieu_thua").ToString = "" OrElse CDbl(bl_thu_hoc_phi_ky_truoc.Rows(i)("Thieu_thua").ToString) = 0 Then Continue For
-                ' This filter stays on the returned table's DefaultView after the loop, so
-                ' anything bound to that view sees only the last student filtered here.
+                ' This filter is set on the returned table's DefaultView for each student and is
+                ' cleared after the loop.
                 bl_thu_hoc_phi.DefaultView.RowFilter = "ID_sv=" + bl_thu_hoc_phi_ky_truoc.Rows(i)("ID_sv").ToString
                 ' A student is added only when this term has no row for them, so nobody appears
                 ' twice.
@@ -327,6 +327,7 @@ Public Class TongHopHocPhi_BLL
                     bl_thu_hoc_phi.Rows.Add(newRow)
                 End If
             Next
+            bl_thu_hoc_phi.DefaultView.RowFilter = ""
             ' The added rows are committed here, so the returned table reports them as unchanged
             ' rather than added.
             bl_thu_hoc_phi.AcceptChanges()
@@ -445,6 +446,7 @@ Public Class TongHopHocPhi_BLL
                     bl_thu_hoc_phi.Rows.Add(newRow)
                 End If
             Next
+            bl_thu_hoc_phi.DefaultView.RowFilter = ""
             bl_thu_hoc_phi.AcceptChanges()
             bl_thu_hoc_phi.Columns.Add("Thoi_hoc")
             thoiHoc = Load_SinhVienThoiHoc_List(ID_lops)
@@ -476,6 +478,7 @@ Public Class TongHopHocPhi_BLL
             bl_thu_hoc_phi_ky_truoc_da_nop = objTHDAL.BienLaiThu_TongHop_DaNop_KyTruoc_LePhi(Hoc_ky, Nam_hoc, Dot, ID_lops, ID_thu_chi_list)
             bl_thu_hoc_phi_ky_truoc_da_tra = objTHDAL.BienLaiThu_TongHop_DaTra_KyTruoc_LePhi(Hoc_ky, Nam_hoc, Dot, ID_lops, ID_thu_chi_list)
             'them hoc sinh
+            Dim rowFilterGoc As String = dtDanhSachSinhVien.DefaultView.RowFilter
             For i As Integer = 0 To bl_thu_hoc_phi_ky_truoc_pai_nop.DefaultView.Count - 1
                 ' Rows with an empty or non-positive amount due are skipped, so only students who
                 ' owed something are added.
@@ -490,6 +493,7 @@ Public Class TongHopHocPhi_BLL
                     dtDanhSachSinhVien.Rows.Add(newRow)
                 End If
             Next
+            dtDanhSachSinhVien.DefaultView.RowFilter = rowFilterGoc
             'tinh so tien phai nop ky truoc
             For i As Integer = 0 To dtDanhSachSinhVien.Rows.Count - 1
                 bl_thu_hoc_phi_ky_truoc_pai_nop.DefaultView.RowFilter = "ID_sv=" + dtDanhSachSinhVien.Rows(i)("ID_sv").ToString
