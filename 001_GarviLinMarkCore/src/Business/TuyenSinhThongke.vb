@@ -125,9 +125,10 @@ Namespace Business
             ' are taken from the same filtered view, so they follow its row order.
             objThongke.DefaultView.RowFilter = "Tong_so_sv>0"
 
+            mxNameChart.Clear()
             For idx = 0 To objThongke.DefaultView.Count - 1
-                ' Labels are appended to the list kept on the instance; nothing here clears it
-                ' between calls.
+                ' Labels are appended to the list kept on the instance; it is cleared at the
+                ' start of each call.
                 mxNameChart.Add(objThongke.DefaultView(idx)("Ten_lop").ToString)
             Next
             RunTime2 = DateTime.Now - tg
