@@ -884,7 +884,7 @@ Namespace DBManager
         ''' Takes only ID_thi, Hoc_ky and Nam_hoc, with no unit or class.
         ''' </summary>
         Public Function Load_DanhSachHocPhanKhongDuDieuKienThiChiTietTungMon_ToChucThi(ByVal Hoc_ky As Integer, ByVal Nam_hoc As String, ByVal ID_thi As Integer) As DataTable
-            Dim params(3) As SqlParameter
+            Dim params(2) As SqlParameter
             params(0) = New SqlParameter("@ID_thi", ID_thi)
             params(1) = New SqlParameter("@Hoc_ky", Hoc_ky)
             params(2) = New SqlParameter("@Nam_hoc", Nam_hoc)
@@ -950,7 +950,7 @@ Namespace DBManager
         Public Function Update_Diem_thuong_mon(ByVal ID_diem As Integer, ByVal Diem_thuong_mon As Double) As Integer
             Try
                 Dim sSQL As String
-                sSQL = "UPDATE svDiem SET Diem_thuong_mon=" & Diem_thuong_mon.ToString & " WHERE ID_diem=" & ID_diem.ToString
+                sSQL = "UPDATE svDiem SET Diem_thuong_mon=" & Diem_thuong_mon.ToString(System.Globalization.CultureInfo.InvariantCulture) & " WHERE ID_diem=" & ID_diem.ToString
                 Return UDB.Execute(sSQL)
             Catch ex As Exception : Throw ex : End Try
         End Function
@@ -1607,7 +1607,7 @@ Namespace DBManager
                 ' Doubling single quotes keeps a Diem_chu that contains an apostrophe inside the
                 ' string literal. Only Diem_chu and Diem_so change; every other column of the row
                 ' keeps its value.
-                sSQL = "UPDATE svDiemHocPhan SET Diem_chu='" & Replace(Diem_chu, "'", "''") & "', Diem_so=" & Diem_so.ToString & " WHERE ID_diem_hp=" & ID_diem_hp.ToString
+                sSQL = "UPDATE svDiemHocPhan SET Diem_chu='" & Replace(Diem_chu, "'", "''") & "', Diem_so=" & Diem_so.ToString(System.Globalization.CultureInfo.InvariantCulture) & " WHERE ID_diem_hp=" & ID_diem_hp.ToString
                 Return UDB.Execute(sSQL)
             Catch ex As Exception : Throw ex : End Try
         End Function
