@@ -27,9 +27,15 @@ Public Class Connect_data
                 If strServerIP <> "" Then
                     ' connect tu xa
                     If clsClient.ConnectIP(strServerIP, CInt(strPort)) Then
+                    ElseIf intDBType = 0 Then
+                        mdlMsg.Thongbao("Không kết nối được tới máy chủ " & strServerIP, MsgBoxStyle.Critical, "Thông báo", System.Drawing.ContentAlignment.MiddleCenter)
+                        Return False
                     End If
                 Else
                     If clsClient.ConnectHostName(strHostName, CInt(strPort)) Then
+                    ElseIf intDBType = 0 Then
+                        mdlMsg.Thongbao("Không kết nối được tới máy chủ " & strHostName, MsgBoxStyle.Critical, "Thông báo", System.Drawing.ContentAlignment.MiddleCenter)
+                        Return False
                     End If
                 End If
 
