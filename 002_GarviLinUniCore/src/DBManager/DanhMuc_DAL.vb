@@ -412,13 +412,14 @@ Namespace DBManager
                         " VALUES (N'" & SqlText(Title) & "',N'" & SqlText(Content) & "','" & SqlText(FromUser) & "','" & SqlText(ToUser) & "',getdate(),0)"
                 UDB.Execute(strSQL)
             Catch ex As Exception
+                Throw ex
             End Try
         End Sub
         Public Sub Execute(ByVal SQL As String)
             Try
                 UDB.Execute(SQL)
             Catch ex As Exception
-
+                Throw ex
             End Try
         End Sub
 #End Region
@@ -461,7 +462,7 @@ Namespace DBManager
                 SS = "SELECT ID, FieldName, FieldID, FieldGroup, FieldType, DTable, DFieldID, DFieldName, WTable, LTable, MTable, RTable, LField, MField, M1Field, RField" & _
                     " FROM htTimKiemTruong" & tabWhere
                 ' lấy field phục vụ sắp xếp
-                If FieldSelect Then SS &= " AND FieldSelect=1"
+                If FieldSelect Then SS &= If(tabWhere = "", " WHERE", " AND") & " FieldSelect=1"
                 SS &= " ORDER BY FieldGroup, STT"
                 Return UDB.SelectTable(SS)
             Catch ex As Exception
