@@ -133,7 +133,7 @@ Namespace DBManager
                 ' CLng turns ID_cb into a number before it is joined into the SQL, so a
                 ' non-numeric ID throws before anything is sent. For example "42" gives WHERE
                 ' ID_cb=42.
-                query = "UPDATE tkbGiaoVien SET He_so_luong=" & He_so_luong.ToString() & " WHERE ID_cb=" & CLng(ID_cb).ToString()
+                query = "UPDATE tkbGiaoVien SET He_so_luong=" & He_so_luong.ToString(System.Globalization.CultureInfo.InvariantCulture) & " WHERE ID_cb=" & CLng(ID_cb).ToString()
                 Return GarviLin.Machine.UDB.Execute(query)
             Catch ex As Exception
                 Throw ex
