@@ -45,6 +45,7 @@ Public Class frmGiaoVienImportExcel
       ' A 90-degree angle runs the gradient from gBgColor1 at the top to gBgColor2 at the bottom.
       Dim mBrush As Brush : mBrush = New System.Drawing.Drawing2D.LinearGradientBrush(mRectandle, gBgColor1, gBgColor2, 90)
       e.Graphics.FillRectangle(mBrush, 0, 0, Me.Width, Me.Height)
+      mBrush.Dispose()
    End Sub
 
    Private Sub frmNhapDiemExcel_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
@@ -56,6 +57,7 @@ Public Class frmGiaoVienImportExcel
          ' Only .xlsx workbooks can be picked, and the template is also .xlsx.
          .Filter = "Tệp file Excel|*.xlsx"
          .FilterIndex = 1
+         .RestoreDirectory = True
       End With
       If dlgOpenFile.ShowDialog = Windows.Forms.DialogResult.OK Then
          Me.Cursor = Cursors.WaitCursor
