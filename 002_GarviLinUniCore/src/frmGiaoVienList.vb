@@ -136,6 +136,7 @@ Public Class frmGiaoVienList
         Dim rect As New Rectangle(0, 0, Me.Width, Me.Height)
         Dim brush As Brush = New LinearGradientBrush(rect, gBgColor1, gBgColor2, 90)
         e.Graphics.FillRectangle(brush, 0, 0, Me.Width, Me.Height)
+        brush.Dispose()
     End Sub
     Private Sub frmGiaoVienList_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.Delete Then HandleCombo_Delkey(Me)
@@ -149,12 +150,13 @@ Public Class frmGiaoVienList
             If cmbID_khoa.SelectedIndex >= 0 Then strFilter &= " AND ID_khoa=" & cmbID_khoa.SelectedValue.ToString
             If cmbID_bm.SelectedIndex >= 0 Then strFilter &= " AND ID_bm=" & cmbID_bm.SelectedValue.ToString
             If chkThinh_giang.Checked Then strFilter &= " AND Thinh_giang=1"
-            If chkCo_huu.Checked Then strFilter &= " AND Thinh_giang=0"
+            If chkCo_huu.Checked Then strFilter &= " AND Co_huu=1"
             If txtHo_ten.Text.Trim <> "" Then strFilter &= " AND Ho_ten LIKE '%" & txtHo_ten.Text.Trim.Replace("'", "''") & "%'"
             dataview.RowFilter = strFilter
             grdViewGiangVien.DataSource = dataview
             txtSo_sv.Text = dataview.Count
         Catch ex As Exception
+            Thongbao(ex.Message, MsgBoxStyle.Information, "Thông báo", ContentAlignment.MiddleCenter)
         End Try
     End Sub
     Private Sub cmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdd.Click
