@@ -221,7 +221,7 @@ Public Class frmGiaoVien
         Dim brush As Brush = New System.Drawing.Drawing2D.LinearGradientBrush(rect, gBgColor1, gBgColor2, 90.0F)
 
         CType(e.Graphics, Graphics).FillRectangle(brush, 0, 0, Me.Width, Me.Height)
-
+        brush.Dispose()
     End Sub
 
 End Class

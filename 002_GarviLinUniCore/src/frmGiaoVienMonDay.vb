@@ -42,6 +42,7 @@ Public Class frmGiaoVienMonDay
         Dim rec As New Rectangle(0, 0, Me.Width, Me.Height)
         bground = New Drawing2D.LinearGradientBrush(rec, gBgColor1, gBgColor2, 90F) 'Tô màu nền
         e.Graphics.FillRectangle(bground, 0, 0, Me.Width, Me.Height)
+        bground.Dispose()
     End Sub
 
     Private Sub txtTen_mon_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTen_mon.TextChanged
