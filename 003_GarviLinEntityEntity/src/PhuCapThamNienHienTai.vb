@@ -34,14 +34,13 @@ Public Class PhuCapThamNienHienTai
     End Property
 
     ''' <summary>
-    ''' The backing field is nullable but the property is Date. The field holds Nothing until first
-    ''' set, and reading it before then converts Nothing to Date, which throws. Set both period
-    ''' dates before reading either one.
+    ''' The backing field is nullable but the property is Date. An unset date reads as Nothing
+    ''' (Date.MinValue), which the DAL sends as NULL.
     ''' </summary>
     Private mTu_ngay_phu_cap_tham_nien_qua_trinh As Date?
     Public Property Tu_ngay_phu_cap_tham_nien_qua_trinh() As Date
         Get
-            Return mTu_ngay_phu_cap_tham_nien_qua_trinh
+            Return mTu_ngay_phu_cap_tham_nien_qua_trinh.GetValueOrDefault()
         End Get
         Set(ByVal value As Date)
             mTu_ngay_phu_cap_tham_nien_qua_trinh = New Date?(value)
@@ -51,7 +50,7 @@ Public Class PhuCapThamNienHienTai
     Private mDen_ngay_phu_cap_tham_nien_qua_trinh As Date?
     Public Property Den_ngay_phu_cap_tham_nien_qua_trinh() As Date
         Get
-            Return mDen_ngay_phu_cap_tham_nien_qua_trinh
+            Return mDen_ngay_phu_cap_tham_nien_qua_trinh.GetValueOrDefault()
         End Get
         Set(ByVal value As Date)
             ' The setter always wraps a value, so once an end date is set it cannot be cleared
