@@ -33,7 +33,7 @@ Public Class BaoHiemQuanTrinh_DAL
         Try
             If (gDBType <> Database.SQL) Then
                 Dim p(0) As OracleParameter
-                p(0) = New OracleParameter(":ID_bao_hiem", ID_can_bo)
+                p(0) = New OracleParameter(":ID_can_bo", ID_can_bo)
                 Return SelectTableSP("sp_hrBaoHiemQuanTrinh_Load_List", p)
             Else
                 Dim p(0) As SqlParameter
@@ -69,8 +69,16 @@ Public Class BaoHiemQuanTrinh_DAL
                 Dim p(9) As OracleParameter
                 p(0) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
                 p(1) = New OracleParameter(":ID_loai_phat_sinh", obj.ID_loai_phat_sinh)
-                p(2) = New OracleParameter(":Tu_ngay_bao_hiem", obj.Tu_ngay_bao_hiem)
-                p(3) = New OracleParameter(":Den_ngay_bao_hiem", obj.Den_ngay_bao_hiem)
+                If obj.Tu_ngay_bao_hiem = Nothing Then
+                    p(2) = New OracleParameter(":Tu_ngay_bao_hiem", DBNull.Value)
+                Else
+                    p(2) = New OracleParameter(":Tu_ngay_bao_hiem", obj.Tu_ngay_bao_hiem)
+                End If
+                If obj.Den_ngay_bao_hiem = Nothing Then
+                    p(3) = New OracleParameter(":Den_ngay_bao_hiem", DBNull.Value)
+                Else
+                    p(3) = New OracleParameter(":Den_ngay_bao_hiem", obj.Den_ngay_bao_hiem)
+                End If
                 p(4) = New OracleParameter(":Dien_giai_bao_hiem", obj.Dien_giai_bao_hiem)
                 p(5) = New OracleParameter(":So_tien_dong_bao_hiem", obj.So_tien_dong_bao_hiem)
                 p(6) = New OracleParameter(":Dong_tai_don_vi", obj.Dong_tai_don_vi)
@@ -118,8 +126,16 @@ Public Class BaoHiemQuanTrinh_DAL
                 p(0) = New OracleParameter(":ID_bao_hiem", ID_bao_hiem)
                 p(1) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
                 p(2) = New OracleParameter(":ID_loai_phat_sinh", obj.ID_loai_phat_sinh)
-                p(3) = New OracleParameter(":Tu_ngay_bao_hiem", obj.Tu_ngay_bao_hiem)
-                p(4) = New OracleParameter(":Den_ngay_bao_hiem", obj.Den_ngay_bao_hiem)
+                If obj.Tu_ngay_bao_hiem = Nothing Then
+                    p(3) = New OracleParameter(":Tu_ngay_bao_hiem", DBNull.Value)
+                Else
+                    p(3) = New OracleParameter(":Tu_ngay_bao_hiem", obj.Tu_ngay_bao_hiem)
+                End If
+                If obj.Den_ngay_bao_hiem = Nothing Then
+                    p(4) = New OracleParameter(":Den_ngay_bao_hiem", DBNull.Value)
+                Else
+                    p(4) = New OracleParameter(":Den_ngay_bao_hiem", obj.Den_ngay_bao_hiem)
+                End If
                 p(5) = New OracleParameter(":Dien_giai_bao_hiem", obj.Dien_giai_bao_hiem)
                 p(6) = New OracleParameter(":So_tien_dong_bao_hiem", obj.So_tien_dong_bao_hiem)
                 p(7) = New OracleParameter(":Dong_tai_don_vi", obj.Dong_tai_don_vi)
@@ -279,8 +295,16 @@ Public Class BaoHiemQuanTrinh_DAL
                 Dim p(3) As SqlParameter
                 p(0) = New SqlParameter("@ID_can_bo", obj.ID_can_bo)
                 p(1) = New SqlParameter("@ID_loai_phat_sinh", obj.ID_loai_phat_sinh)
-                p(2) = New SqlParameter("@Tu_ngay_bao_hiem", obj.Tu_ngay_bao_hiem)
-                p(3) = New SqlParameter("@Den_ngay_bao_hiem", obj.Den_ngay_bao_hiem)
+                If obj.Tu_ngay_bao_hiem = Nothing Then
+                    p(2) = New SqlParameter("@Tu_ngay_bao_hiem", DBNull.Value)
+                Else
+                    p(2) = New SqlParameter("@Tu_ngay_bao_hiem", obj.Tu_ngay_bao_hiem)
+                End If
+                If obj.Den_ngay_bao_hiem = Nothing Then
+                    p(3) = New SqlParameter("@Den_ngay_bao_hiem", DBNull.Value)
+                Else
+                    p(3) = New SqlParameter("@Den_ngay_bao_hiem", obj.Den_ngay_bao_hiem)
+                End If
                 Dim dt As DataTable = SelectTableSP("sp_hrBaoHiemQuanTrinh_TheoLoaiPhatSinh_CheckExist", p)
                 If dt.Rows.Count > 0 Then
                     Return True

@@ -138,7 +138,7 @@ END$$
 CREATE PROCEDURE sp_hrBaoHiemQuanTrinh_TheoLoaiPhatSinh_CheckExist(IN pID_can_bo INT, IN pID_loai_phat_sinh INT,
     IN pTu_ngay_bao_hiem DATETIME, IN pDen_ngay_bao_hiem DATETIME)
 BEGIN
-    -- The caller sends an unset end date as the year-1 default: it means an open period
+    -- An unset end date arrives as NULL (open period); a year-1 date is read the same way
     IF pDen_ngay_bao_hiem < '1753-01-01' THEN SET pDen_ngay_bao_hiem = NULL; END IF;
     SELECT * FROM hrBaoHiemQuanTrinh
     WHERE ID_can_bo = pID_can_bo AND ID_loai_phat_sinh = pID_loai_phat_sinh
