@@ -195,20 +195,20 @@ Public Class BoNhiemChucVu_DAL
 
         Try
 
-            ' The Oracle branch sends 15 values and passes all dates as they are. The SQL Server
-            ' branch sends 16, adding @ID_phong_ban_chuc_vu, so that field is sent only when
-            ' gDBType is 0.
+            ' The Oracle branch sends 15 values; as in the SQL Server branch, unset dates go as
+            ' DBNull.Value. The SQL Server branch sends 16, adding @ID_phong_ban_chuc_vu, so that
+            ' field is sent only when gDBType is 0.
             If gDBType <> 0 Then
                 Dim parameters(14) As OracleParameter
                 parameters(0) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
-                parameters(1) = New OracleParameter(":Tu_ngay_bo_nhiem", obj.Tu_ngay_bo_nhiem)
-                parameters(2) = New OracleParameter(":Den_ngay_bo_nhiem", obj.Den_ngay_bo_nhiem)
+                parameters(1) = New OracleParameter(":Tu_ngay_bo_nhiem", If(obj.Tu_ngay_bo_nhiem = Nothing, CObj(DBNull.Value), CObj(obj.Tu_ngay_bo_nhiem)))
+                parameters(2) = New OracleParameter(":Den_ngay_bo_nhiem", If(obj.Den_ngay_bo_nhiem = Nothing, CObj(DBNull.Value), CObj(obj.Den_ngay_bo_nhiem)))
                 parameters(3) = New OracleParameter(":ID_chuc_vu", obj.ID_chuc_vu)
                 parameters(4) = New OracleParameter(":He_so_phu_cap_chuc_vu", obj.He_so_phu_cap_chuc_vu)
                 parameters(5) = New OracleParameter(":ID_hinh_thuc_bo_nhiem", obj.ID_hinh_thuc_bo_nhiem)
                 parameters(6) = New OracleParameter(":Kiem_nhiem", obj.Kiem_nhiem)
                 parameters(7) = New OracleParameter(":So_quyet_dinh_bo_nhiem", obj.So_quyet_dinh_bo_nhiem)
-                parameters(8) = New OracleParameter(":Ngay_quyet_dinh_bo_nhiem", obj.Ngay_quyet_dinh_bo_nhiem)
+                parameters(8) = New OracleParameter(":Ngay_quyet_dinh_bo_nhiem", If(obj.Ngay_quyet_dinh_bo_nhiem = Nothing, CObj(DBNull.Value), CObj(obj.Ngay_quyet_dinh_bo_nhiem)))
                 parameters(9) = New OracleParameter(":Nguoi_quyet_dinh_bo_nhiem", obj.Nguoi_quyet_dinh_bo_nhiem)
                 parameters(10) = New OracleParameter(":Co_quan_quyet_dinh_bo_nhiem", obj.Co_quan_quyet_dinh_bo_nhiem)
                 parameters(11) = New OracleParameter(":Ghi_chu_chuc_vu", obj.Ghi_chu_chuc_vu)
@@ -285,14 +285,14 @@ Public Class BoNhiemChucVu_DAL
                 Dim parameters(15) As OracleParameter
                 parameters(0) = New OracleParameter(":ID_bo_nhiem_chuc_vu", ID_bo_nhiem_chuc_vu)
                 parameters(1) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
-                parameters(2) = New OracleParameter(":Tu_ngay_bo_nhiem", obj.Tu_ngay_bo_nhiem)
-                parameters(3) = New OracleParameter(":Den_ngay_bo_nhiem", obj.Den_ngay_bo_nhiem)
+                parameters(2) = New OracleParameter(":Tu_ngay_bo_nhiem", If(obj.Tu_ngay_bo_nhiem = Nothing, CObj(DBNull.Value), CObj(obj.Tu_ngay_bo_nhiem)))
+                parameters(3) = New OracleParameter(":Den_ngay_bo_nhiem", If(obj.Den_ngay_bo_nhiem = Nothing, CObj(DBNull.Value), CObj(obj.Den_ngay_bo_nhiem)))
                 parameters(4) = New OracleParameter(":ID_chuc_vu", obj.ID_chuc_vu)
                 parameters(5) = New OracleParameter(":He_so_phu_cap_chuc_vu", obj.He_so_phu_cap_chuc_vu)
                 parameters(6) = New OracleParameter(":ID_hinh_thuc_bo_nhiem", obj.ID_hinh_thuc_bo_nhiem)
                 parameters(7) = New OracleParameter(":Kiem_nhiem", obj.Kiem_nhiem)
                 parameters(8) = New OracleParameter(":So_quyet_dinh_bo_nhiem", obj.So_quyet_dinh_bo_nhiem)
-                parameters(9) = New OracleParameter(":Ngay_quyet_dinh_bo_nhiem", obj.Ngay_quyet_dinh_bo_nhiem)
+                parameters(9) = New OracleParameter(":Ngay_quyet_dinh_bo_nhiem", If(obj.Ngay_quyet_dinh_bo_nhiem = Nothing, CObj(DBNull.Value), CObj(obj.Ngay_quyet_dinh_bo_nhiem)))
                 parameters(10) = New OracleParameter(":Nguoi_quyet_dinh_bo_nhiem", obj.Nguoi_quyet_dinh_bo_nhiem)
                 parameters(11) = New OracleParameter(":Co_quan_quyet_dinh_bo_nhiem", obj.Co_quan_quyet_dinh_bo_nhiem)
                 parameters(12) = New OracleParameter(":Ghi_chu_chuc_vu", obj.Ghi_chu_chuc_vu)
@@ -359,23 +359,23 @@ Public Class BoNhiemChucVu_DAL
 
             If gDBType <> 0 Then
                 Dim parameters(14) As OracleParameter
-                parameters(1) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
-                parameters(2) = New OracleParameter(":Tu_ngay_bo_nhiem", obj.Tu_ngay_bo_nhiem)
-                parameters(3) = New OracleParameter(":Den_ngay_bo_nhiem", obj.Den_ngay_bo_nhiem)
-                parameters(4) = New OracleParameter(":ID_chuc_vu", obj.ID_chuc_vu)
-                parameters(5) = New OracleParameter(":He_so_phu_cap_chuc_vu", obj.He_so_phu_cap_chuc_vu)
-                parameters(6) = New OracleParameter(":ID_hinh_thuc_bo_nhiem", obj.ID_hinh_thuc_bo_nhiem)
-                parameters(7) = New OracleParameter(":Kiem_nhiem", obj.Kiem_nhiem)
-                parameters(8) = New OracleParameter(":So_quyet_dinh_bo_nhiem", obj.So_quyet_dinh_bo_nhiem)
-                parameters(9) = New OracleParameter(":Ngay_quyet_dinh_bo_nhiem", obj.Ngay_quyet_dinh_bo_nhiem)
-                parameters(10) = New OracleParameter(":Nguoi_quyet_dinh_bo_nhiem", obj.Nguoi_quyet_dinh_bo_nhiem)
-                parameters(11) = New OracleParameter(":Co_quan_quyet_dinh_bo_nhiem", obj.Co_quan_quyet_dinh_bo_nhiem)
-                parameters(12) = New OracleParameter(":Ghi_chu_chuc_vu", obj.Ghi_chu_chuc_vu)
-                parameters(13) = New OracleParameter(":CreateUserName", obj.CreateUserName)
-                parameters(14) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
-                parameters(15) = New OracleParameter(":Trang_thai_hieu_luc", obj.Trang_thai_hieu_luc)
+                parameters(0) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
+                parameters(1) = New OracleParameter(":Tu_ngay_bo_nhiem", If(obj.Tu_ngay_bo_nhiem = Nothing, CObj(DBNull.Value), CObj(obj.Tu_ngay_bo_nhiem)))
+                parameters(2) = New OracleParameter(":Den_ngay_bo_nhiem", If(obj.Den_ngay_bo_nhiem = Nothing, CObj(DBNull.Value), CObj(obj.Den_ngay_bo_nhiem)))
+                parameters(3) = New OracleParameter(":ID_chuc_vu", obj.ID_chuc_vu)
+                parameters(4) = New OracleParameter(":He_so_phu_cap_chuc_vu", obj.He_so_phu_cap_chuc_vu)
+                parameters(5) = New OracleParameter(":ID_hinh_thuc_bo_nhiem", obj.ID_hinh_thuc_bo_nhiem)
+                parameters(6) = New OracleParameter(":Kiem_nhiem", obj.Kiem_nhiem)
+                parameters(7) = New OracleParameter(":So_quyet_dinh_bo_nhiem", obj.So_quyet_dinh_bo_nhiem)
+                parameters(8) = New OracleParameter(":Ngay_quyet_dinh_bo_nhiem", If(obj.Ngay_quyet_dinh_bo_nhiem = Nothing, CObj(DBNull.Value), CObj(obj.Ngay_quyet_dinh_bo_nhiem)))
+                parameters(9) = New OracleParameter(":Nguoi_quyet_dinh_bo_nhiem", obj.Nguoi_quyet_dinh_bo_nhiem)
+                parameters(10) = New OracleParameter(":Co_quan_quyet_dinh_bo_nhiem", obj.Co_quan_quyet_dinh_bo_nhiem)
+                parameters(11) = New OracleParameter(":Ghi_chu_chuc_vu", obj.Ghi_chu_chuc_vu)
+                parameters(12) = New OracleParameter(":CreateUserName", obj.CreateUserName)
+                parameters(13) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
+                parameters(14) = New OracleParameter(":Trang_thai_hieu_luc", obj.Trang_thai_hieu_luc)
 
-                Return UDB.ExecuteSP("sp_hrBoNhiemChucVu_Update", parameters)
+                Return UDB.ExecuteSP("sp_hrBoNhiemChucVu_Theo_SoQuyetDinh_Update", parameters)
 
             Else
                 ' This branch sends no appointment ID and calls its own procedure,
@@ -563,12 +563,11 @@ Public Class BoNhiemChucVu_DAL
                     Return False
                 End If
             Else
-                ' Sends all four values. Tu_ngay_bo_nhiem is a DateTime argument here with no
-                ' DBNull mapping, so a default date goes to the procedure as that value, not as
-                ' NULL. Kiem_nhiem goes as a Boolean.
+                ' Sends all four values. An unset Tu_ngay_bo_nhiem goes as NULL, as in the
+                ' insert. Kiem_nhiem goes as a Boolean.
                 Dim parameters(3) As SqlParameter
                 parameters(0) = New SqlParameter("@ID_can_bo", ID_can_bo)
-                parameters(1) = New SqlParameter("@Tu_ngay_bo_nhiem", Tu_ngay_bo_nhiem)
+                parameters(1) = New SqlParameter("@Tu_ngay_bo_nhiem", If(Tu_ngay_bo_nhiem = Nothing, CObj(DBNull.Value), CObj(Tu_ngay_bo_nhiem)))
                 parameters(2) = New SqlParameter("@So_quyet_dinh_bo_nhiem", So_quyet_dinh_bo_nhiem)
                 parameters(3) = New SqlParameter("@Kiem_nhiem", Kiem_nhiem)
 
