@@ -111,14 +111,14 @@ Public Class CongTacNuocNgoai_DAL
                 arrSqlPara(0) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
 
                 If obj.Tu_ngay_cong_tac_NN <> Nothing Then
-                    arrSqlPara(1) = New OracleParameter("@Tu_ngay_cong_tac_NN", obj.Tu_ngay_cong_tac_NN)
+                    arrSqlPara(1) = New OracleParameter(":Tu_ngay_cong_tac_NN", obj.Tu_ngay_cong_tac_NN)
                 Else
-                    arrSqlPara(1) = New OracleParameter("@Tu_ngay_cong_tac_NN", DBNull.Value)
+                    arrSqlPara(1) = New OracleParameter(":Tu_ngay_cong_tac_NN", DBNull.Value)
                 End If
                 If obj.Den_ngay_cong_tac_NN <> Nothing Then
-                    arrSqlPara(2) = New OracleParameter("@Den_ngay_cong_tac_NN", obj.Den_ngay_cong_tac_NN)
+                    arrSqlPara(2) = New OracleParameter(":Den_ngay_cong_tac_NN", obj.Den_ngay_cong_tac_NN)
                 Else
-                    arrSqlPara(2) = New OracleParameter("@Den_ngay_cong_tac_NN", DBNull.Value)
+                    arrSqlPara(2) = New OracleParameter(":Den_ngay_cong_tac_NN", DBNull.Value)
                 End If
                 arrSqlPara(3) = New OracleParameter(":ID_quoc_gia_cong_tac_NN", obj.ID_quoc_gia_cong_tac_NN)
                 arrSqlPara(4) = New OracleParameter(":Ly_do_cong_tac_NN", obj.Ly_do_cong_tac_NN)
@@ -170,14 +170,13 @@ Public Class CongTacNuocNgoai_DAL
 
                 Return UDB.ExecuteSP("sp_hrCongTacNuocNgoai_Update", arrSqlPara)
             Else
-                ' In this branch the dates go to the procedure exactly as held in obj, without a
-                ' Nothing check.
+                ' In this branch unset dates also become DBNull.Value.
                 Dim arrSqlPara(10) As OracleParameter
 
                 arrSqlPara(0) = New OracleParameter(":ID_cong_tac_NN", ID_cong_tac_NN)
                 arrSqlPara(1) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
-                arrSqlPara(2) = New OracleParameter(":Tu_ngay_cong_tac_NN", obj.Tu_ngay_cong_tac_NN)
-                arrSqlPara(3) = New OracleParameter(":Den_ngay_cong_tac_NN", obj.Den_ngay_cong_tac_NN)
+                arrSqlPara(2) = New OracleParameter(":Tu_ngay_cong_tac_NN", If(obj.Tu_ngay_cong_tac_NN = Nothing, CObj(DBNull.Value), CObj(obj.Tu_ngay_cong_tac_NN)))
+                arrSqlPara(3) = New OracleParameter(":Den_ngay_cong_tac_NN", If(obj.Den_ngay_cong_tac_NN = Nothing, CObj(DBNull.Value), CObj(obj.Den_ngay_cong_tac_NN)))
                 arrSqlPara(4) = New OracleParameter(":ID_quoc_gia_cong_tac_NN", obj.ID_quoc_gia_cong_tac_NN)
                 arrSqlPara(5) = New OracleParameter(":Ly_do_cong_tac_NN", obj.Ly_do_cong_tac_NN)
                 arrSqlPara(6) = New OracleParameter(":Co_quan_quyet_dinh_cong_tac_NN", obj.Co_quan_quyet_dinh_cong_tac_NN)
@@ -257,9 +256,8 @@ Public Class CongTacNuocNgoai_DAL
                 Dim arrSqlPara(1) As SqlParameter
 
                 arrSqlPara(0) = New SqlParameter("@ID_can_bo", objCongTac.ID_can_bo)
-                ' The start date is sent as held in objCongTac. An unset date goes as its default
-                ' value, not as DBNull.
-                arrSqlPara(1) = New SqlParameter("@Tu_ngay_cong_tac_NN", objCongTac.Tu_ngay_cong_tac_NN)
+                ' An unset start date goes as DBNull.Value, as in the writes.
+                arrSqlPara(1) = New SqlParameter("@Tu_ngay_cong_tac_NN", If(objCongTac.Tu_ngay_cong_tac_NN = Nothing, CObj(DBNull.Value), CObj(objCongTac.Tu_ngay_cong_tac_NN)))
                 Dim dt As DataTable = UDB.SelectTableSP("sp_hrCongTacNuocNgoai_CheckExist_Tu_ngay", arrSqlPara)
                 If dt.Rows.Count > 0 Then
                     Return True
@@ -271,7 +269,7 @@ Public Class CongTacNuocNgoai_DAL
                 Dim arrSqlPara(1) As OracleParameter
 
                 arrSqlPara(0) = New OracleParameter(":ID_can_bo", objCongTac.ID_can_bo)
-                arrSqlPara(1) = New OracleParameter(":Tu_ngay_cong_tac_NN", objCongTac.Tu_ngay_cong_tac_NN)
+                arrSqlPara(1) = New OracleParameter(":Tu_ngay_cong_tac_NN", If(objCongTac.Tu_ngay_cong_tac_NN = Nothing, CObj(DBNull.Value), CObj(objCongTac.Tu_ngay_cong_tac_NN)))
 
                 Dim dt As DataTable = UDB.SelectTableSP("sp_hrCongTacNuocNgoai_CheckExist_Tu_ngay", arrSqlPara)
                 If dt.Rows.Count > 0 Then
@@ -317,6 +315,22 @@ Public Class CongTacNuocNgoai_DAL
 
                 ' Calls the import variant of the update procedure, with the same eleven
                 ' parameters as Update_CongTacNuocNgoai.
+                Return UDB.ExecuteSP("sp_hrCongTacNuocNgoai_Update_Import", arrSqlPara)
+            Else
+                Dim arrSqlPara(10) As OracleParameter
+
+                arrSqlPara(0) = New OracleParameter(":ID_cong_tac_NN", obj.ID_cong_tac_NN)
+                arrSqlPara(1) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
+                arrSqlPara(2) = New OracleParameter(":Tu_ngay_cong_tac_NN", If(obj.Tu_ngay_cong_tac_NN = Nothing, CObj(DBNull.Value), CObj(obj.Tu_ngay_cong_tac_NN)))
+                arrSqlPara(3) = New OracleParameter(":Den_ngay_cong_tac_NN", If(obj.Den_ngay_cong_tac_NN = Nothing, CObj(DBNull.Value), CObj(obj.Den_ngay_cong_tac_NN)))
+                arrSqlPara(4) = New OracleParameter(":ID_quoc_gia_cong_tac_NN", obj.ID_quoc_gia_cong_tac_NN)
+                arrSqlPara(5) = New OracleParameter(":Ly_do_cong_tac_NN", obj.Ly_do_cong_tac_NN)
+                arrSqlPara(6) = New OracleParameter(":Co_quan_quyet_dinh_cong_tac_NN", obj.Co_quan_quyet_dinh_cong_tac_NN)
+                arrSqlPara(7) = New OracleParameter(":Nguon_kinh_phi_cong_tac_NN", obj.Nguon_kinh_phi_cong_tac_NN)
+                arrSqlPara(8) = New OracleParameter(":Ghi_chu_cong_tac_NN", obj.Ghi_chu_cong_tac_NN)
+                arrSqlPara(9) = New OracleParameter(":CreateUserName", obj.CreateUserName)
+                arrSqlPara(10) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
+
                 Return UDB.ExecuteSP("sp_hrCongTacNuocNgoai_Update_Import", arrSqlPara)
             End If
         Catch ex As Exception
