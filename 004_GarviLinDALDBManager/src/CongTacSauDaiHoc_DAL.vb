@@ -109,18 +109,17 @@ Public Class CongTacSauDaiHoc_DAL
             Else
                 Dim parms(12) As OracleClient.OracleParameter
                 parms(0) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
-                ' Dates are bound exactly as given. The default-date-to-null mapping is
-                ' applied only in the SQL Server branch, so an unset date reaches Oracle as
-                ' year 1.
-                parms(1) = New OracleParameter(":Tu_ngay_cong_tac_SDH", obj.Tu_ngay_cong_tac_SDH)
-                parms(2) = New OracleParameter(":Den_ngay_cong_tac_SDH", obj.Den_ngay_cong_tac_SDH)
+                ' The same default-date-to-null mapping as in the SQL Server branch is
+                ' applied, so an unset date reaches Oracle as null.
+                parms(1) = New OracleParameter(":Tu_ngay_cong_tac_SDH", If(obj.Tu_ngay_cong_tac_SDH <> New Date, CObj(obj.Tu_ngay_cong_tac_SDH), DBNull.Value))
+                parms(2) = New OracleParameter(":Den_ngay_cong_tac_SDH", If(obj.Den_ngay_cong_tac_SDH <> New Date, CObj(obj.Den_ngay_cong_tac_SDH), DBNull.Value))
                 parms(3) = New OracleParameter(":Ten_hoc_vien", obj.Ten_hoc_vien)
                 parms(4) = New OracleParameter(":Bac_dao_tao_hoc_vien", obj.Bac_dao_tao_hoc_vien)
                 parms(5) = New OracleParameter(":Ten_de_tai_hoc_vien", obj.Ten_de_tai_hoc_vien)
                 parms(6) = New OracleParameter(":Chuyen_nganh_hoc_vien", obj.Chuyen_nganh_hoc_vien)
                 parms(7) = New OracleParameter(":Chuc_danh_huong_dan", obj.Chuc_danh_huong_dan)
                 parms(8) = New OracleParameter(":Co_so_dao_tao_SDH", obj.Co_so_dao_tao_SDH)
-                parms(9) = New OracleParameter(":Ngay_bao_ve_hoc_vien", obj.Ngay_bao_ve_hoc_vien)
+                parms(9) = New OracleParameter(":Ngay_bao_ve_hoc_vien", If(obj.Ngay_bao_ve_hoc_vien <> New Date, CObj(obj.Ngay_bao_ve_hoc_vien), DBNull.Value))
                 parms(10) = New OracleParameter(":Ghi_chu_cong_tac_SDH", obj.Ghi_chu_cong_tac_SDH)
                 parms(11) = New OracleParameter(":CreateUserName", obj.CreateUserName)
                 parms(12) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
@@ -174,16 +173,16 @@ Public Class CongTacSauDaiHoc_DAL
                 Dim parms(13) As OracleClient.OracleParameter
                 parms(0) = New OracleParameter(":ID_cong_tac_SDH", ID_cong_tac_SDH)
                 parms(1) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
-                ' As in the Oracle insert, dates are bound without the default-date check.
-                parms(2) = New OracleParameter(":Tu_ngay_cong_tac_SDH", obj.Tu_ngay_cong_tac_SDH)
-                parms(3) = New OracleParameter(":Den_ngay_cong_tac_SDH", obj.Den_ngay_cong_tac_SDH)
+                ' As in the Oracle insert, unset dates are bound as null.
+                parms(2) = New OracleParameter(":Tu_ngay_cong_tac_SDH", If(obj.Tu_ngay_cong_tac_SDH <> New Date, CObj(obj.Tu_ngay_cong_tac_SDH), DBNull.Value))
+                parms(3) = New OracleParameter(":Den_ngay_cong_tac_SDH", If(obj.Den_ngay_cong_tac_SDH <> New Date, CObj(obj.Den_ngay_cong_tac_SDH), DBNull.Value))
                 parms(4) = New OracleParameter(":Ten_hoc_vien", obj.Ten_hoc_vien)
                 parms(5) = New OracleParameter(":Bac_dao_tao_hoc_vien", obj.Bac_dao_tao_hoc_vien)
                 parms(6) = New OracleParameter(":Ten_de_tai_hoc_vien", obj.Ten_de_tai_hoc_vien)
                 parms(7) = New OracleParameter(":Chuyen_nganh_hoc_vien", obj.Chuyen_nganh_hoc_vien)
                 parms(8) = New OracleParameter(":Chuc_danh_huong_dan", obj.Chuc_danh_huong_dan)
                 parms(9) = New OracleParameter(":Co_so_dao_tao_SDH", obj.Co_so_dao_tao_SDH)
-                parms(10) = New OracleParameter(":Ngay_bao_ve_hoc_vien", obj.Ngay_bao_ve_hoc_vien)
+                parms(10) = New OracleParameter(":Ngay_bao_ve_hoc_vien", If(obj.Ngay_bao_ve_hoc_vien <> New Date, CObj(obj.Ngay_bao_ve_hoc_vien), DBNull.Value))
                 parms(11) = New OracleParameter(":Ghi_chu_cong_tac_SDH", obj.Ghi_chu_cong_tac_SDH)
                 parms(12) = New OracleParameter(":CreateUserName", obj.CreateUserName)
                 parms(13) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
