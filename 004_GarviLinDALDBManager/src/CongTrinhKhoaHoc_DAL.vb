@@ -16,12 +16,12 @@ Public Class CongTrinhKhoaHoc_DAL
     Public Function Load_CongTrinhKhoaHoc(ByVal ID_can_bo As Integer, ByVal ID_cong_trinh_khoa_hoc As Integer) As DataTable
         Try
             If gDBType = TDBType.SQL Then
-                Dim Parameters(2) As SqlClient.SqlParameter
+                Dim Parameters(1) As SqlClient.SqlParameter
                 Parameters(0) = New SqlClient.SqlParameter("@ID_can_bo", ID_can_bo)
                 Parameters(1) = New SqlClient.SqlParameter("@ID_cong_trinh_khoa_hoc", ID_cong_trinh_khoa_hoc)
                 Return UDB.SelectTableSP("sp_hrCongTrinhKhoaHoc_Load", Parameters)
             Else
-                Dim Parameters(2) As OracleClient.OracleParameter
+                Dim Parameters(1) As OracleClient.OracleParameter
                 Parameters(0) = New OracleClient.OracleParameter(":ID_can_bo", ID_can_bo)
                 Parameters(1) = New OracleClient.OracleParameter(":ID_cong_trinh_khoa_hoc", ID_cong_trinh_khoa_hoc)
                 Return UDB.SelectTableSP("sp_hrCongTrinhKhoaHoc_Load", Parameters)
@@ -35,9 +35,15 @@ Public Class CongTrinhKhoaHoc_DAL
     ''' </summary>
     Public Function Load_CongTrinhKhoaHoc_List(ByVal ID_can_bo As Integer) As DataTable
         Try
-            Dim Parameters(0) As SqlClient.SqlParameter
-            Parameters(0) = New SqlClient.SqlParameter("@ID_can_bo", ID_can_bo)
-            Return UDB.SelectTableSP("sp_hrCongTrinhKhoaHoc_Load_List", Parameters)
+            If gDBType = TDBType.SQL Then
+                Dim Parameters(0) As SqlClient.SqlParameter
+                Parameters(0) = New SqlClient.SqlParameter("@ID_can_bo", ID_can_bo)
+                Return UDB.SelectTableSP("sp_hrCongTrinhKhoaHoc_Load_List", Parameters)
+            Else
+                Dim Parameters(0) As OracleClient.OracleParameter
+                Parameters(0) = New OracleClient.OracleParameter(":ID_can_bo", ID_can_bo)
+                Return UDB.SelectTableSP("sp_hrCongTrinhKhoaHoc_Load_List", Parameters)
+            End If
         Catch ex As Exception
             Throw ex
         End Try
@@ -84,11 +90,11 @@ Public Class CongTrinhKhoaHoc_DAL
                 Dim Parameters(6) As OracleClient.OracleParameter
                 Parameters(0) = New OracleClient.OracleParameter(":Ten_cong_trinh_khoa_hoc", obj.Ten_cong_trinh_khoa_hoc)
                 Parameters(1) = New OracleClient.OracleParameter(":Noi_cong_bo", obj.Noi_cong_bo)
-                Parameters(2) = New OracleClient.OracleParameter(":Ngay_cong_bo", obj.Ngay_cong_bo)
+                Parameters(2) = New OracleClient.OracleParameter(":Ngay_cong_bo", If(obj.Ngay_cong_bo = Date.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_cong_bo)))
                 Parameters(3) = New OracleClient.OracleParameter(":Nam_thuc_hien", obj.Nam_thuc_hien)
                 Parameters(4) = New OracleClient.OracleParameter(":Can_bo_tham_gia", obj.Can_bo_tham_gia)
                 Parameters(5) = New OracleClient.OracleParameter(":Ghi_chu", obj.Ghi_chu_ct_khoa_hoc)
-                Parameters(6) = New OracleClient.OracleParameter("@ID_can_bo", obj.ID_can_bo)
+                Parameters(6) = New OracleClient.OracleParameter(":ID_can_bo", obj.ID_can_bo)
                 Return UDB.ExecuteSP("sp_hrCongTrinhKhoaHoc_Insert", Parameters)
             End If
         Catch ex As Exception
@@ -96,8 +102,8 @@ Public Class CongTrinhKhoaHoc_DAL
         End Try
     End Function
     ''' <summary>
-    ''' Updates a work. The work ID comes from obj.ID_cong_trinh_khoa_hoc, and the staff ID
-    ''' comes from the ID_can_bo argument rather than from obj.
+    ''' Updates a work. The work ID comes from the ID_cong_trinh_khoa_hoc argument and the staff
+    ''' ID from the ID_can_bo argument; neither is read from obj.
     ''' </summary>
     Public Function Update_CongTrinhKhoaHoc(ByVal obj As CongTrinhKhoaHoc, ByVal ID_can_bo As Integer, ByVal ID_cong_trinh_khoa_hoc As Integer) As Integer
         Try
@@ -105,7 +111,7 @@ Public Class CongTrinhKhoaHoc_DAL
                 ' Eight slots, indices 0 to 7: the work ID, then the six values sent by
                 ' Insert, then the staff ID last.
                 Dim Parameters(7) As SqlClient.SqlParameter
-                Parameters(0) = New SqlClient.SqlParameter("@ID_cong_trinh_khoa_hoc", obj.ID_cong_trinh_khoa_hoc)
+                Parameters(0) = New SqlClient.SqlParameter("@ID_cong_trinh_khoa_hoc", ID_cong_trinh_khoa_hoc)
                 Parameters(1) = New SqlClient.SqlParameter("@Ten_cong_trinh_khoa_hoc", obj.Ten_cong_trinh_khoa_hoc)
 
                 Parameters(2) = New SqlClient.SqlParameter("@Noi_cong_bo", obj.Noi_cong_bo)
@@ -123,10 +129,10 @@ Public Class CongTrinhKhoaHoc_DAL
                 Return UDB.ExecuteSP("sp_hrCongTrinhKhoaHoc_Update", Parameters)
             Else
                 Dim Parameters(7) As OracleClient.OracleParameter
-                Parameters(0) = New OracleClient.OracleParameter(":ID_cong_trinh_khoa_hoc", obj.ID_cong_trinh_khoa_hoc)
+                Parameters(0) = New OracleClient.OracleParameter(":ID_cong_trinh_khoa_hoc", ID_cong_trinh_khoa_hoc)
                 Parameters(1) = New OracleClient.OracleParameter(":Ten_cong_trinh_khoa_hoc", obj.Ten_cong_trinh_khoa_hoc)
                 Parameters(2) = New OracleClient.OracleParameter(":Noi_cong_bo", obj.Noi_cong_bo)
-                Parameters(3) = New OracleClient.OracleParameter(":Ngay_cong_bo", obj.Ngay_cong_bo)
+                Parameters(3) = New OracleClient.OracleParameter(":Ngay_cong_bo", If(obj.Ngay_cong_bo = Date.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_cong_bo)))
                 Parameters(4) = New OracleClient.OracleParameter(":Nam_thuc_hien", obj.Nam_thuc_hien)
                 Parameters(5) = New OracleClient.OracleParameter(":Can_bo_tham_gia", obj.Can_bo_tham_gia)
                 Parameters(6) = New OracleClient.OracleParameter(":Ghi_chu", obj.Ghi_chu_ct_khoa_hoc)
