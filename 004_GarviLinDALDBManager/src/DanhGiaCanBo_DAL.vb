@@ -12,10 +12,17 @@ Public Class DanhGiaCanBo_DAL
     ''' </summary>
     Public Function Load_DanhGiaCanBo_List(ByVal ID_phong_ban_list As String) As DataTable
         Try
-            Dim _params(0) As SqlClient.SqlParameter
-            _params(0) = New SqlClient.SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
+            If gDBType = DBType.ms_SQL Then
+                Dim _params(0) As SqlClient.SqlParameter
+                _params(0) = New SqlClient.SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
 
-            Return Machine.UDB.SelectTableSP("sp_DanhGiaCanBo_Load_List", _params)
+                Return Machine.UDB.SelectTableSP("sp_DanhGiaCanBo_Load_List", _params)
+            Else
+                Dim _params(0) As OracleClient.OracleParameter
+                _params(0) = New OracleClient.OracleParameter(":ID_phong_ban_list", ID_phong_ban_list)
+
+                Return Machine.UDB.SelectTableSP("sp_DanhGiaCanBo_Load_List", _params)
+            End If
         Catch ex As Exception
             Throw ex
         End Try
@@ -23,10 +30,17 @@ Public Class DanhGiaCanBo_DAL
 
     Public Function Load_DanhGiaCanBo_Load(ByVal ID_can_bo As Integer) As DataTable
         Try
-            Dim _params(0) As SqlClient.SqlParameter
-            _params(0) = New SqlClient.SqlParameter("@ID_can_bo", ID_can_bo)
+            If gDBType = DBType.ms_SQL Then
+                Dim _params(0) As SqlClient.SqlParameter
+                _params(0) = New SqlClient.SqlParameter("@ID_can_bo", ID_can_bo)
 
-            Return Machine.UDB.SelectTableSP("sp_DanhGiaCanBo_Load", _params)
+                Return Machine.UDB.SelectTableSP("sp_DanhGiaCanBo_Load", _params)
+            Else
+                Dim _params(0) As OracleClient.OracleParameter
+                _params(0) = New OracleClient.OracleParameter(":ID_can_bo", ID_can_bo)
+
+                Return Machine.UDB.SelectTableSP("sp_DanhGiaCanBo_Load", _params)
+            End If
         Catch ex As Exception
             Throw ex
         End Try
@@ -51,10 +65,13 @@ Public Class DanhGiaCanBo_DAL
 
                 Return Machine.UDB.ExecuteSP("sp_hrDanhGiaCanBo_Insert", _params)
             Else
-                Dim _params(2) As OracleClient.OracleParameter
-                _params(0) = New OracleClient.OracleParameter(":ID_ket_qua_danh_gia", obj.ID_ket_qua_danh_gia)
-                _params(1) = New OracleClient.OracleParameter(":Nam_danh_gia", obj.Nam_danh_gia)
-                _params(2) = New OracleClient.OracleParameter(":Ghi_chu_danh_gia", obj.Ghi_chu_danh_gia)
+                Dim _params(5) As OracleClient.OracleParameter
+                _params(0) = New OracleClient.OracleParameter(":ID_can_bo", obj.ID_can_bo)
+                _params(1) = New OracleClient.OracleParameter(":ID_ket_qua_danh_gia", obj.ID_ket_qua_danh_gia)
+                _params(2) = New OracleClient.OracleParameter(":Nam_danh_gia", obj.Nam_danh_gia)
+                _params(3) = New OracleClient.OracleParameter(":Tong_diem_danh_gia", obj.Tong_diem_danh_gia)
+                _params(4) = New OracleClient.OracleParameter(":Ghi_chu_danh_gia", obj.Ghi_chu_danh_gia)
+                _params(5) = New OracleClient.OracleParameter(":CreateUserName", obj.CreateUserName)
 
                 Return Machine.UDB.ExecuteSP("sp_hrDanhGiaCanBo_Insert", _params)
             End If
@@ -78,11 +95,13 @@ Public Class DanhGiaCanBo_DAL
 
                 Return Machine.UDB.ExecuteSP("sp_hrDanhGiaCanBo_Update", _params)
             Else
-                Dim _params(3) As OracleClient.OracleParameter
+                Dim _params(5) As OracleClient.OracleParameter
                 _params(0) = New OracleClient.OracleParameter(":ID_can_bo", obj.ID_can_bo)
                 _params(1) = New OracleClient.OracleParameter(":ID_ket_qua_danh_gia", obj.ID_ket_qua_danh_gia)
                 _params(2) = New OracleClient.OracleParameter(":Nam_danh_gia", obj.Nam_danh_gia)
                 _params(3) = New OracleClient.OracleParameter(":Ghi_chu_danh_gia", obj.Ghi_chu_danh_gia)
+                _params(4) = New OracleClient.OracleParameter(":Tong_diem_danh_gia", obj.Tong_diem_danh_gia)
+                _params(5) = New OracleClient.OracleParameter(":ModifyUserName", obj.ModifyUserName)
 
                 Return Machine.UDB.ExecuteSP("sp_hrDanhGiaCanBo_Update", _params)
             End If
@@ -100,7 +119,11 @@ Public Class DanhGiaCanBo_DAL
 
                 Return Machine.UDB.ExecuteSP("sp_hrDanhGiaCanBo_Delete", _params)
             Else
+                Dim _params(1) As OracleClient.OracleParameter
+                _params(0) = New OracleClient.OracleParameter(":ID_can_bo", ID_can_bo)
+                _params(1) = New OracleClient.OracleParameter(":Nam_danh_gia", Nam_danh_gia)
 
+                Return Machine.UDB.ExecuteSP("sp_hrDanhGiaCanBo_Delete", _params)
             End If
         Catch ex As Exception
             Throw ex
@@ -108,7 +131,7 @@ Public Class DanhGiaCanBo_DAL
     End Function
 
     ''' <summary>
-    ''' The MS SQL branch returns True for one or more matching rows, so duplicates also give True.
+    ''' Both branches return True for one or more matching rows, so duplicates also give True.
     ''' An empty result gives False.
     ''' </summary>
     Public Function CheckExist_DanhGiaCanBo(ByVal ID_can_bo As Integer, ByVal Nam_danh_gia As Integer) As Boolean
@@ -130,9 +153,8 @@ Public Class DanhGiaCanBo_DAL
                 _params(0) = New OracleClient.OracleParameter(":ID_can_bo", ID_can_bo)
                 _params(1) = New OracleClient.OracleParameter(":Nam_danh_gia", Nam_danh_gia)
 
-                ' Here existence is read from ExecuteSP's integer result, and any nonzero value
-                ' counts as True.
-                Return Machine.UDB.ExecuteSP("sp_hrDanhGiaCanBo_CheckExist", _params) <> 0
+                ' As in the SQL Server branch, any returned row means the assessment exists.
+                Return Machine.UDB.SelectTableSP("sp_hrDanhGiaCanBo_CheckExist", _params).Rows.Count > 0
             End If
         Catch ex As Exception
             Throw ex
