@@ -126,31 +126,31 @@ Public Class DanhMuc_DAL
 
 
             Dim strValue As String = "N'" & SqlText(Value) & "'"
-            If Value1 <> "" Then
+            If FieldName1 <> "" Then
                 strValue = strValue & ",N'" & SqlText(Value1) & "'"
             End If
-            If Value2 <> "" Then
+            If FieldName2 <> "" Then
                 strValue = strValue & ",N'" & SqlText(Value2) & "'"
             End If
-            If Value3 <> "" Then
+            If FieldName3 <> "" Then
                 strValue = strValue & ",N'" & SqlText(Value3) & "'"
             End If
-            If Value4 <> "" Then
+            If FieldName4 <> "" Then
                 strValue = strValue & ",N'" & SqlText(Value4) & "'"
             End If
-            If Value5 <> "" Then
+            If FieldName5 <> "" Then
                 strValue = strValue & ",N'" & SqlText(Value5) & "'"
             End If
-            If Value6 <> "" Then
+            If FieldName6 <> "" Then
                 strValue = strValue & ",N'" & SqlText(Value6) & "'"
             End If
-            If Value7 <> "" Then
+            If FieldName7 <> "" Then
                 strValue = strValue & ",N'" & SqlText(Value7) & "'"
             End If
-            If Value8 <> "" Then
+            If FieldName8 <> "" Then
                 strValue = strValue & ",N'" & SqlText(Value8) & "'"
             End If
-            If Value9 <> "" Then
+            If FieldName9 <> "" Then
                 strValue = strValue & ",N'" & SqlText(Value9) & "'"
             End If
 
@@ -371,14 +371,14 @@ Public Class DanhMuc_DAL
             Dim sSQL As String = "INSERT INTO FORUM_Message (Title, Content, FromUser, ToUser, SendDate, Viewed)  VALUES (N'" & SqlText(Title) & "',N'" & SqlText(Content) & "','" & SqlText(FromUser) & "','" & SqlText(ToUser) & "',getdate(),0)"
             UDB.Execute(sSQL)
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     Public Sub Execute(ByVal SQL As String)
         Try
             UDB.Execute(SQL)
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     Public Function Insert_tochucthiquydinhdangky(ByVal Hoc_ky As Integer, ByVal Nam_hoc As String, ByVal Tu_ngay As Date, ByVal Den_ngay As Date) As Integer
