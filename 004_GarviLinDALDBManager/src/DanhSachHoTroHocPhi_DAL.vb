@@ -73,12 +73,13 @@ Public Class DanhSachHoTroHocPhi_DAL
                 Dim ID_lop As Integer
                 If Integer.TryParse(strID.Trim(), ID_lop) Then dsID.Add(ID_lop.ToString())
             Next
+            If dsID.Count = 0 Then Return 0
             ' Counts every student in those listed classes that have at least one student in
             ' svDanhSachHoTroHocPhi. Listed classes with no support record add nothing to the
             ' total.
             Dim strSQL As String = "SELECT Count(*) AS So_sv FROM svDanhSach WHERE ID_lop IN(SELECT ID_lop FROM svDanhSachHoTroHocPhi a INNER JOIN svDanhSach b ON a.ID_sv=b.ID_sv WHERE ID_lop IN(" & String.Join(",", dsID) & "))"
             Dim dt As DataTable = UDB.SelectTable(strSQL)
-            ' The count column is converted with CInt. 0 is returned only when no row comes back.
+            ' The count column is converted with CInt. 0 is returned when no class ID is kept or no row comes back.
             If dt.Rows.Count > 0 Then
                 Return CInt(dt.Rows(0)(0))
             End If
