@@ -71,9 +71,10 @@ Public Class DanhSachHocBong_DAL
                 params(2) = New SqlParameter("@Phuong_an_xet", Phuong_an_xet)
                 Return Machine.UDB.ExecuteSP("sp_svDanhSachHocBong_SinhVien_Delete", params)
             Else
-                Dim params(1) As OracleClient.OracleParameter
+                Dim params(2) As OracleClient.OracleParameter
                 params(0) = New OracleClient.OracleParameter(":ID_phan_bo", ID_phan_bo)
                 params(1) = New OracleClient.OracleParameter(":ID_sv", ID_sv)
+                params(2) = New OracleClient.OracleParameter(":Phuong_an_xet", Phuong_an_xet)
                 Return Machine.UDB.ExecuteSP("sp_svDanhSachHocBong_SinhVien_Delete", params)
             End If
         Catch ex As Exception
