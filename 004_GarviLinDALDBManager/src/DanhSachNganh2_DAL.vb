@@ -251,11 +251,11 @@ Public Class DanhSachNganh2_DAL
     Public Function Update_DanhSachNganh2QuyDinhDangKy_TrangThai(ByVal Hoc_ky As Integer, _
                                                        ByVal Nam_hoc As String) As Integer
         Try
-            ' A row is closed only when both its term and its year differ from the ones given.
-            ' With Hoc_ky 2, a row with Hoc_ky 1 of the same Nam_hoc keeps its flag. Loai_dang_ky
+            ' A row is closed when either its term or its year differs from the ones given.
+            ' Only rows of the given Hoc_ky and Nam_hoc keep their flag. Loai_dang_ky
             ' is not filtered, so every sign-up type is affected.
             Dim sql As String = "UPDATE svDanhSachNganh2QuyDinhDangKy SET Cho_dang_ky=0 WHERE Hoc_ky<>" & _
-                                Hoc_ky.ToString & " AND Nam_hoc<>'" & Replace(Nam_hoc, "'", "''") & "'"
+                                Hoc_ky.ToString & " OR Nam_hoc<>'" & Replace(Nam_hoc, "'", "''") & "'"
             Return UDB.Execute(sql)
         Catch ex As Exception
             Throw ex
