@@ -128,8 +128,9 @@ Public Class DanhSachNoTotNghiepKhac_DAL
 
                 Return UDB.ExecuteSP("sp_svDanhSachNoTotNghiepKhac_Delete", params)
             Else
-                Dim params(0) As OracleParameter
+                Dim params(1) As OracleParameter
                 params(0) = New OracleParameter(":ID_sv", ID_sv)
+                params(1) = New OracleParameter(":ID_loai_no_khac", ID_loai_no_khac)
                 Return UDB.ExecuteSP("sp_svDanhSachNoTotNghiepKhac_Delete", params)
 
             End If
