@@ -25,8 +25,8 @@ Public Class DanhSachSinhVienLopTinChi_DAL
             ' digits and a minus sign. Convert(nvarchar, ...) with no length uses the default
             ' of 30 characters. With + concatenation, a NULL in Ky_hieu_lop_tc or STT_lop
             ' makes Ten_lop_tc NULL under default settings.
-            Return Machine.UDB.SelectTable("SELECT ltc.*, Ky_hieu_lop_tc+'''.'''+ Convert(nvarchar, " _
-                                           & "STT_lop)+'''_LT''' AS Ten_lop_tc" _
+            Return Machine.UDB.SelectTable("SELECT ltc.*, Ky_hieu_lop_tc+'.'+ Convert(nvarchar, " _
+                                           & "STT_lop)+'_LT' AS Ten_lop_tc" _
                                            & " FROM tkbLopTinChi ltc INNER JOIN tkbMonTinChi mtc ON ltc.ID_mon_tc=mtc.ID_mon_tc WHERE" _
                                            & " ltc.ID_mon_tc=" & ID_mon_tc.ToString)
         Catch ex As Exception
