@@ -238,11 +238,10 @@ Public Class DanhSachTotNghiep_DAL
         Try
             Dim sSQL As String
             sSQL = "UPDATE svHoSoSinhVien"
-            ' The date is written as month/day/year text inside quotes, and the time of day is
-            ' dropped. For 5 March 2021 this gives '3/5/2021'. SQL Server reads that as 5 March
-            ' only under a month-day-year date format; under a day-month-year setting it becomes 3
-            ' May.
-            sSQL += " SET Ngay_nhap_hoc='" & Ngay_nhap_hoc.Month.ToString & "/" & Ngay_nhap_hoc.Day.ToString & "/" & Ngay_nhap_hoc.Year.ToString & "' WHERE ID_sv=" & ID_sv.ToString
+            ' The date is written as yyyyMMdd text inside quotes, and the time of day is
+            ' dropped. For 5 March 2021 this gives '20210305', which SQL Server reads as 5 March
+            ' whatever the date format setting of the server or login.
+            sSQL += " SET Ngay_nhap_hoc='" & Ngay_nhap_hoc.Year.ToString("0000") & Ngay_nhap_hoc.Month.ToString("00") & Ngay_nhap_hoc.Day.ToString("00") & "' WHERE ID_sv=" & ID_sv.ToString
             ' Returns whatever UDB.Execute returns, unlike the two svDanhSach updates, which
             ' always return 1.
             Return GarviLin.Machine.UDB.Execute(sSQL)
