@@ -84,7 +84,7 @@ Public Class DaoTaoBoiDuong_DAL
                 arrParam(11) = New SqlClient.SqlParameter("@Ten_loai_van_bang", obj.Ten_loai_van_bang)
                 Return UDB.ExecuteSP("sp_hrDaoTaoBoiDuong_Insert", arrParam)
             Else
-                Dim arrParam(8) As OracleClient.OracleParameter
+                Dim arrParam(11) As OracleClient.OracleParameter
                 arrParam(0) = New OracleClient.OracleParameter(":ID_can_bo", obj.ID_can_bo)
                 arrParam(1) = New OracleClient.OracleParameter(":Tu_thang_nam_boi_duong", obj.Tu_thang_nam_boi_duong)
                 arrParam(2) = New OracleClient.OracleParameter(":Den_thang_nam_boi_duong", obj.Den_thang_nam_boi_duong)
@@ -94,6 +94,9 @@ Public Class DaoTaoBoiDuong_DAL
                 arrParam(6) = New OracleClient.OracleParameter(":Ghi_chu_boi_duong", obj.Ghi_chu_boi_duong)
                 arrParam(7) = New OracleClient.OracleParameter(":CreateUserName", obj.CreateUserName)
                 arrParam(8) = New OracleClient.OracleParameter(":ModifyUserName", obj.ModifyUserName)
+                arrParam(9) = New OracleClient.OracleParameter(":Xep_loai_boi_duong", obj.Xep_loai_boi_duong)
+                arrParam(10) = New OracleClient.OracleParameter(":ID_loai_boi_duong", obj.ID_loai_boi_duong)
+                arrParam(11) = New OracleClient.OracleParameter(":Ten_loai_van_bang", obj.Ten_loai_van_bang)
                 Return UDB.ExecuteSP("sp_hrDaoTaoBoiDuong_Insert", arrParam)
             End If
         Catch ex As Exception
@@ -127,7 +130,7 @@ Public Class DaoTaoBoiDuong_DAL
                 arrParam(12) = New SqlClient.SqlParameter("@Ten_loai_van_bang", obj.Ten_loai_van_bang)
                 Return UDB.ExecuteSP("sp_hrDaoTaoBoiDuong_Update", arrParam)
             Else
-                Dim arrParam(9) As OracleClient.OracleParameter
+                Dim arrParam(12) As OracleClient.OracleParameter
                 arrParam(0) = New OracleClient.OracleParameter(":ID_boi_duong", ID_boi_duong)
                 arrParam(1) = New OracleClient.OracleParameter(":ID_can_bo", obj.ID_can_bo)
                 arrParam(2) = New OracleClient.OracleParameter(":Tu_thang_nam_boi_duong", obj.Tu_thang_nam_boi_duong)
@@ -138,6 +141,9 @@ Public Class DaoTaoBoiDuong_DAL
                 arrParam(7) = New OracleClient.OracleParameter(":Ghi_chu_boi_duong", obj.Ghi_chu_boi_duong)
                 arrParam(8) = New OracleClient.OracleParameter(":CreateUserName", obj.CreateUserName)
                 arrParam(9) = New OracleClient.OracleParameter(":ModifyUserName", obj.ModifyUserName)
+                arrParam(10) = New OracleClient.OracleParameter(":Xep_loai_boi_duong", obj.Xep_loai_boi_duong)
+                arrParam(11) = New OracleClient.OracleParameter(":ID_loai_boi_duong", obj.ID_loai_boi_duong)
+                arrParam(12) = New OracleClient.OracleParameter(":Ten_loai_van_bang", obj.Ten_loai_van_bang)
                 Return UDB.ExecuteSP("sp_hrDaoTaoBoiDuong_Update", arrParam)
             End If
         Catch ex As Exception
@@ -170,17 +176,17 @@ Public Class DaoTaoBoiDuong_DAL
                 ' from the one used by Update_DaoTaoBoiDuong.
                 Return UDB.ExecuteSP("sp_hrDaoTaoBoiDuong_TheoLoaiVanBang_BoiDuong_Update", arrParam)
             Else
-                Dim arrParam(9) As OracleClient.OracleParameter
-                arrParam(1) = New OracleClient.OracleParameter(":ID_can_bo", obj.ID_can_bo)
-                arrParam(2) = New OracleClient.OracleParameter(":Tu_thang_nam_boi_duong", obj.Tu_thang_nam_boi_duong)
-                arrParam(3) = New OracleClient.OracleParameter(":Den_thang_nam_boi_duong", obj.Den_thang_nam_boi_duong)
-                arrParam(4) = New OracleClient.OracleParameter(":Ten_don_vi_boi_duong", obj.Ten_don_vi_boi_duong)
-                arrParam(5) = New OracleClient.OracleParameter(":ID_loai_van_bang_boi_duong", obj.ID_loai_van_bang_boi_duong)
-                arrParam(6) = New OracleClient.OracleParameter(":Nguon_kinh_phi_boi_duong", obj.Nguon_kinh_phi_boi_duong)
-                arrParam(7) = New OracleClient.OracleParameter(":Ghi_chu_boi_duong", obj.Ghi_chu_boi_duong)
-                arrParam(8) = New OracleClient.OracleParameter(":CreateUserName", obj.CreateUserName)
-                arrParam(9) = New OracleClient.OracleParameter(":ModifyUserName", obj.ModifyUserName)
-                Return UDB.ExecuteSP("sp_hrDaoTaoBoiDuong_Update", arrParam)
+                Dim arrParam(8) As OracleClient.OracleParameter
+                arrParam(0) = New OracleClient.OracleParameter(":ID_can_bo", obj.ID_can_bo)
+                arrParam(1) = New OracleClient.OracleParameter(":Tu_thang_nam_boi_duong", obj.Tu_thang_nam_boi_duong)
+                arrParam(2) = New OracleClient.OracleParameter(":Den_thang_nam_boi_duong", obj.Den_thang_nam_boi_duong)
+                arrParam(3) = New OracleClient.OracleParameter(":Ten_don_vi_boi_duong", obj.Ten_don_vi_boi_duong)
+                arrParam(4) = New OracleClient.OracleParameter(":ID_loai_van_bang_boi_duong", obj.ID_loai_van_bang_boi_duong)
+                arrParam(5) = New OracleClient.OracleParameter(":Nguon_kinh_phi_boi_duong", obj.Nguon_kinh_phi_boi_duong)
+                arrParam(6) = New OracleClient.OracleParameter(":Ghi_chu_boi_duong", obj.Ghi_chu_boi_duong)
+                arrParam(7) = New OracleClient.OracleParameter(":CreateUserName", obj.CreateUserName)
+                arrParam(8) = New OracleClient.OracleParameter(":ModifyUserName", obj.ModifyUserName)
+                Return UDB.ExecuteSP("sp_hrDaoTaoBoiDuong_TheoLoaiVanBang_BoiDuong_Update", arrParam)
             End If
         Catch ex As Exception
             Throw ex
@@ -222,7 +228,7 @@ Public Class DaoTaoBoiDuong_DAL
                     Return False
                 End If
             Else
-                Dim arrParam(1) As OracleClient.OracleParameter
+                Dim arrParam(0) As OracleClient.OracleParameter
                 arrParam(0) = New OracleClient.OracleParameter(":ID_boi_duong", ID_boi_duong)
                 Dim dt As DataTable
                 dt = UDB.SelectTableSP("sp_hrDaoTaoBoiDuong_CheckExist", arrParam)
@@ -260,7 +266,8 @@ Public Class DaoTaoBoiDuong_DAL
                 End If
             Else
                 Dim arrParam(1) As OracleClient.OracleParameter
-                arrParam(0) = New OracleClient.OracleParameter(":ID_boi_duong", ID_loai_van_bang_boi_duong)
+                arrParam(0) = New OracleClient.OracleParameter(":ID_loai_van_bang_boi_duong", ID_loai_van_bang_boi_duong)
+                arrParam(1) = New OracleClient.OracleParameter(":ID_can_bo", ID_can_bo)
                 Dim dt As DataTable
                 dt = UDB.SelectTableSP("sp_hrDaoTaoBoiDuong_Theo_LoaiVanBang_BoiDuong_CheckExist", arrParam)
                 If dt.Rows.Count > 0 Then
