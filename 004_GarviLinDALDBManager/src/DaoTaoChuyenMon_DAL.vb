@@ -92,7 +92,7 @@ Public Class DaoTaoChuyenMon_DAL
                 p(11) = New SqlParameter("@Xep_loai_dao_tao", obj.Xep_loai_dao_tao)
                 Return UDB.ExecuteSP("sp_hrDaoTaoChuyenMon_Insert", p)
             End If
-            Dim prt(12) As OracleParameter
+            Dim prt(11) As OracleParameter
             prt(0) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
             prt(1) = New OracleParameter(":Tu_thang_nam_dao_tao", obj.Tu_thang_nam_dao_tao)
             prt(2) = New OracleParameter(":Den_thang_nam_dao_tao", obj.Den_thang_nam_dao_tao)
@@ -104,6 +104,7 @@ Public Class DaoTaoChuyenMon_DAL
             prt(8) = New OracleParameter(":Ghi_chu_dao_tao", obj.Ghi_chu_dao_tao)
             prt(9) = New OracleParameter(":CreateUserName", obj.CreateUserName)
             prt(10) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
+            prt(11) = New OracleParameter(":Xep_loai_dao_tao", obj.Xep_loai_dao_tao)
             Return UDB.ExecuteSP("sp_hrDaoTaoChuyenMon_Insert", prt)
         Catch ex As Exception
             Throw ex
@@ -135,7 +136,7 @@ Public Class DaoTaoChuyenMon_DAL
                 p(12) = New SqlParameter("@Xep_loai_dao_tao", obj.Xep_loai_dao_tao)
                 Return UDB.ExecuteSP("sp_hrDaoTaoChuyenMon_Update", p)
             End If
-            Dim prt(11) As OracleParameter
+            Dim prt(12) As OracleParameter
             prt(0) = New OracleParameter(":ID_dao_tao_chuyen_mon", ID_dao_tao_chuyen_mon)
             prt(1) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
             prt(2) = New OracleParameter(":Tu_thang_nam_dao_tao", obj.Tu_thang_nam_dao_tao)
@@ -148,6 +149,7 @@ Public Class DaoTaoChuyenMon_DAL
             prt(9) = New OracleParameter(":Ghi_chu_dao_tao", obj.Ghi_chu_dao_tao)
             prt(10) = New OracleParameter(":CreateUserName", obj.CreateUserName)
             prt(11) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
+            prt(12) = New OracleParameter(":Xep_loai_dao_tao", obj.Xep_loai_dao_tao)
             Return UDB.ExecuteSP("sp_hrDaoTaoChuyenMon_Update", prt)
         Catch ex As Exception
             Throw ex
@@ -176,18 +178,18 @@ Public Class DaoTaoChuyenMon_DAL
                 p(10) = New SqlParameter("@ModifyUserName", obj.ModifyUserName)
                 Return UDB.ExecuteSP("sp_hrDaoTaoChuyenMon_TheoTrinhDo_Update", p)
             End If
-            Dim prt(11) As OracleParameter
-            prt(1) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
-            prt(2) = New OracleParameter(":Tu_thang_nam_dao_tao", obj.Tu_thang_nam_dao_tao)
-            prt(3) = New OracleParameter(":Den_thang_nam_dao_tao", obj.Den_thang_nam_dao_tao)
-            prt(4) = New OracleParameter(":Ten_truong_dao_tao", obj.Ten_truong_dao_tao)
-            prt(5) = New OracleParameter(":ID_quoc_gia_dao_tao", obj.ID_quoc_gia_dao_tao)
-            prt(6) = New OracleParameter(":Chuyen_nganh_dao_tao", obj.Chuyen_nganh_dao_tao)
-            prt(7) = New OracleParameter(":Hinh_thuc_dao_tao", obj.Hinh_thuc_dao_tao)
-            prt(8) = New OracleParameter(":ID_trinh_do_dao_tao", obj.ID_trinh_do_dao_tao)
-            prt(9) = New OracleParameter(":Ghi_chu_dao_tao", obj.Ghi_chu_dao_tao)
-            prt(10) = New OracleParameter(":CreateUserName", obj.CreateUserName)
-            prt(11) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
+            Dim prt(10) As OracleParameter
+            prt(0) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
+            prt(1) = New OracleParameter(":Tu_thang_nam_dao_tao", obj.Tu_thang_nam_dao_tao)
+            prt(2) = New OracleParameter(":Den_thang_nam_dao_tao", obj.Den_thang_nam_dao_tao)
+            prt(3) = New OracleParameter(":Ten_truong_dao_tao", obj.Ten_truong_dao_tao)
+            prt(4) = New OracleParameter(":ID_quoc_gia_dao_tao", obj.ID_quoc_gia_dao_tao)
+            prt(5) = New OracleParameter(":Chuyen_nganh_dao_tao", obj.Chuyen_nganh_dao_tao)
+            prt(6) = New OracleParameter(":Hinh_thuc_dao_tao", obj.Hinh_thuc_dao_tao)
+            prt(7) = New OracleParameter(":ID_trinh_do_dao_tao", obj.ID_trinh_do_dao_tao)
+            prt(8) = New OracleParameter(":Ghi_chu_dao_tao", obj.Ghi_chu_dao_tao)
+            prt(9) = New OracleParameter(":CreateUserName", obj.CreateUserName)
+            prt(10) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
             Return UDB.ExecuteSP("sp_hrDaoTaoChuyenMon_TheoTrinhDo_Update", prt)
         Catch ex As Exception
             Throw ex
@@ -261,6 +263,16 @@ Public Class DaoTaoChuyenMon_DAL
                 Else
                     Return False
                 End If
+            Else
+                Dim prt(0) As OracleParameter
+                prt(0) = New OracleParameter(":ID_trinh_do_dao_tao", ID_trinh_do_dao_tao)
+                Dim dt As DataTable
+                dt = UDB.SelectTableSP("sp_hrDaoTaoChuyenMon_Theo_TrinhDo_CheckExist", prt)
+                If dt.Rows.Count > 0 Then
+                    Return True
+                Else
+                    Return False
+                End If
             End If
         Catch ex As Exception
             Throw ex
@@ -282,6 +294,18 @@ Public Class DaoTaoChuyenMon_DAL
                 dt = UDB.SelectTableSP("sp_hrDaoTaoChuyenMon_CheckExist_TrinhDo", p)
                 ' Any matching row returns True, so one or many duplicates give the same
                 ' result.
+                If dt.Rows.Count > 0 Then
+                    Return True
+                Else
+                    Return False
+                End If
+            Else
+                Dim prt(2) As OracleParameter
+                prt(0) = New OracleParameter(":ID_can_bo", objDaoTaoChuyenMon.ID_can_bo)
+                prt(1) = New OracleParameter(":ID_trinh_do_dao_tao", objDaoTaoChuyenMon.ID_trinh_do_dao_tao)
+                prt(2) = New OracleParameter(":Chuyen_nganh_dao_tao", objDaoTaoChuyenMon.Chuyen_nganh_dao_tao)
+                Dim dt As DataTable
+                dt = UDB.SelectTableSP("sp_hrDaoTaoChuyenMon_CheckExist_TrinhDo", prt)
                 If dt.Rows.Count > 0 Then
                     Return True
                 Else
