@@ -34,9 +34,15 @@ Public Class DeTaiNghienCuuKhoaHoc_DAL
     ''' </summary>
     Public Function Load_DeTaiNghienCuuKhoaHoc_List(ByVal ID_can_bo As Integer) As DataTable
         Try
-            Dim oParam(0) As SqlParameter
-            oParam(0) = New SqlParameter("@ID_can_bo", ID_can_bo)
-            Return SelectTableSP("sp_hrDeTaiNghienCuuKhoaHoc_Load_List", oParam)
+            If gDBType = DBTypeEnum.SqlDatabase Then
+                Dim oParam(0) As SqlParameter
+                oParam(0) = New SqlParameter("@ID_can_bo", ID_can_bo)
+                Return SelectTableSP("sp_hrDeTaiNghienCuuKhoaHoc_Load_List", oParam)
+            Else
+                Dim oParam(0) As OracleParameter
+                oParam(0) = New OracleParameter(":ID_can_bo", ID_can_bo)
+                Return SelectTableSP("sp_hrDeTaiNghienCuuKhoaHoc_Load_List", oParam)
+            End If
         Catch ex As Exception
             Throw ex
         End Try
@@ -80,8 +86,8 @@ Public Class DeTaiNghienCuuKhoaHoc_DAL
                 oParam(2) = New SqlParameter("@Cap_thuc_hien_de_tai", obj.Cap_thuc_hien_de_tai)
                 oParam(3) = New SqlParameter("@Chu_nhiem_de_tai", obj.Chu_nhiem_de_tai)
                 oParam(4) = New SqlParameter("@Can_bo_tham_gia", obj.Can_bo_tham_gia)
-                oParam(5) = New SqlParameter("@Tu_ngay_thuc_hien", obj.Tu_ngay_thuc_hien)
-                oParam(6) = New SqlParameter("@Den_ngay_thuc_hien", obj.Den_ngay_thuc_hien)
+                oParam(5) = New SqlParameter("@Tu_ngay_thuc_hien", If(obj.Tu_ngay_thuc_hien = Nothing, CObj(DBNull.Value), CObj(obj.Tu_ngay_thuc_hien)))
+                oParam(6) = New SqlParameter("@Den_ngay_thuc_hien", If(obj.Den_ngay_thuc_hien = Nothing, CObj(DBNull.Value), CObj(obj.Den_ngay_thuc_hien)))
                 oParam(7) = New SqlParameter("@Ung_dung_de_tai", obj.Ung_dung_de_tai)
                 oParam(8) = New SqlParameter("@Ghi_chu_de_tai", obj.Ghi_chu_de_tai)
                 Return ExecuteSP("sp_hrDeTaiNghienCuuKhoaHoc_Insert", oParam)
@@ -92,8 +98,8 @@ Public Class DeTaiNghienCuuKhoaHoc_DAL
                 oParam(2) = New OracleParameter(":Cap_thuc_hien_de_tai", obj.Cap_thuc_hien_de_tai)
                 oParam(3) = New OracleParameter(":Chu_nhiem_de_tai", obj.Chu_nhiem_de_tai)
                 oParam(4) = New OracleParameter(":Can_bo_tham_gia", obj.Can_bo_tham_gia)
-                oParam(5) = New OracleParameter(":Tu_ngay_thuc_hien", obj.Tu_ngay_thuc_hien)
-                oParam(6) = New OracleParameter(":Den_ngay_thuc_hien", obj.Den_ngay_thuc_hien)
+                oParam(5) = New OracleParameter(":Tu_ngay_thuc_hien", If(obj.Tu_ngay_thuc_hien = Nothing, CObj(DBNull.Value), CObj(obj.Tu_ngay_thuc_hien)))
+                oParam(6) = New OracleParameter(":Den_ngay_thuc_hien", If(obj.Den_ngay_thuc_hien = Nothing, CObj(DBNull.Value), CObj(obj.Den_ngay_thuc_hien)))
                 oParam(7) = New OracleParameter(":Ung_dung_de_tai", obj.Ung_dung_de_tai)
                 oParam(8) = New OracleParameter(":Ghi_chu_de_tai", obj.Ghi_chu_de_tai)
                 Return ExecuteSP("sp_hrDeTaiNghienCuuKhoaHoc_Insert", oParam)
@@ -119,8 +125,8 @@ Public Class DeTaiNghienCuuKhoaHoc_DAL
                 oParam(3) = New SqlParameter("@Cap_thuc_hien_de_tai", obj.Cap_thuc_hien_de_tai)
                 oParam(4) = New SqlParameter("@Chu_nhiem_de_tai", obj.Chu_nhiem_de_tai)
                 oParam(5) = New SqlParameter("@Can_bo_tham_gia", obj.Can_bo_tham_gia)
-                oParam(6) = New SqlParameter("@Tu_ngay_thuc_hien", obj.Tu_ngay_thuc_hien)
-                oParam(7) = New SqlParameter("@Den_ngay_thuc_hien", obj.Den_ngay_thuc_hien)
+                oParam(6) = New SqlParameter("@Tu_ngay_thuc_hien", If(obj.Tu_ngay_thuc_hien = Nothing, CObj(DBNull.Value), CObj(obj.Tu_ngay_thuc_hien)))
+                oParam(7) = New SqlParameter("@Den_ngay_thuc_hien", If(obj.Den_ngay_thuc_hien = Nothing, CObj(DBNull.Value), CObj(obj.Den_ngay_thuc_hien)))
                 oParam(8) = New SqlParameter("@Ung_dung_de_tai", obj.Ung_dung_de_tai)
                 oParam(9) = New SqlParameter("@Ghi_chu_de_tai", obj.Ghi_chu_de_tai)
                 Return ExecuteSP("sp_hrDeTaiNghienCuuKhoaHoc_Update", oParam)
@@ -132,8 +138,8 @@ Public Class DeTaiNghienCuuKhoaHoc_DAL
                 oParam(3) = New OracleParameter(":Cap_thuc_hien_de_tai", obj.Cap_thuc_hien_de_tai)
                 oParam(4) = New OracleParameter(":Chu_nhiem_de_tai", obj.Chu_nhiem_de_tai)
                 oParam(5) = New OracleParameter(":Can_bo_tham_gia", obj.Can_bo_tham_gia)
-                oParam(6) = New OracleParameter(":Tu_ngay_thuc_hien", obj.Tu_ngay_thuc_hien)
-                oParam(7) = New OracleParameter(":Den_ngay_thuc_hien", obj.Den_ngay_thuc_hien)
+                oParam(6) = New OracleParameter(":Tu_ngay_thuc_hien", If(obj.Tu_ngay_thuc_hien = Nothing, CObj(DBNull.Value), CObj(obj.Tu_ngay_thuc_hien)))
+                oParam(7) = New OracleParameter(":Den_ngay_thuc_hien", If(obj.Den_ngay_thuc_hien = Nothing, CObj(DBNull.Value), CObj(obj.Den_ngay_thuc_hien)))
                 oParam(8) = New OracleParameter(":Ung_dung_de_tai", obj.Ung_dung_de_tai)
                 oParam(9) = New OracleParameter(":Ghi_chu_de_tai", obj.Ghi_chu_de_tai)
                 Return ExecuteSP("sp_hrDeTaiNghienCuuKhoaHoc_Update", oParam)
@@ -206,7 +212,7 @@ Public Class DeTaiNghienCuuKhoaHoc_DAL
     Public Function GetMaxID_DeTaiNghienCuuKhoaHoc(ByVal ID_de_tai As Integer) As Integer
         Try
             If gDBType = DBTypeEnum.SqlDatabase Then
-                Dim oParam(1) As SqlParameter
+                Dim oParam(0) As SqlParameter
                 oParam(0) = New SqlParameter("@ID_de_tai", ID_de_tai)
 
                 Dim oDataTable As DataTable
@@ -219,7 +225,7 @@ Public Class DeTaiNghienCuuKhoaHoc_DAL
                     Return 0
                 End If
             Else
-                Dim oParam(1) As OracleParameter
+                Dim oParam(0) As OracleParameter
                 oParam(0) = New OracleParameter(":ID_de_tai", ID_de_tai)
 
                 Dim oDataTable As DataTable
