@@ -195,7 +195,7 @@ Public Class Diem_DAL
             Else
                 Dim mParam(0) As OracleParameter
                 mParam(0) = New OracleParameter("@dsID_he", dsID_he)
-                Return UDB.SelectTable("sp_svThanhPhanMon_Load_List", mParam)
+                Return UDB.SelectTableSP("sp_svThanhPhanMon_Load_List", mParam)
             End If
         Catch ex As Exception
             Throw (ex)
@@ -908,7 +908,7 @@ Public Class Diem_DAL
                 mParam(1) = New OracleParameter(":ID_sv", ID_sv)
                 mParam(2) = New OracleParameter(":ID_mon", ID_mon)
                 mParam(3) = New OracleParameter(":ID_dt", ID_dt)
-                tableTemp = UDB.SelectTableSP("sp_svDiemThi_CheckExist", mParam)
+                tableTemp = UDB.SelectTableSP("sp_svDiem_CheckExist", mParam)
                 If tableTemp.Rows.Count > 0 Then
                     Return tableTemp.Rows(0)("ID_diem")
                 Else
