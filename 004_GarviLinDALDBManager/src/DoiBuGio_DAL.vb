@@ -23,7 +23,7 @@ Public Class DoiBuGio_DAL
     End Function
     Public Function Load_DoiBuGio_List_All(ByVal Hoc_ky As Integer, ByVal Nam_hoc As String, ByVal ID_lops As String, ByVal ID_bm As Integer) As DataTable
         Dim dtb As DataTable
-        Dim parms(2) As SqlClient.SqlParameter
+        Dim parms(3) As SqlClient.SqlParameter
         Try
             If gDBType = 0 Then
                 parms(0) = New SqlClient.SqlParameter("@Hoc_ky", Hoc_ky)
@@ -31,6 +31,7 @@ Public Class DoiBuGio_DAL
                 ' ID_lops is sent unchanged as one string, and the procedure decides how to split
                 ' it.
                 parms(2) = New SqlClient.SqlParameter("@ID_lops", ID_lops)
+                parms(3) = New SqlClient.SqlParameter("@ID_bm", ID_bm)
                 dtb = SelectTableSP("sp_tkbDoiBuGio_Load_List_All_TKB", parms)
             End If
             Return dtb

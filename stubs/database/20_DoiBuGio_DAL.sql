@@ -20,8 +20,9 @@ BEGIN
     ORDER BY d.Ngay_nghi DESC, d.ID_doi_gio;
 END$$
 -- Approved requests of a term for the credit classes that the given administrative classes attend
--- (pID_lops: comma-separated class IDs; empty = all classes), as the timetable shows them
-CREATE PROCEDURE sp_tkbDoiBuGio_Load_List_All_TKB(pHoc_ky INT, pNam_hoc VARCHAR(10), pID_lops VARCHAR(8000))
+-- (pID_lops: comma-separated class IDs; empty = all classes) and the subjects of the department pID_bm (0 = all),
+-- as the timetable shows them
+CREATE PROCEDURE sp_tkbDoiBuGio_Load_List_All_TKB(pHoc_ky INT, pNam_hoc VARCHAR(10), pID_lops VARCHAR(8000), pID_bm INT)
 BEGIN
     SELECT d.*, gv.Ma_cb, gv.Ho_ten, ltc.Ten_lop_tc, m.Ky_hieu, m.Ten_mon, mtc.Hoc_ky, mtc.Nam_hoc, p.Ten_phong AS Ten_phong_bu
     FROM tkbDoiBuGio d
@@ -30,7 +31,7 @@ BEGIN
     JOIN svMonHoc m ON m.ID_mon = mtc.ID_mon
     LEFT JOIN tkbGiaoVien gv ON gv.ID_cb = IFNULL(d.ID_cb, ltc.ID_cb)
     LEFT JOIN tkbPhongHoc p ON p.ID_phong = d.ID_phong_bu
-    WHERE mtc.Hoc_ky = pHoc_ky AND mtc.Nam_hoc = pNam_hoc AND d.Duyet = 1
+    WHERE mtc.Hoc_ky = pHoc_ky AND mtc.Nam_hoc = pNam_hoc AND d.Duyet = 1 AND (IFNULL(pID_bm, 0) = 0 OR m.ID_bm = pID_bm)
       AND (IFNULL(pID_lops, '') = '' OR EXISTS (SELECT 1 FROM tkbLopTinChiNienChe ln WHERE ln.ID_lop_tc = d.ID_lop_tc
            AND FIND_IN_SET(ln.ID_lop_nc, REPLACE(pID_lops, ' ', '')) > 0))
     ORDER BY d.Ngay_nghi, d.ID_doi_gio;
