@@ -128,10 +128,11 @@ Namespace Global.GarviLin.DAL
                         parameters(3) = New SqlParameter("@Diem", obj.Diem)
                         Return UDB.ExecuteSP("sp_svDiemThuongHocTap_Lock", parameters)
                     Else
-                        Dim parameters(2) As OracleParameter
+                        Dim parameters(3) As OracleParameter
                         parameters(0) = New OracleParameter(":ID_sv", CType(obj, DanhSachSinhVien).ID_sv)
                         parameters(1) = New OracleParameter(":Hoc_ky", obj.Hoc_ky)
                         parameters(2) = New OracleParameter(":Nam_hoc", obj.Nam_hoc)
+                        parameters(3) = New OracleParameter(":Diem", obj.Diem)
                         Return UDB.ExecuteSP("sp_svDiemThuongHocTap_Lock", parameters)
                     End If
                 Catch ex As Exception
@@ -159,6 +160,7 @@ Namespace Global.GarviLin.DAL
                         parameters(1) = New OracleParameter(":Diem", obj.Diem)
                         parameters(2) = New OracleParameter(":Hoc_ky", obj.Hoc_ky)
                         parameters(3) = New OracleParameter(":Nam_hoc", obj.Nam_hoc)
+                        parameters(4) = New OracleParameter(":Ly_do", obj.Ly_do)
                         Return UDB.ExecuteSP("sp_svDiemThuongHocTap_Insert", parameters)
                     End If
                 Catch ex As Exception
@@ -181,11 +183,12 @@ Namespace Global.GarviLin.DAL
                         parameters(4) = New SqlParameter("@Ly_do", obj.Ly_do)
                         Return UDB.ExecuteSP("sp_svDiemThuongHocTap_Update", parameters)
                     Else
-                        Dim parameters(3) As OracleParameter
+                        Dim parameters(4) As OracleParameter
                         parameters(0) = New OracleParameter(":ID_sv", CType(obj, DanhSachSinhVien).ID_sv)
                         parameters(1) = New OracleParameter(":Diem", obj.Diem)
                         parameters(2) = New OracleParameter(":Hoc_ky", obj.Hoc_ky)
                         parameters(3) = New OracleParameter(":Nam_hoc", obj.Nam_hoc)
+                        parameters(4) = New OracleParameter(":Ly_do", obj.Ly_do)
                         Return UDB.ExecuteSP("sp_svDiemThuongHocTap_Update", parameters)
                     End If
                 Catch ex As Exception
