@@ -321,6 +321,23 @@ Namespace Global.GarviLin.DAL
                         Else
                             Return False
                         End If
+                    Else
+                        Dim parameter(5) As OracleParameter
+
+                        parameter(0) = New OracleParameter(":ID_ngach_luong_qua_trinh", ID_ngach_luong_qua_trinh)
+                        parameter(1) = New OracleParameter(":Bac_luong_qua_trinh", Bac_luong_qua_trinh)
+                        parameter(2) = New OracleParameter(":ID_can_bo", ID_can_bo)
+                        parameter(3) = New OracleParameter(":Phan_tram_huong", Phan_tram_huong)
+                        parameter(4) = New OracleParameter(":He_so_luong_qua_trinh", He_so_luong_qua_trinh)
+                        parameter(5) = New OracleParameter(":Phan_tram_vuot_khung_qua_trinh", Phan_tram_vuot_khung_qua_trinh)
+
+                        Dim table As DataTable = UDB.SelectTableSP("sp_hrLuongQuaTrinh_CheckExist", parameter)
+
+                        If table.Rows.Count > 0 Then
+                            Return True
+                        Else
+                            Return False
+                        End If
                     End If
                 Catch ex As Exception
                     Throw ex
