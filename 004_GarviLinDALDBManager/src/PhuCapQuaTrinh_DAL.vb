@@ -260,6 +260,13 @@ Public Class PhuCapQuaTrinh_DAL
                 Else
                     Return False
                 End If
+            Else
+                Dim args(3) As OracleClient.OracleParameter
+                args(0) = New OracleClient.OracleParameter(":ID_can_bo", ID_can_bo)
+                args(1) = New OracleClient.OracleParameter(":ID_loai_phu_cap", ID_loai_phu_cap)
+                args(2) = New OracleClient.OracleParameter(":He_so_phu_cap_qua_trinh", He_so_phu_cap_qua_trinh)
+                args(3) = New OracleClient.OracleParameter(":Phan_tram_phu_cap_qua_trinh", Phan_tram_phu_cap_qua_trinh)
+                Return UDB.SelectTableSP("sp_hrPhuCapQuaTrinh_CheckExist", args).Rows.Count > 0
             End If
         Catch ex As Exception
             Throw ex

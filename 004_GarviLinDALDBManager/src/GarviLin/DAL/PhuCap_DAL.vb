@@ -73,9 +73,8 @@ Namespace Global.GarviLin.DAL
 
                         Return UDB.ExecuteSP("sp_hrPhuCap_Insert", parameter)
                     Else
-                        ' The array has nine slots (0 to 8), and indexes 0 to 5 are filled. The
-                        ' Oracle call sends no amount.
-                        Dim parameter(8) As OracleParameter
+                        ' Six slots (0 to 5), all filled. The Oracle call sends no amount.
+                        Dim parameter(5) As OracleParameter
 
                         parameter(0) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
                         parameter(1) = New OracleParameter(":ID_loai_phu_cap", obj.ID_loai_phu_cap)
@@ -180,6 +179,13 @@ Namespace Global.GarviLin.DAL
                         Else
                             Return False
                         End If
+                    Else
+                        Dim parameter(1) As OracleParameter
+
+                        parameter(0) = New OracleParameter(":ID_loai_phu_cap", ID_loai_phu_cap)
+                        parameter(1) = New OracleParameter(":ID_can_bo", ID_can_bo)
+
+                        Return UDB.SelectTableSP("sp_hrPhuCap_CheckExist", parameter).Rows.Count > 0
                     End If
                 Catch ex As Exception
                     Throw ex
