@@ -161,29 +161,29 @@ Public Class HoSoChinhTri_DAL
                 ' The Integer returned is whatever UDB.ExecuteSP returns for this procedure.
                 Return UDB.ExecuteSP("sp_hrHoSoChinhTri_Insert", arrPara)
             Else
-                ' 38 slots, 0 to 37. The Oracle parameter list is shorter than the SQL Server
+                ' 39 slots, 0 to 38. The Oracle parameter list is shorter than the SQL Server
                 ' one, and both must match their own procedure.
-                Dim arrPara(37) As OracleParameter
+                Dim arrPara(38) As OracleParameter
 
                 ' Oracle parameter names carry the ":" prefix where SQL Server uses "@".
                 arrPara(0) = New OracleParameter(":Dang_vien", obj.Dang_vien)
                 arrPara(1) = New OracleParameter(":So_the_dang_vien", obj.So_the_dang_vien)
-                arrPara(2) = New OracleParameter(":Ngay_vao_dang", obj.Ngay_vao_dang)
-                arrPara(3) = New OracleParameter(":Ngay_vao_dang_chinh_thuc", obj.Ngay_vao_dang_chinh_thuc)
+                arrPara(2) = New OracleParameter(":Ngay_vao_dang", If(obj.Ngay_vao_dang = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_vao_dang)))
+                arrPara(3) = New OracleParameter(":Ngay_vao_dang_chinh_thuc", If(obj.Ngay_vao_dang_chinh_thuc = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_vao_dang_chinh_thuc)))
                 arrPara(4) = New OracleParameter(":Noi_ket_nap_dang", obj.Noi_ket_nap_dang)
                 arrPara(5) = New OracleParameter(":Doan_vien", obj.Doan_vien)
-                arrPara(6) = New OracleParameter(":Ngay_vao_doan", obj.Ngay_vao_doan)
+                arrPara(6) = New OracleParameter(":Ngay_vao_doan", If(obj.Ngay_vao_doan = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_vao_doan)))
                 arrPara(7) = New OracleParameter(":Noi_vao_doan", obj.Noi_vao_doan)
                 arrPara(8) = New OracleParameter(":Tinh_trang_suc_khoe", obj.Tinh_trang_suc_khoe)
                 arrPara(9) = New OracleParameter(":Chieu_cao", obj.Chieu_cao)
                 arrPara(10) = New OracleParameter(":Can_nang", obj.Can_nang)
                 arrPara(11) = New OracleParameter(":Nhom_mau", obj.Nhom_mau)
                 arrPara(12) = New OracleParameter(":Tham_gia_quan_doi", obj.Tham_gia_quan_doi)
-                arrPara(13) = New OracleParameter(":Ngay_nhap_ngu", obj.Ngay_nhap_ngu)
-                arrPara(14) = New OracleParameter(":Ngay_tham_gia_CM", obj.Ngay_tham_gia_CM)
+                arrPara(13) = New OracleParameter(":Ngay_nhap_ngu", If(obj.Ngay_nhap_ngu = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_nhap_ngu)))
+                arrPara(14) = New OracleParameter(":Ngay_tham_gia_CM", If(obj.Ngay_tham_gia_CM = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_tham_gia_CM)))
                 arrPara(15) = New OracleParameter(":Cap_bac", obj.Cap_bac)
                 arrPara(16) = New OracleParameter(":Chuc_vu_quan_doi", obj.Chuc_vu_quan_doi)
-                arrPara(17) = New OracleParameter(":Ngay_xuat_ngu", obj.Ngay_xuat_ngu)
+                arrPara(17) = New OracleParameter(":Ngay_xuat_ngu", If(obj.Ngay_xuat_ngu = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_xuat_ngu)))
                 arrPara(18) = New OracleParameter(":Ly_do_xuat_ngu", obj.Ly_do_xuat_ngu)
                 arrPara(19) = New OracleParameter(":Thuong_tat", obj.Thuong_tat)
                 arrPara(20) = New OracleParameter(":Muc_do_thuong_tat", obj.Muc_do_thuong_tat)
@@ -202,8 +202,9 @@ Public Class HoSoChinhTri_DAL
                 arrPara(33) = New OracleParameter(":Lich_su_ban_than3", obj.Lich_su_ban_than3)
                 arrPara(34) = New OracleParameter(":CreateUserName", obj.CreateUserName)
                 arrPara(35) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
-                arrPara(36) = New OracleParameter(":CreateDate", obj.CreateDate)
-                arrPara(37) = New OracleParameter(":ModifyDate", obj.ModifyDate)
+                arrPara(36) = New OracleParameter(":CreateDate", If(obj.CreateDate = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.CreateDate)))
+                arrPara(37) = New OracleParameter(":ModifyDate", If(obj.ModifyDate = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.ModifyDate)))
+                arrPara(38) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
 
                 Return UDB.ExecuteSP("sp_hrHoSoChinhTri_Insert", arrPara)
             End If
@@ -321,28 +322,28 @@ Public Class HoSoChinhTri_DAL
                 ' Returns what UDB.ExecuteSP reports for the update procedure.
                 Return UDB.ExecuteSP("sp_hrHoSoChinhTri_Update", arrPara)
             Else
-                ' 39 slots, 0 to 38: the 38 insert fields plus ID_can_bo at slot 0.
+                ' 39 slots, 0 to 38: the insert fields, with ID_can_bo at slot 0.
                 Dim arrPara(38) As OracleParameter
 
                 arrPara(0) = New OracleParameter(":ID_can_bo", ID_can_bo)
                 arrPara(1) = New OracleParameter(":Dang_vien", obj.Dang_vien)
                 arrPara(2) = New OracleParameter(":So_the_dang_vien", obj.So_the_dang_vien)
-                arrPara(3) = New OracleParameter(":Ngay_vao_dang", obj.Ngay_vao_dang)
-                arrPara(4) = New OracleParameter(":Ngay_vao_dang_chinh_thuc", obj.Ngay_vao_dang_chinh_thuc)
+                arrPara(3) = New OracleParameter(":Ngay_vao_dang", If(obj.Ngay_vao_dang = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_vao_dang)))
+                arrPara(4) = New OracleParameter(":Ngay_vao_dang_chinh_thuc", If(obj.Ngay_vao_dang_chinh_thuc = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_vao_dang_chinh_thuc)))
                 arrPara(5) = New OracleParameter(":Noi_ket_nap_dang", obj.Noi_ket_nap_dang)
                 arrPara(6) = New OracleParameter(":Doan_vien", obj.Doan_vien)
-                arrPara(7) = New OracleParameter(":Ngay_vao_doan", obj.Ngay_vao_doan)
+                arrPara(7) = New OracleParameter(":Ngay_vao_doan", If(obj.Ngay_vao_doan = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_vao_doan)))
                 arrPara(8) = New OracleParameter(":Noi_vao_doan", obj.Noi_vao_doan)
                 arrPara(9) = New OracleParameter(":Tinh_trang_suc_khoe", obj.Tinh_trang_suc_khoe)
                 arrPara(10) = New OracleParameter(":Chieu_cao", obj.Chieu_cao)
                 arrPara(11) = New OracleParameter(":Can_nang", obj.Can_nang)
                 arrPara(12) = New OracleParameter(":Nhom_mau", obj.Nhom_mau)
                 arrPara(13) = New OracleParameter(":Tham_gia_quan_doi", obj.Tham_gia_quan_doi)
-                arrPara(14) = New OracleParameter(":Ngay_nhap_ngu", obj.Ngay_nhap_ngu)
-                arrPara(15) = New OracleParameter(":Ngay_tham_gia_CM", obj.Ngay_tham_gia_CM)
+                arrPara(14) = New OracleParameter(":Ngay_nhap_ngu", If(obj.Ngay_nhap_ngu = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_nhap_ngu)))
+                arrPara(15) = New OracleParameter(":Ngay_tham_gia_CM", If(obj.Ngay_tham_gia_CM = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_tham_gia_CM)))
                 arrPara(16) = New OracleParameter(":Cap_bac", obj.Cap_bac)
                 arrPara(17) = New OracleParameter(":Chuc_vu_quan_doi", obj.Chuc_vu_quan_doi)
-                arrPara(18) = New OracleParameter(":Ngay_xuat_ngu", obj.Ngay_xuat_ngu)
+                arrPara(18) = New OracleParameter(":Ngay_xuat_ngu", If(obj.Ngay_xuat_ngu = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.Ngay_xuat_ngu)))
                 arrPara(19) = New OracleParameter(":Ly_do_xuat_ngu", obj.Ly_do_xuat_ngu)
                 arrPara(20) = New OracleParameter(":Thuong_tat", obj.Thuong_tat)
                 arrPara(21) = New OracleParameter(":Muc_do_thuong_tat", obj.Muc_do_thuong_tat)
@@ -361,8 +362,8 @@ Public Class HoSoChinhTri_DAL
                 arrPara(34) = New OracleParameter(":Lich_su_ban_than3", obj.Lich_su_ban_than3)
                 arrPara(35) = New OracleParameter(":CreateUserName", obj.CreateUserName)
                 arrPara(36) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
-                arrPara(37) = New OracleParameter(":CreateDate", obj.CreateDate)
-                arrPara(38) = New OracleParameter(":ModifyDate", obj.ModifyDate)
+                arrPara(37) = New OracleParameter(":CreateDate", If(obj.CreateDate = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.CreateDate)))
+                arrPara(38) = New OracleParameter(":ModifyDate", If(obj.ModifyDate = DateTime.MinValue, CObj(DBNull.Value), CObj(obj.ModifyDate)))
 
                 Return UDB.ExecuteSP("sp_hrHoSoChinhTri_Update", arrPara)
             End If
@@ -394,7 +395,7 @@ Public Class HoSoChinhTri_DAL
 
     ''' <summary>
     ''' True when the check procedure returns at least one row for ID_can_bo, False when it
-    ''' returns none. Only the SQL Server path runs a query.
+    ''' returns none. Both the SQL Server and the Oracle path run the query.
     ''' </summary>
     Public Function CheckExist_HoSoChinhTri(ByVal ID_can_bo As Integer) As Boolean
         Try
@@ -403,6 +404,14 @@ Public Class HoSoChinhTri_DAL
                 arrPara(0) = New SqlParameter("@ID_can_bo", ID_can_bo)
                 Dim dt As DataTable = UDB.SelectTableSP("sp_hrHoSoChinhTri_CheckExist", arrPara)
                 ' Only the row count matters; row contents are not read.
+                If (dt.Rows.Count > 0) Then
+                    Return True
+                Else : Return False
+                End If
+            Else
+                Dim arrPara(0) As OracleParameter
+                arrPara(0) = New OracleParameter(":ID_can_bo", ID_can_bo)
+                Dim dt As DataTable = UDB.SelectTableSP("sp_hrHoSoChinhTri_CheckExist", arrPara)
                 If (dt.Rows.Count > 0) Then
                     Return True
                 Else : Return False
@@ -416,8 +425,8 @@ Public Class HoSoChinhTri_DAL
 
     ''' <summary>
     ''' Adds only the three personal-history fields for obj.ID_can_bo, stamped with
-    ''' CreateUserName. The other record fields are not sent. Only the SQL Server path calls the
-    ''' procedure.
+    ''' CreateUserName. The other record fields are not sent. Both the SQL Server and the Oracle
+    ''' path call the procedure.
     ''' </summary>
     Public Function Insert_HoSoChinhTri_LichSuBanThan(ByVal obj As Entity.Entity.HoSoChinhTri) As Integer
         Try
@@ -430,6 +439,14 @@ Public Class HoSoChinhTri_DAL
                 arrPara(3) = New SqlParameter("@Lich_su_ban_than3", obj.Lich_su_ban_than3)
                 arrPara(4) = New SqlParameter("@CreateUserName", obj.CreateUserName)
                 Return UDB.ExecuteSP("sp_hrHoSoChinhTri_LichSuBanThan_Insert", arrPara)
+            Else
+                Dim arrPara(4) As OracleParameter
+                arrPara(0) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
+                arrPara(1) = New OracleParameter(":Lich_su_ban_than1", obj.Lich_su_ban_than1)
+                arrPara(2) = New OracleParameter(":Lich_su_ban_than2", obj.Lich_su_ban_than2)
+                arrPara(3) = New OracleParameter(":Lich_su_ban_than3", obj.Lich_su_ban_than3)
+                arrPara(4) = New OracleParameter(":CreateUserName", obj.CreateUserName)
+                Return UDB.ExecuteSP("sp_hrHoSoChinhTri_LichSuBanThan_Insert", arrPara)
             End If
 
         Catch ex As Exception
@@ -439,8 +456,8 @@ Public Class HoSoChinhTri_DAL
 
     ''' <summary>
     ''' Updates only the three personal-history fields for the ID_can_bo argument, stamped with
-    ''' ModifyUserName. As in Update_HoSoChinhTri, obj.ID_can_bo is not read. Only the SQL
-    ''' Server path calls the procedure.
+    ''' ModifyUserName. As in Update_HoSoChinhTri, obj.ID_can_bo is not read. Both the SQL
+    ''' Server and the Oracle path call the procedure.
     ''' </summary>
     Public Function Update_HoSoChinhTri_LichSuBanThan(ByVal obj As Entity.Entity.HoSoChinhTri, ByVal ID_can_bo As Integer) As Integer
         Try
@@ -453,6 +470,15 @@ Public Class HoSoChinhTri_DAL
                 arrPara(3) = New SqlParameter("@Lich_su_ban_than3", obj.Lich_su_ban_than3)
                 ' The update records ModifyUserName where the insert records CreateUserName.
                 arrPara(4) = New SqlParameter("@ModifyUserName", obj.ModifyUserName)
+
+                Return UDB.ExecuteSP("sp_hrHoSoChinhTri_LichSuBanThan_Update", arrPara)
+            Else
+                Dim arrPara(4) As OracleParameter
+                arrPara(0) = New OracleParameter(":ID_can_bo", ID_can_bo)
+                arrPara(1) = New OracleParameter(":Lich_su_ban_than1", obj.Lich_su_ban_than1)
+                arrPara(2) = New OracleParameter(":Lich_su_ban_than2", obj.Lich_su_ban_than2)
+                arrPara(3) = New OracleParameter(":Lich_su_ban_than3", obj.Lich_su_ban_than3)
+                arrPara(4) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
 
                 Return UDB.ExecuteSP("sp_hrHoSoChinhTri_LichSuBanThan_Update", arrPara)
             End If
