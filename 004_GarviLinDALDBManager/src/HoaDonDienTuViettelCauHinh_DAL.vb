@@ -97,7 +97,7 @@ Public Class HoaDonDienTuViettelCauHinh_DAL
                 Dim arrParam(0) As SqlParameter
                 arrParam(0) = New SqlParameter("@ID", ID)
                 Dim dt As DataTable
-                dt = UDB.SelectTableSP("sp_htHoaDonDienTuViettelCauHinh_CheckExist")
+                dt = UDB.SelectTableSP("sp_htHoaDonDienTuViettelCauHinh_CheckExist", arrParam)
                 ' Any returned row counts as existing, whatever it holds. An empty table gives
                 ' False.
                 If dt.Rows.Count > 0 Then

@@ -35,9 +35,8 @@ CREATE PROCEDURE sp_htHoaDonDienTuViettelCauHinh_Delete(IN pID INT)
 BEGIN
     DELETE FROM htHoaDonDienTuViettelCauHinh WHERE ID = pID;
 END$$
--- The caller sends no key: a settings row exists or not.
-CREATE PROCEDURE sp_htHoaDonDienTuViettelCauHinh_CheckExist()
+CREATE PROCEDURE sp_htHoaDonDienTuViettelCauHinh_CheckExist(IN pID INT)
 BEGIN
-    SELECT * FROM htHoaDonDienTuViettelCauHinh;
+    SELECT * FROM htHoaDonDienTuViettelCauHinh WHERE ID = pID;
 END$$
 DELIMITER ;

@@ -13,13 +13,14 @@ Public Class HoaDonDienTuViettelCauHinhTest
         obj.templateCode = "01GTKT0/001" : obj.invoiceSeries = "AA/21E" : obj.sellerLegalName = "Trường Đại học Thử"
         obj.sellerTaxCode = "0100109106" : obj.Supplier = "VIETTEL"
         Assert.Equal(1, dal.Insert_HoaDonDienTuViettelCauHinh(obj))
-        Assert.True(dal.CheckExist_HoaDonDienTuViettelCauHinh(0))
         Dim id As Integer = CInt(dal.Load_HoaDonDienTuViettelCauHinh_List().Select("LinkAPI = '" & code & "'")(0)("ID"))
+        Assert.True(dal.CheckExist_HoaDonDienTuViettelCauHinh(id))
         obj.invoiceSeries = "AB/22E"
         Assert.Equal(1, dal.Update_HoaDonDienTuViettelCauHinh(obj, id))
         Assert.Equal("AB/22E", dal.Load_HoaDonDienTuViettelCauHinh_List().Select("ID = " & id)(0)("invoiceSeries"))
         Assert.Equal(1, dal.Delete_HoaDonDienTuViettelCauHinh(id))
         Assert.Equal(0, dal.Delete_HoaDonDienTuViettelCauHinh(id))
+        Assert.False(dal.CheckExist_HoaDonDienTuViettelCauHinh(id))
         Assert.Empty(dal.Load_HoaDonDienTuViettelCauHinh_List().Select("LinkAPI = '" & code & "'"))
     End Sub
 End Class
