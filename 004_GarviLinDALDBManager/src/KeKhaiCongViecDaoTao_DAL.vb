@@ -81,7 +81,7 @@ Public Class KeKhaiCongViecDaoTao_DAL
                 ' Upper bound 16 gives 17 slots: the record ID plus the same 16 values that Insert
                 ' sends.
                 ReDim _params(16)
-                _params(0) = New SqlParameter("@ID_cv_dt", obj.ID_cv_dt)
+                _params(0) = New SqlParameter("@ID_cv_dt", ID_cv_dt)
                 _params(1) = New SqlParameter("@Hoc_ky", obj.Hoc_ky)
                 _params(2) = New SqlParameter("@Nam_hoc", obj.Nam_hoc)
                 _params(3) = New SqlParameter("@ID_cong_viec", obj.ID_cong_viec)
