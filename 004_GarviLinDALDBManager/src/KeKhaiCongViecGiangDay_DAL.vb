@@ -260,7 +260,9 @@ Public Class KeKhaiCongViecGiangDay_DAL
                 p(0) = New SqlParameter("@ID_lop_tc", ID_lop_tc)
                 Return GarviLin.Machine.UDB.SelectTableSP("sp_gdCaHoc_Load", p)
             Else
-                Return GarviLin.Machine.UDB.SelectTableSP("sp_gdCaHoc_Load")
+                Dim p(0) As OracleParameter
+                p(0) = New OracleParameter(":ID_lop_tc", ID_lop_tc)
+                Return GarviLin.Machine.UDB.SelectTableSP("sp_gdCaHoc_Load", p)
             End If
         Catch ex As Exception
             Throw ex
