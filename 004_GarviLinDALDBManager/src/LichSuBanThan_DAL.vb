@@ -15,10 +15,16 @@ Public Class LichSuBanThan_DAL
     ''' <param name="ID_can_bo">ID cán bộ</param>
     Public Function Load_LichSuBanThan_List(ByVal ID_can_bo As Integer) As DataTable
         Try
-            Dim p(0) As SqlParameter
-            p(0) = New SqlParameter("@ID_can_bo", ID_can_bo)
-            ' Returns every history row for the one employee given by ID_can_bo.
-            Return UDB.SelectTableSP("sp_hrLichSuBanThan_Load_List", p)
+            If gDBType = DataBaseType.M_SQL Then
+                Dim p(0) As SqlParameter
+                p(0) = New SqlParameter("@ID_can_bo", ID_can_bo)
+                ' Returns every history row for the one employee given by ID_can_bo.
+                Return UDB.SelectTableSP("sp_hrLichSuBanThan_Load_List", p)
+            Else
+                Dim p(0) As OracleParameter
+                p(0) = New OracleParameter(":ID_can_bo", ID_can_bo)
+                Return UDB.SelectTableSP("sp_hrLichSuBanThan_Load_List", p)
+            End If
         Catch ex As Exception
             Throw ex
         End Try
@@ -43,16 +49,18 @@ Public Class LichSuBanThan_DAL
                 p(6) = New SqlParameter("@Lich_su_ban_than3", obj.Lich_su_ban_than3)
                 Return UDB.ExecuteSP("sp_hrLichSuBanThan_Insert", p)
             Else
-                ' p(4) gives five slots. Of the three time fields, the Oracle call sends only
-                ' Thoi_gian1, along with the employee ID and all three history texts. Adding a
+                ' p(6) gives seven slots. The Oracle call sends all three time fields,
+                ' along with the employee ID and all three history texts. Adding a
                 ' field here means raising the array bound too, or the new index is out of
                 ' range.
-                Dim p(4) As OracleParameter
+                Dim p(6) As OracleParameter
                 p(0) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
                 p(1) = New OracleParameter(":Thoi_gian1", obj.Thoi_gian1)
-                p(2) = New OracleParameter(":Lich_su_ban_than1", obj.Lich_su_ban_than1)
-                p(3) = New OracleParameter(":Lich_su_ban_than2", obj.Lich_su_ban_than2)
-                p(4) = New OracleParameter(":Lich_su_ban_than3", obj.Lich_su_ban_than3)
+                p(2) = New OracleParameter(":Thoi_gian2", obj.Thoi_gian2)
+                p(3) = New OracleParameter(":Thoi_gian3", obj.Thoi_gian3)
+                p(4) = New OracleParameter(":Lich_su_ban_than1", obj.Lich_su_ban_than1)
+                p(5) = New OracleParameter(":Lich_su_ban_than2", obj.Lich_su_ban_than2)
+                p(6) = New OracleParameter(":Lich_su_ban_than3", obj.Lich_su_ban_than3)
                 Return UDB.ExecuteSP("sp_hrLichSuBanThan_Insert", p)
             End If
         Catch ex As Exception
@@ -81,15 +89,17 @@ Public Class LichSuBanThan_DAL
                 p(7) = New SqlParameter("@Lich_su_ban_than3", obj.Lich_su_ban_than3)
                 Return UDB.ExecuteSP("sp_hrLichSuBanThan_Update", p)
             Else
-                ' This has the same shape as the insert plus the row ID: six slots, p(0) to
-                ' p(5), again with Thoi_gian1 only.
-                Dim p(5) As OracleParameter
+                ' This has the same shape as the insert plus the row ID: eight slots, p(0) to
+                ' p(7), again with all three time fields.
+                Dim p(7) As OracleParameter
                 p(0) = New OracleParameter(":ID_lich_su_ban_than", obj.ID_lich_su_ban_than)
                 p(1) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
                 p(2) = New OracleParameter(":Thoi_gian1", obj.Thoi_gian1)
-                p(3) = New OracleParameter(":Lich_su_ban_than1", obj.Lich_su_ban_than1)
-                p(4) = New OracleParameter(":Lich_su_ban_than2", obj.Lich_su_ban_than2)
-                p(5) = New OracleParameter(":Lich_su_ban_than3", obj.Lich_su_ban_than3)
+                p(3) = New OracleParameter(":Thoi_gian2", obj.Thoi_gian2)
+                p(4) = New OracleParameter(":Thoi_gian3", obj.Thoi_gian3)
+                p(5) = New OracleParameter(":Lich_su_ban_than1", obj.Lich_su_ban_than1)
+                p(6) = New OracleParameter(":Lich_su_ban_than2", obj.Lich_su_ban_than2)
+                p(7) = New OracleParameter(":Lich_su_ban_than3", obj.Lich_su_ban_than3)
                 Return UDB.ExecuteSP("sp_hrLichSuBanThan_Update", p)
             End If
         Catch ex As Exception
