@@ -76,9 +76,15 @@ Public Class LuongThang_DAL
     Public Function Load_LuongThang_DaXet_List_All(ByVal ID_phong_ban_list As String) As DataTable
         Try
 
-            Dim par(0) As SqlParameter
-            par(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
-            Return SelectTableSP("sp_hrLuongThang_Load_List_All", par)
+            If gDBType = 0 Then
+                Dim par(0) As SqlParameter
+                par(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
+                Return SelectTableSP("sp_hrLuongThang_Load_List_All", par)
+            Else
+                Dim par(0) As OracleClient.OracleParameter
+                par(0) = New OracleClient.OracleParameter(":ID_phong_ban_list", ID_phong_ban_list)
+                Return SelectTableSP("sp_hrLuongThang_Load_List_All", par)
+            End If
         Catch ex As Exception
             Throw ex
         End Try
