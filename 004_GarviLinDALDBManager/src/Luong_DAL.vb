@@ -37,9 +37,15 @@ Public Class Luong_DAL
     Public Function Load_Luong_List(ByVal ID_phong_ban_list As String) As DataTable
         Try
 
-            Dim args(0) As SqlParameter
-            args(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
-            Return UDB.SelectTableSP("sp_hrLuong_Load_List", args)
+            If gDBType = DBType.SQLSERVER Then
+                Dim args(0) As SqlParameter
+                args(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
+                Return UDB.SelectTableSP("sp_hrLuong_Load_List", args)
+            Else
+                Dim args(0) As OracleParameter
+                args(0) = New OracleParameter(":ID_phong_ban_list", ID_phong_ban_list)
+                Return UDB.SelectTableSP("sp_hrLuong_Load_List", args)
+            End If
 
 
         Catch ex As System.Exception
@@ -85,7 +91,7 @@ Public Class Luong_DAL
                 args(12) = New SqlParameter("@He_so_chenh_lech_luong", IIf(obj.He_so_chenh_lech_luong.ToString() = "", 0, obj.He_so_chenh_lech_luong))
                 Return UDB.ExecuteSP("sp_hrLuong_Insert", args)
             Else
-                Dim args(9) As OracleParameter
+                Dim args(15) As OracleParameter
                 args(0) = New OracleParameter(":ID_ngach_luong", obj.ID_ngach_luong)
                 args(1) = New OracleParameter(":Bac_luong", obj.Bac_luong)
                 args(2) = New OracleParameter(":Ngay_huong_luong", obj.Ngay_huong_luong)
@@ -96,6 +102,12 @@ Public Class Luong_DAL
                 args(7) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
                 args(8) = New OracleParameter(":CreateDate", obj.CreateDate)
                 args(9) = New OracleParameter(":ModifyDate", obj.ModifyDate)
+                args(10) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
+                args(11) = New OracleParameter(":So_tien_luong", obj.So_tien_luong)
+                args(12) = New OracleParameter(":Ghi_chu_luong_hien_tai", obj.Ghi_chu_luong_hien_tai)
+                args(13) = New OracleParameter(":Phan_tram_vuot_khung", obj.Phan_tram_vuot_khung)
+                args(14) = New OracleParameter(":Phu_cap_uu_dai", obj.Phu_cap_uu_dai)
+                args(15) = New OracleParameter(":He_so_chenh_lech_luong", obj.He_so_chenh_lech_luong)
                 Return UDB.ExecuteSP("sp_hrLuong_Insert", args)
             End If
         Catch ex As System.Exception
@@ -136,8 +148,8 @@ Public Class Luong_DAL
                 args(12) = New SqlParameter("@He_so_chenh_lech_luong", obj.He_so_chenh_lech_luong)
                 Return UDB.ExecuteSP("sp_hrLuong_Update", args)
             Else
-                ' args(10) declares 11 slots, indexes 0 to 10, all filled below.
-                Dim args(10) As OracleParameter
+                ' args(15) declares 16 slots, indexes 0 to 15, all filled below.
+                Dim args(15) As OracleParameter
                 args(0) = New OracleParameter(":ID_can_bo", ID_can_bo)
                 args(1) = New OracleParameter(":ID_ngach_luong", obj.ID_ngach_luong)
                 args(2) = New OracleParameter(":Bac_luong", obj.Bac_luong)
@@ -149,6 +161,11 @@ Public Class Luong_DAL
                 args(8) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
                 args(9) = New OracleParameter(":CreateDate", obj.CreateDate)
                 args(10) = New OracleParameter(":ModifyDate", obj.ModifyDate)
+                args(11) = New OracleParameter(":So_tien_luong", obj.So_tien_luong)
+                args(12) = New OracleParameter(":Ghi_chu_luong_hien_tai", obj.Ghi_chu_luong_hien_tai)
+                args(13) = New OracleParameter(":Phan_tram_vuot_khung", obj.Phan_tram_vuot_khung)
+                args(14) = New OracleParameter(":Phu_cap_uu_dai", obj.Phu_cap_uu_dai)
+                args(15) = New OracleParameter(":He_so_chenh_lech_luong", obj.He_so_chenh_lech_luong)
                 Return UDB.ExecuteSP("sp_hrLuong_Update", args)
             End If
         Catch ex As System.Exception
