@@ -26,10 +26,17 @@ Public Class NghiHuu_DAL
     Public Function Load_NghiHuu_List(ByVal ID_phong_ban_list As String) As DataTable
 
         Try
-            Dim prs(0) As SqlParameter
-            prs(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
+            If gDBType = enumDBType.SQL Then
+                Dim prs(0) As SqlParameter
+                prs(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
 
-            Return UDB.SelectTableSP("sp_hrNghiHuu_Load_List", prs)
+                Return UDB.SelectTableSP("sp_hrNghiHuu_Load_List", prs)
+            Else
+                Dim prs(0) As OracleParameter
+                prs(0) = New OracleParameter(":ID_phong_ban_list", ID_phong_ban_list)
+
+                Return UDB.SelectTableSP("sp_hrNghiHuu_Load_List", prs)
+            End If
         Catch ex As Exception
             Throw ex
         End Try
@@ -108,7 +115,7 @@ Public Class NghiHuu_DAL
 
                 Return UDB.ExecuteSP("sp_hrNghiHuu_Update", prs)
             Else
-                Dim prs(13) As OracleParameter
+                Dim prs(10) As OracleParameter
 
                 prs(0) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
                 prs(1) = New OracleParameter(":ID_quyet_dinh_nghi_huu", obj.ID_quyet_dinh_nghi_huu)
