@@ -34,9 +34,15 @@ Public Class LuongDaXet_DAL
     ''' </summary>
     Public Function Load_LuongDaXet_List(ByVal ID_phong_ban_list As String) As DataTable
         Try
-            Dim oParam(0) As SqlParameter
-            oParam(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
-            Return SelectTableSP("sp_hrLuongDaXet_Load_List", oParam)
+            If gDBType = DBTypeEnum.SqlDatabase Then
+                Dim oParam(0) As SqlParameter
+                oParam(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
+                Return SelectTableSP("sp_hrLuongDaXet_Load_List", oParam)
+            Else
+                Dim oParam(0) As OracleParameter
+                oParam(0) = New OracleParameter(":ID_phong_ban_list", ID_phong_ban_list)
+                Return SelectTableSP("sp_hrLuongDaXet_Load_List", oParam)
+            End If
         Catch ex As Exception
             Throw ex
         End Try

@@ -105,8 +105,13 @@ Public Class QuyetDinh_DAL
         Try
 
             Dim objParam() As Object
-            ReDim objParam(0)
-            objParam(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
+            If gDBType = enumDBType.SQLServer Then
+                ReDim objParam(0)
+                objParam(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
+            Else
+                ReDim objParam(0)
+                objParam(0) = New OracleParameter(":ID_phong_ban_list", ID_phong_ban_list)
+            End If
             Return UDB.SelectTableSP("sp_hrQuyetDinh_Load_List_all", objParam)
         Catch ex As Exception
             Throw ex

@@ -5,8 +5,8 @@ Imports System.Data.OracleClient
 
 Public Class ThoiGianGianDoan_DAL
     ''' <summary>
-    ''' This always builds a SqlParameter, whatever gDBType holds. Insert and Update are the only
-    ''' methods in this class that branch on gDBType.
+    ''' This always builds a SqlParameter, whatever gDBType holds. Load_ThoiGianGianDoan_List,
+    ''' Insert and Update are the only methods in this class that branch on gDBType.
     ''' </summary>
     Public Function Load_ThoiGianGianDoan(ByVal ID_can_bo As Integer) As DataTable
 
@@ -21,9 +21,15 @@ Public Class ThoiGianGianDoan_DAL
     ''' </summary>
     Public Function Load_ThoiGianGianDoan_List(ByVal ID_phong_ban_list As String) As DataTable
         Try
-            Dim arParam(0) As SqlParameter
-            arParam(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
-            Return UDB.SelectTableSP("sp_hrThoiGianGianDoan_Load_List", arParam)
+            If gDBType = GlobalVN.DBType.SQLServer Then
+                Dim arParam(0) As SqlParameter
+                arParam(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
+                Return UDB.SelectTableSP("sp_hrThoiGianGianDoan_Load_List", arParam)
+            Else
+                Dim arParam(0) As OracleParameter
+                arParam(0) = New OracleParameter(":ID_phong_ban_list", ID_phong_ban_list)
+                Return UDB.SelectTableSP("sp_hrThoiGianGianDoan_Load_List", arParam)
+            End If
 
         Catch ex As Exception
             Throw ex

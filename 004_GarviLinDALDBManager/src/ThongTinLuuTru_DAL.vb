@@ -24,9 +24,15 @@ Public Class ThongTinLuuTru_DAL
     ''' </summary>
     Public Function Load_ThongTinLuuTru_List(ByVal ID_phong_ban_list As String) As DataTable
         Try
-            Dim params(0) As SqlClient.SqlParameter
-            params(0) = New SqlClient.SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
-            Return GarviLin.Machine.UDB.SelectTableSP("sp_ThongTinLuuTru_Load_List", params)
+            If gDBType = 0 Then
+                Dim params(0) As SqlClient.SqlParameter
+                params(0) = New SqlClient.SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
+                Return GarviLin.Machine.UDB.SelectTableSP("sp_ThongTinLuuTru_Load_List", params)
+            Else
+                Dim params(0) As OracleClient.OracleParameter
+                params(0) = New OracleClient.OracleParameter(":ID_phong_ban_list", ID_phong_ban_list)
+                Return GarviLin.Machine.UDB.SelectTableSP("sp_ThongTinLuuTru_Load_List", params)
+            End If
         Catch ex As Exception
             Throw ex
         End Try

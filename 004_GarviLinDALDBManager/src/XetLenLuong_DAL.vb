@@ -43,9 +43,15 @@ Public Class XetLenLuong_DAL
     ''' </summary>
     Public Function Load_XetLenLuong_List(ByVal ID_phong_ban_list As String) As DataTable
         Try
-            Dim p(0) As SqlParameter
-            p(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
-            Return (UDB.SelectTableSP("sp_hrXetLenLuong_Load_List", p))
+            If gDBType = 0 Then
+                Dim p(0) As SqlParameter
+                p(0) = New SqlParameter("@ID_phong_ban_list", ID_phong_ban_list)
+                Return (UDB.SelectTableSP("sp_hrXetLenLuong_Load_List", p))
+            Else
+                Dim p(0) As OracleParameter
+                p(0) = New OracleParameter(":ID_phong_ban_list", ID_phong_ban_list)
+                Return (UDB.SelectTableSP("sp_hrXetLenLuong_Load_List", p))
+            End If
         Catch ex As Exception
             Throw ex
         End Try
