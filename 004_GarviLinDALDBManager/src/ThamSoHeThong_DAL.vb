@@ -125,7 +125,11 @@ Public Class ThamSoHeThong_DAL
     Public Function SaoLuuDuLieu(ByVal Database_name As String, ByVal Backup_name As String, ByVal File_name As String) As Integer
         Try
             If gDBType = 0 Then
-                Return CInt(UDB.ExecuteNonQuery("sp_htSaoLuuDuLieu"))
+                Dim param(2) As SqlParameter
+                param(0) = New SqlParameter("@Database_name", Database_name)
+                param(1) = New SqlParameter("@Backup_name", Backup_name)
+                param(2) = New SqlParameter("@File_name", File_name)
+                Return UDB.ExecuteSP("sp_htSaoLuuDuLieu", param)
             End If
         Catch ex As Exception
             Throw ex

@@ -26,10 +26,13 @@ BEGIN
     WHERE pDatabase_name IS NULL OR Database_name = pDatabase_name
     ORDER BY Ngay_sao_luu DESC;
 END$$
--- A procedure cannot write a backup file in MariaDB; this records the backup request in the history
-CREATE PROCEDURE sp_htSaoLuuDuLieu()
+-- A procedure cannot write a backup file in MariaDB; this records the backup request of the given database, backup
+-- name and file in the history (an empty name: database_yyyymmddhhmmss)
+CREATE PROCEDURE sp_htSaoLuuDuLieu(pDatabase_name VARCHAR(100), pBackup_name VARCHAR(200), pFile_name VARCHAR(500))
 BEGIN
-    INSERT INTO htLichSuSaoLuu (Server_name, Database_name, Backup_name, Ngay_sao_luu, UserName)
-    VALUES (@@hostname, DATABASE(), CONCAT(DATABASE(), '_', DATE_FORMAT(NOW(), '%Y%m%d%H%i%s')), NOW(), CURRENT_USER());
+    INSERT INTO htLichSuSaoLuu (Server_name, Database_name, Backup_name, File_name, Ngay_sao_luu, UserName)
+    VALUES (@@hostname, pDatabase_name,
+            COALESCE(NULLIF(pBackup_name, ''), CONCAT(pDatabase_name, '_', DATE_FORMAT(NOW(), '%Y%m%d%H%i%s'))),
+            pFile_name, NOW(), CURRENT_USER());
 END$$
 DELIMITER ;

@@ -21,8 +21,9 @@ Public Class ThamSoHeThongTest
         Assert.Equal(1, dal.Load_NhomThamSoHeThong(ph.ToString()).Rows.Count)
         Assert.Equal(2, dal.Load_ThamSoHeThong().Select("ID_ph = " & ph).Length)
         Dim before As Integer = dal.Load_Database_Backups_History("garvilin").Rows.Count
-        dal.SaoLuuDuLieu("garvilin", "", "")
+        dal.SaoLuuDuLieu("garvilin", "bk_" & key, "/tmp/" & key & ".bak")
         Assert.Equal(before + 1, dal.Load_Database_Backups_History("garvilin").Rows.Count)
+        Assert.Equal("/tmp/" & key & ".bak", dal.Load_Database_Backups_History("garvilin").Select("Backup_name = 'bk_" & key & "'")(0)("File_name"))
         Assert.True(dal.Load_LichSu_SaoLuu(Nothing, "garvilin").Rows.Count > before)
         UDB.Execute("DELETE FROM htThamSoHeThong WHERE ID_ph=" & ph)
     End Sub
