@@ -212,10 +212,10 @@ Public Class ToChucThiDangKyCaiThienDiem_DAL
                 Dim strSQL As String
                 ' Hoc_ky is an Integer, so its text is digits only. Nam_hoc is put inside
                 ' quotes with each ' doubled, so a quote in the value cannot end the literal.
-                ' Only rows where both Hoc_ky and Nam_hoc differ from the arguments get
+                ' Every row where Hoc_ky or Nam_hoc differs from the arguments gets
                 ' Cho_dang_ky=0. For example, with Hoc_ky 2, a row with Hoc_ky 2 from another
-                ' Nam_hoc keeps its flag.
-                strSQL = "UPDATE svToChucThiQuyDinhDangKy SET Cho_dang_ky=0 WHERE Hoc_ky<>" & Hoc_ky.ToString & " AND Nam_hoc<>'" & Replace(Nam_hoc, "'", "''") & "'"
+                ' Nam_hoc is closed too.
+                strSQL = "UPDATE svToChucThiQuyDinhDangKy SET Cho_dang_ky=0 WHERE Hoc_ky<>" & Hoc_ky.ToString & " OR Nam_hoc<>'" & Replace(Nam_hoc, "'", "''") & "'"
                 Return UDB.Execute(strSQL)
             Else
 
