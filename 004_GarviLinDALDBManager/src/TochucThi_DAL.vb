@@ -368,7 +368,7 @@ Public Class TochucThi_DAL
         Try
             Dim SQL As String = ""
             SQL = "UPDATE svToChucThiPhong SET So_sv=" & obj.So_sv.ToString & " WHERE ID_phong_thi=" & ID_phong_thi.ToString
-            UDB.Execute(SQL)
+            Return UDB.Execute(SQL)
         Catch ex As Exception
             Throw ex
         End Try
