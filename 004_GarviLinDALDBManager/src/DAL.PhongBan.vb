@@ -184,8 +184,8 @@ Public Class PhongBan_DAL
                 Dim Parameters(0) As OracleParameter
                 Parameters(0) = New OracleParameter(":Ma_phong_ban", Ma_phong_ban)
 
-                ' Any nonzero result, negative values included, counts as existing.
-                If UDB.ExecuteSP("sp_hrPhongBan_CheckExist_MaPhongBan", Parameters) = 0 Then
+                ' Any returned row means the code exists, as in the SQL Server branch.
+                If UDB.SelectTableSP("sp_hrPhongBan_CheckExist_MaPhongBan", Parameters).Rows.Count = 0 Then
                     Return False
                 Else
                     Return True

@@ -739,8 +739,8 @@ Public Class HoSoChinh_DAL
                 p(0) = New SqlParameter("@Ma_can_bo", Ma_can_bo)
                 p(1) = New SqlParameter("@ID_can_bo", ID_can_bo)
                 Dim dt As DataTable = UDB.SelectTableSP("sp_hrHoSoChinh_CheckExist_MaCanbo", p)
-                ' On SQL Server, the answer is whether any row comes back. The row's content is
-                ' never read, so one row and many rows both mean True.
+                ' On SQL Server and Oracle alike, the answer is whether any row comes back. The
+                ' row's content is never read, so one row and many rows both mean True.
                 If dt.Rows.Count > 0 Then
                     Return True
                 Else
@@ -750,7 +750,7 @@ Public Class HoSoChinh_DAL
                 Dim p(1) As OracleParameter
                 p(0) = New OracleParameter(":Ma_can_bo", Ma_can_bo)
                 p(1) = New OracleParameter(":ID_can_bo", ID_can_bo)
-                Return CBool(UDB.ExecuteSP("sp_hrHoSoChinh_CheckExist_MaCanbo", p))
+                Return UDB.SelectTableSP("sp_hrHoSoChinh_CheckExist_MaCanbo", p).Rows.Count > 0
             End If
         Catch ex As Exception
             Throw ex
@@ -776,7 +776,7 @@ Public Class HoSoChinh_DAL
             Else
                 Dim p(0) As OracleParameter
                 p(0) = New OracleParameter(":Ma_can_bo", Ma_can_bo)
-                Return CBool(UDB.ExecuteSP("sp_hrHoSoChinh_Import_CheckExist_MaCanbo", p))
+                Return UDB.SelectTableSP("sp_hrHoSoChinh_Import_CheckExist_MaCanbo", p).Rows.Count > 0
             End If
         Catch ex As Exception
             Throw ex

@@ -160,7 +160,7 @@ Public Class TruongTHPT_DAL
                 prmArr(1) = New OracleParameter(":Ma_tinh_THPT", Ma_tinh_THPT)
                 prmArr(2) = New OracleParameter(":Ma_huyen_THPT", Ma_huyen_THPT)
 
-                Return UDB.ExecuteSP("sp_svTruongTHPT_CheckExist", prmArr)
+                Return UDB.SelectTableSP("sp_svTruongTHPT_CheckExist", prmArr).Rows.Count > 0
             End If
         Catch ex As Exception
             Throw ex
