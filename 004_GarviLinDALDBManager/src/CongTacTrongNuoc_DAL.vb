@@ -138,7 +138,7 @@ Public Class CongTacTrongNuoc_DAL
                 Parameters(10) = New SqlClient.SqlParameter("@ModifyUserName", obj.ModifyUserName)
                 Return UDB.ExecuteSP("sp_hrCongTacTrongNuoc_Update", Parameters)
             Else
-                Dim Parameters(12) As OracleClient.OracleParameter
+                Dim Parameters(10) As OracleClient.OracleParameter
                 Parameters(0) = New OracleClient.OracleParameter(":ID_cong_tac", ID_cong_tac)
                 Parameters(1) = New OracleClient.OracleParameter(":ID_can_bo", CType(obj, HoSoChinh).ID_can_bo)
                 Parameters(2) = New OracleClient.OracleParameter(":Tu_ngay_cong_tac", obj.Tu_ngay_cong_tac)
@@ -183,7 +183,7 @@ Public Class CongTacTrongNuoc_DAL
                 Parameters(10) = New SqlClient.SqlParameter("@ModifyUserName", obj.ModifyUserName)
                 Return UDB.ExecuteSP("sp_hrCongTacTrongNuoc_Update_Import", Parameters)
             Else
-                Dim Parameters(12) As OracleClient.OracleParameter
+                Dim Parameters(10) As OracleClient.OracleParameter
                 Parameters(0) = New OracleClient.OracleParameter(":ID_cong_tac", obj.ID_cong_tac)
                 Parameters(1) = New OracleClient.OracleParameter(":ID_can_bo", CType(obj, HoSoChinh).ID_can_bo)
                 Parameters(2) = New OracleClient.OracleParameter(":Tu_ngay_cong_tac", obj.Tu_ngay_cong_tac)

@@ -13,11 +13,11 @@ Public Class ThanhPhanBanThan_DAL
             ' SQL Server names take "@" and Oracle names ":"; both branches call the same
             ' procedure name.
             If gDBType = DBType.SQL Then
-                Dim v_SqlParams(1) As SqlParameter
+                Dim v_SqlParams(0) As SqlParameter
                 v_SqlParams(0) = New SqlParameter("@ID_thanh_phan_ban_than", ID_thanh_phan_ban_than)
                 Return UDB.SelectTableSP("sp_hrThanhPhanBanThan_Load", v_SqlParams)
             Else
-                Dim v_OraParams(1) As OracleParameter
+                Dim v_OraParams(0) As OracleParameter
                 v_OraParams(0) = New OracleParameter(":ID_thanh_phan_ban_than", ID_thanh_phan_ban_than)
                 Return UDB.SelectTableSP("sp_hrThanhPhanBanThan_Load", v_OraParams)
             End If

@@ -259,11 +259,11 @@ Public Class TuyenDung_DAL
     Public Function Delete_TuyenDung(ByVal ID_tuyen_dung As Integer) As Integer
         Try
             If gDBType = 0 Then
-                Dim params(1) As SqlParameter
+                Dim params(0) As SqlParameter
                 params(0) = New SqlParameter("@ID_tuyen_dung", ID_tuyen_dung)
                 Return UDB.ExecuteSP("sp_hrTuyenDung_Delete", params)
             Else
-                Dim params(1) As OracleParameter
+                Dim params(0) As OracleParameter
                 params(0) = New OracleParameter(":ID_tuyen_dung", ID_tuyen_dung)
                 Return UDB.ExecuteSP("sp_hrTuyenDung_Delete", params)
             End If
