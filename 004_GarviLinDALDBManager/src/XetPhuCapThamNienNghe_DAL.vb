@@ -113,7 +113,7 @@ Public Class XetPhuCapThamNienNghe_DAL
                 ParamArr(14) = New SqlParameter("@CreateUserName", obj.CreateUserName)
                 Return UDB.ExecuteSP("sp_hrXetPhuCapThamNienNghe_Insert", ParamArr)
             Else
-                Dim ParamArr(17) As OracleParameter
+                Dim ParamArr(15) As OracleParameter
                 ParamArr(0) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
                 ParamArr(1) = New OracleParameter(":ID_chuc_danh", obj.ID_chuc_danh)
                 ParamArr(2) = New OracleParameter(":Dot_xet_phu_cap_tham_nien_nghe", obj.Dot_xet_phu_cap_tham_nien_nghe)
