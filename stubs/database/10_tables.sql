@@ -683,7 +683,7 @@ CREATE TABLE svHoiDongBaoVeLuanVanTotNghiep (
     NgayQD_hoi_dong DATETIME NULL
 );
 
--- Staff records, part 1 (issue 10: BacLuong_DAL … HoSoChinhTri_DAL): tables keyed by ID_can_bo (hrHoSoChinh)
+-- Staff records, part 1 (BacLuong_DAL … HoSoChinhTri_DAL): tables keyed by ID_can_bo (hrHoSoChinh)
 CREATE TABLE hrDonVi (
     ID_don_vi INT AUTO_INCREMENT PRIMARY KEY,
     Ma_don_vi VARCHAR(50) NOT NULL,
@@ -2671,7 +2671,7 @@ CREATE TABLE tkbDuBaoLopTinChi (
     He_so DOUBLE NULL,
     PRIMARY KEY (Hoc_ky, Nam_hoc, ID_mon, So_tin_chi, ID_lop)
 );
--- Term / year / whole-course summaries of a student's marks (DiemTongHopDAL, issue 8)
+-- Term / year / whole-course summaries of a student's marks (DiemTongHopDAL)
 CREATE TABLE svDiemHocKy (
     ID_sv INT NOT NULL,
     ID_dt INT NOT NULL,
@@ -2745,7 +2745,7 @@ CREATE TABLE svDiemToanKhoa (
     CreateUserName VARCHAR(50) NULL, CreateDate DATETIME NULL,
     PRIMARY KEY (ID_sv, ID_dt)
 );
--- Student discipline and awards, read by the summaries and the conduct scores (issue 8)
+-- Student discipline and awards, read by the summaries and the conduct scores
 CREATE TABLE svKyLuat (
     ID_ky_luat INT AUTO_INCREMENT PRIMARY KEY,
     ID_sv INT NOT NULL,
@@ -2772,7 +2772,7 @@ CREATE TABLE svKhenThuong (
     ID_loai_kt INT NULL,
     ID_cap_khen_thuong INT NULL
 );
--- Academic status decisions (DiemHocVu_DAL, issue 8): credit-system warnings and expulsions, year-end decisions
+-- Academic status decisions (DiemHocVu_DAL): credit-system warnings and expulsions, year-end decisions
 CREATE TABLE svTongHopXetThoiHocCanhBao (
     ID_sv INT NOT NULL,
     Hoc_ky INT NOT NULL,
@@ -2816,7 +2816,7 @@ CREATE TABLE svXetLenLopDanhSach (
     CreateDate DATETIME NULL,
     PRIMARY KEY (ID_sv, Nam_hoc)
 );
--- Certificates: the courses each certificate needs and the certificates granted (DiemHocVu_DAL, issue 8)
+-- Certificates: the courses each certificate needs and the certificates granted (DiemHocVu_DAL)
 CREATE TABLE svChungChi (
     ID_chung_chi INT AUTO_INCREMENT PRIMARY KEY,
     Ten_chung_chi VARCHAR(200) NULL,
@@ -2839,7 +2839,7 @@ CREATE TABLE svChungChiSinhVien (
     Ngay_het_han DATETIME NULL,
     PRIMARY KEY (ID_sv, ID_chung_chi)
 );
--- Conduct scores (DiemRenLuyenDAL, issue 8): criteria, marks per criterion, the bands and the summaries
+-- Conduct scores (DiemRenLuyenDAL): criteria, marks per criterion, the bands and the summaries
 CREATE TABLE svLoaiRenLuyen (
     ID_loai_rl INT AUTO_INCREMENT PRIMARY KEY,
     STT INT NULL,
@@ -2895,7 +2895,7 @@ CREATE TABLE svDiemRenLuyenToanKhoa (
 );
 
 -- Catalogs and rows of the statistics reports (001 DiemHocPhanThongke, HoSoSinhVienThongke, KhenThuongThongke,
--- KyLuatThongke, issue 9): discipline acts and measures, award kinds, admission areas, nationalities, aid kinds,
+-- KyLuatThongke): discipline acts and measures, award kinds, admission areas, nationalities, aid kinds,
 -- family backgrounds, target groups, the 10-point grade bands and districts
 CREATE TABLE svXuLy (
     ID_xu_ly INT AUTO_INCREMENT PRIMARY KEY,
@@ -2945,7 +2945,7 @@ CREATE TABLE svHuyen (
     Ten_huyen VARCHAR(100) NOT NULL,
     ID_tinh VARCHAR(10) NULL
 );
--- Teaching schedule (001 LichGiangDay, issue 9): periods of the day, ways of teaching, and the weekly
+-- Teaching schedule (001 LichGiangDay): periods of the day, ways of teaching, and the weekly
 -- events of administrative-class (year-system) teaching, one row per week starting on its Monday
 CREATE TABLE tkbCaHoc (
     ID_ca INT AUTO_INCREMENT PRIMARY KEY,
@@ -2973,7 +2973,7 @@ CREATE TABLE tkbSukiensNienChe (
     Tu_ngay_sk DATETIME NOT NULL,
     Den_ngay_sk DATETIME NULL
 );
--- One student's transcript (001 DiemSinhVien, issue 9): marks, components and exam marks as deleted (kept by
+-- One student's transcript (001 DiemSinhVien): marks, components and exam marks as deleted (kept by
 -- triggers on delete), cancelled results, improvement sittings set aside, and course mappings between programmes
 CREATE TABLE svDiemXoa (
     ID_diem INT NOT NULL,
@@ -3043,7 +3043,7 @@ CREATE TABLE svMonHocAnhXa (
     ID_mon2 INT NOT NULL,
     PRIMARY KEY (ID_dt1, ID_mon1, ID_dt2, ID_mon2)
 );
--- Knowledge blocks of a programme (general, foundation, major...); svChuongTrinhDaoTaoChiTiet.ID_kien_thuc (issue 8)
+-- Knowledge blocks of a programme (general, foundation, major...); svChuongTrinhDaoTaoChiTiet.ID_kien_thuc
 CREATE TABLE svKhoiKienThuc (
     ID_kien_thuc INT AUTO_INCREMENT PRIMARY KEY,
     Ma_kien_thuc VARCHAR(20) NULL,

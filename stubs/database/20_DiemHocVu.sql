@@ -1,5 +1,5 @@
 -- MariaDB stand-in for the product's SQL Server database (not part of the product): the academic status
--- decisions of DiemHocVu_DAL (issue 8): the students reviewed with their programme's length and the credits they
+-- decisions of DiemHocVu_DAL: the students reviewed with their programme's length and the credits they
 -- registered for, their grades over the course, the warnings, expulsions and year-end decisions saved, the
 -- certificates, the thesis / final-exam / not-eligible lists and the graduation list. It reads the views of
 -- 20_DiemTongHop.sql.

@@ -1,5 +1,5 @@
 -- MariaDB stand-in for the product's SQL Server database (not part of the product): the conduct scores of
--- DiemRenLuyenDAL (issue 8): the criteria and the marks per criterion, the term scores with the terms of a year or
+-- DiemRenLuyenDAL: the criteria and the marks per criterion, the term scores with the terms of a year or
 -- of the whole course, discipline and awards, the weights of the rule set, the saved term / year / whole-course
 -- conduct scores and the count of each band per class.
 

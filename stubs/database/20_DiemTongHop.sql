@@ -1,5 +1,5 @@
 -- MariaDB stand-in for the product's SQL Server database (not part of the product): the term, year and
--- whole-course summaries of DiemTongHopDAL (issue 8): the students of a class, their course grades chosen per
+-- whole-course summaries of DiemTongHopDAL: the students of a class, their course grades chosen per
 -- course (the term's, the first sitting's, the year's, the best of the course, the latest study), the exam and
 -- component marks behind them, the stored summaries (svDiemHocKy, svDiemHocKyLan1, svDiemNamHoc,
 -- svDiemNamHocLan1, svDiemToanKhoa) and the reports and graduation lists built on them.

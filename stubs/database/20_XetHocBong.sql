@@ -1,5 +1,5 @@
 -- MariaDB stand-in for the product's SQL Server database (not part of the product): the scholarship review of
--- XetHocBongDAL (issue 8): the candidates of the classes with their first-attempt term summary (svDiemHocKyLan1),
+-- XetHocBongDAL: the candidates of the classes with their first-attempt term summary (svDiemHocKyLan1),
 -- their term conduct score and discipline, and the saved scholarship list (svDanhSachHocBong). The bands come
 -- from sp_svXepLoaiHocBong_Load_List and the allowances from sp_svDanhSachTroCap_Load_List.
 

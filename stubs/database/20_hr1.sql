@@ -1,5 +1,5 @@
 -- MariaDB stand-in for the product's SQL Server database (not part of the product): the stored
--- procedures of the staff-record DAL classes, first half (BacLuong_DAL … HoSoChinh_DAL, issue 10).
+-- procedures of the staff-record DAL classes, first half (BacLuong_DAL … HoSoChinh_DAL).
 -- A department list (ID_phong_ban_list / ID_phong_ban_access_list) is a comma-separated string of
 -- ID_phong_ban values; NULL or '' means every department.
 

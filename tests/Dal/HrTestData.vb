@@ -2,7 +2,7 @@ Imports GarviLin.DAL.DBManager
 Imports GarviLin.Entity.Entity
 Imports GarviLin.Machine
 
-''' <summary>Staff records and departments that the hr DAL tests (issue 10) hang their rows on.</summary>
+''' <summary>Staff records and departments that the hr DAL tests hang their rows on.</summary>
 Public Module HrTestData
     ''' <summary>Adds a staff record in the given department through HoSoChinh_DAL and returns its ID_can_bo.</summary>
     Public Function NewStaff(Optional ByVal ID_phong_ban As Integer = 0, Optional ByVal Ho_ten As String = "Nguyễn Văn Thử",

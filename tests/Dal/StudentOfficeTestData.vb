@@ -2,7 +2,7 @@ Imports GarviLin.DAL.DBManager
 Imports GarviLin.Machine
 
 ''' <summary>Training systems, faculties, majors, classes and students that the student-office,
-''' admissions and teaching DAL tests (issue 13) hang their rows on.</summary>
+''' admissions and teaching DAL tests hang their rows on.</summary>
 Public Module StudentOfficeTestData
     ''' <summary>Adds a training system, faculty, major and (through ChuyenNganh_DAL) specialisation;
     ''' returns their IDs: he, khoa, nganh, chuyen nganh.</summary>

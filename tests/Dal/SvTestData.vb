@@ -3,7 +3,7 @@ Imports GarviLin.Machine
 
 ''' <summary>
 ''' A fresh faculty, system, major and two classes (cohorts 2020 and 2021) with one student each, for the
-''' fee, aid, graduation and statistics DAL tests (issue 14). Remove deletes them again.
+''' fee, aid, graduation and statistics DAL tests. Remove deletes them again.
 ''' </summary>
 Public Class SvTestData
     Public ReadOnly Code As String = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)

@@ -2,7 +2,7 @@ Imports GarviLin.DAL.DBManager
 Imports GarviLin.Machine
 
 ''' <summary>Rooms, courses, lecturers and credit classes that the timetable, exam and mark DAL tests
-''' (issue 12) hang their rows on.</summary>
+''' hang their rows on.</summary>
 Public Module TimetableTestData
     Public Function IdOf(ByVal sql As String) As Integer
         Return CInt(UDB.SelectTable(sql).Rows(0)(0))

@@ -2,7 +2,7 @@ Imports GarviLin.Machine
 Imports GarviLin.MarkCore.Entity
 
 ''' <summary>
-''' Rows the MarkCore job tests (issue 7) mark on: a training system under rule set 43 (from the seed)
+''' Rows the MarkCore job tests mark on: a training system under rule set 43 (from the seed)
 ''' with its grade scale (A 8.5, B 7, C 5.5, D 4, F), two components (CC 10% attendance, KT 30%; the
 ''' exam takes the other 60%), a programme with a 3-credit, 30-period theory course, one class and
 ''' three students. Remove deletes them with every mark made on them.
