@@ -32,6 +32,13 @@ Public Class BoNhiemChucVuTest
         Dim ended As BoNhiemChucVu = Appointment(canBo, "BN-2", True, New Date(2021, 1, 1))
         ended.Den_ngay_bo_nhiem = New Date(2021, 12, 31)
         Assert.Equal(1, dal.Update_BoNhiemChucVu_Theo_SoQuyetDinh(ended))
+        ' The Oracle branch updates the same appointment.
+        GarviLin.DAL.gDBType = 1
+        Try
+            Assert.Equal(1, dal.Update_BoNhiemChucVu_Theo_SoQuyetDinh(ended))
+        Finally
+            GarviLin.DAL.gDBType = 0
+        End Try
         Assert.Equal(1, dal.Load_BoNhiemChucVu_HienTai_List(canBo).Rows.Count)
         ended.Ghi_chu_chuc_vu = "Hết nhiệm kỳ"
         Assert.Equal(1, dal.Update_BoNhiemChucVu(ended, CInt(list.Rows(1)("ID_bo_nhiem_chuc_vu"))))

@@ -18,8 +18,10 @@ Public Class DanhMucTest
         ' The generic catalog writer on the ethnic-group table.
         Dim ma As String = FreshCode("DT")
         Assert.False(dal.DanhMuc_CheckName("svDanToc", "Ma_dan_toc", ma))
-        dal.DanhMuc_Insert("svDanToc", "Ma_dan_toc", ma, "Dan_toc", "Mường")
+        ' A field given with an empty value is written too.
+        dal.DanhMuc_Insert("svDanToc", "Ma_dan_toc", ma, "Dan_toc", "Mường", "Dan_toc_en", "")
         Assert.True(dal.DanhMuc_CheckName("svDanToc", "Ma_dan_toc", ma))
+        Assert.Equal("", dal.DanhMuc_Load("svDanToc", "Ma_dan_toc", "Dan_toc_en", "Ma_dan_toc", ma).Rows(0)("Dan_toc_en"))
         dal.DanhMuc_Update("svDanToc", "Ma_dan_toc", ma, "Dan_toc", "Khơ Mú")
         Assert.Equal("Khơ Mú", dal.DanhMuc_Load("svDanToc", "Ma_dan_toc", "Dan_toc", "Ma_dan_toc", ma).Rows(0)("Dan_toc").ToString())
         UDB.Execute("DELETE FROM svDanToc WHERE Ma_dan_toc='" & ma & "'")

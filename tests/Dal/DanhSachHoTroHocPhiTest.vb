@@ -23,6 +23,7 @@ Public Class DanhSachHoTroHocPhiTest
             Assert.False(dal.CheckExist_DanhSachHoTroHocPhi(d.ID_sv(0), 2))
             Assert.Equal(1, dal.Load_DanhSachHoTroHocPhi_ChuaDangKy_List(d.dsID_lop).Rows.Count)
             Assert.Equal(1, dal.Load_DanhSachHoTroHocPhi_List_TongSV(d.dsID_lop))
+            Assert.Equal(0, dal.Load_DanhSachHoTroHocPhi_List_TongSV(""))
             Assert.Equal(0, dal.Load_DanhSachHoTroHocPhi_List(d.dsID_lop, 2).Rows.Count)
             obj.Hoc_ky = 1 : obj.Nam_hoc = "2021-2022" : obj.Trang_thai = 1 : obj.So_quyet_dinh = "QD-" & d.Code
             obj.Ngay_quyet_dinh = New Date(2021, 10, 1) : obj.Nguoi_duyet = "admin"

@@ -46,8 +46,8 @@ Public Class DanhSachNganh2Test
         Dim loai As Integer = New Random().Next(1000000, 2000000000)
         Assert.Equal(1, dal.Insert_DanhSachNganh2QuyDinhDangKy(1, nam, New Date(2030, 9, 1), New Date(2030, 9, 30), 2028, 2030, True, loai))
         Assert.True(CBool(dal.Load_DanhSachNganh2QuyDinhDangKy_List(loai).Rows(0)("Cho_dang_ky")))
-        ' Closing for another term and year shuts this period.
-        dal.Update_DanhSachNganh2QuyDinhDangKy_TrangThai(2, FreshCode(""))
+        ' Opening another term of the same year shuts this period.
+        dal.Update_DanhSachNganh2QuyDinhDangKy_TrangThai(2, nam)
         Assert.False(CBool(dal.Load_DanhSachNganh2QuyDinhDangKy_List(loai).Rows(0)("Cho_dang_ky")))
         Assert.Equal(1, dal.Delete_DanhSachNganh2QuyDinhDangKy(1, nam, loai))
         Assert.Equal(0, dal.Load_DanhSachNganh2QuyDinhDangKy_List(loai).Rows.Count)

@@ -34,6 +34,9 @@ Public Class DanhSachTotNghiepTest
             Assert.Equal(1, dal.Update_DanhSachTotNghiep_Locked(locked, d.ID_sv(0), 1))
             Assert.Equal(1, dal.Update_DanhSachTotNghiepRaTruong(d.ID_sv(0)))
             Assert.Equal(1, dal.Update_ThongTin_CapPhatVanBang_Quoc_tich(d.ID_sv(0), 1))
+            ' An enrolment day above 12 is stored as that day.
+            Assert.Equal(1, dal.Update_ThongTin_CapPhatVanBang_Ngay_nhap_hoc(d.ID_sv(0), New Date(2021, 3, 25)))
+            Assert.Equal(New Date(2021, 3, 25), CDate(dal.Load_ThongTin_TotNghiep(d.ID_sv(0)).Rows(0)("Ngay_nhap_hoc")))
             Assert.Equal(2, dal.Update_DanhSachTotNghiep_TrangThai(d.ID_sv(1), 1, "", "2023-2024", 1))
             Assert.Equal(2, dal.DanhSachTotNghiep(1, "2023-2024", lop, 1).Rows.Count)
             Assert.False(dal.CheckExist_DanhSachTotNghiepDangKy(d.ID_sv(0), 1, "2023-2024"))

@@ -17,8 +17,8 @@ Public Class KeKhaiCongViecDaoTaoTest
         Assert.Equal(1, dal.Insert_KeKhaiCongViecDaoTao(obj))
         Dim id As Integer = dal.CheckExist_KeKhaiCongViecDaoTao(1, nam, 1, 5, 2)
         Assert.True(id > 0)
-        ' The update takes the row from obj.ID_cv_dt, not from its ID argument.
-        obj.ID_cv_dt = id : obj.ID_mon = 5 : obj.Ten_mon = "Giải tích 1" : obj.Tien_cham_thi = 150000
+        ' The update takes the row from its ID argument; obj.ID_cv_dt is left unset.
+        obj.ID_mon = 5 : obj.Ten_mon = "Giải tích 1" : obj.Tien_cham_thi = 150000
         Assert.Equal(1, dal.Update_KeKhaiCongViecDaoTao(obj, id))
         Dim rows As DataRow() = dal.Load_KeKhaiCongViecDaoTao_List().Select("Nam_hoc = '" & nam & "'", "ID_mon")
         Assert.Equal(2, rows.Length)

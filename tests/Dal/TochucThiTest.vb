@@ -29,6 +29,8 @@ Public Class TochucThiTest
         Dim room As New ToChucThiPhong()
         room.ID_thi = thi : room.ID_phong = NewPhong() : room.Ten_phong = "P101" : room.So_sv = 2
         Dim phongThi As Integer = dal.Insert_ToChucThiPhong(room)
+        room.So_sv = 3
+        Assert.Equal(1, dal.Update_ToChucThiPhong_SoSV(room, phongThi))
         For i As Integer = 0 To 1
             Dim c As New TochucThiChiTiet()
             c.ID_thi = thi : c.ID_sv = sv(i) : c.ID_phong_thi = phongThi : c.So_bao_danh = "SBD" & i : c.Tui_so = 1 : c.ID_lop_tc = ltc

@@ -58,6 +58,22 @@ Public Class DiemMonHocTest
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ACourseGrade_IsRewrittenWithItsDecimals_UnderTheVietnameseCulture()
+        Dim data As New MarkCoreData()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            data.AddCourseGrades(0, data.ID_mon, 4.2)
+            Dim idHp As Integer = CInt(data.CourseGrade(0, "ID_diem_hp"))
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("vi-VN")
+            Assert.Equal(1, New DiemMonHoc().Update_DiemHocPhan(idHp, "D", 1.5))
+            Assert.Equal(1.5, CDbl(data.CourseGrade(0, "Diem_so")))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            data.Remove()
+        End Try
+    End Sub
+
     ''' <summary>Student 1's marks held in memory: the two components and the exam sittings given.</summary>
     Private Shared Function Marks(ByVal data As MarkCoreData, ByVal cc As Double, ByVal kt As Double, ByVal ParamArray exams() As DiemThi) As Diem
         Dim d As Diem = data.NewDiem(0)

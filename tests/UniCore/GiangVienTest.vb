@@ -103,6 +103,20 @@ Public Class GiangVienTest
     End Sub
 
     <Fact>
+    Public Sub SalaryFactor_IsStoredWithItsDecimals_UnderTheVietnameseCulture()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Dim id As Integer = AddTeacher()
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("vi-VN")
+            Assert.Equal(1, New GarviLin.UniCore.DBManager.GiangVien_DAL().Update_GiangVien_HeSoLuong(id.ToString(), 2.34))
+            Assert.Equal(2.34, CDbl(ListRow("1=1")(0)("He_so_luong")))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            CleanUp()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Delete_RemovesTheTeacherAndTheirDepartmentPlace()
         Try
             Dim id As Integer = AddTeacher()
