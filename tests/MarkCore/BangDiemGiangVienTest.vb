@@ -52,6 +52,11 @@ Public Class BangDiemGiangVienTest
             Dim grid As DataView = New DiemMonHoc(data.ID_he, 1, 1, MarkCoreData.Nam_hoc, data.ID_mon, monTc, ltc, students).Load_DanhSachDiemThi(1)
             grid.RowFilter = "ID_sv = " & data.ID_sv(0)
             Assert.Equal("B", grid(0)("Diem_chu").ToString())
+            ' A blank exam score with a note (absent) is saved as 0 with the note, not deleted.
+            Dim absent As StudentCredit = sheet.Data.First(Function(s) s.ID_sv = data.ID_sv(1))
+            absent.Diem_thi = Nothing : absent.Ghi_chu = "V"
+            Assert.Equal("Lưu điểm thành công !", New DiemMonHoc().LuuBangDiem_GiangVien(request, 1, 1, "gv", True, 1))
+            Assert.Equal("0:V", MarkCoreData.Value("SELECT CONCAT(th.Diem_thi, ':', th.Ghi_chu) FROM svDiemThi th JOIN svDiem d ON d.ID_diem = th.ID_diem WHERE d.ID_sv = " & data.ID_sv(1)))
         Finally
             data.Remove()
         End Try

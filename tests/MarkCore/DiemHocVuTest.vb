@@ -119,17 +119,49 @@ Public Class DiemHocVuTest
             DiemTongHopTest.Grade(data, 0, data.ID_mon, 1, 8.0, "B", 3)
             DiemTongHopTest.Grade(data, 1, data.ID_mon, 1, 3.0, "F", 0)
             Dim thesis As New DiemHocVu.DoAnKhoaLuan() : thesis.TBCHT10_do_an_khoa_luan = 7
+            ' Up to 10 owed credits are allowed, and every course must reach 5.
+            thesis.Tong_so_tin_chi_duoc_no_do_an_khoa_luan = 10 : thesis.TBCHP = 5
             Dim exam As New DiemHocVu.ThiTotNghiep() : exam.TBCHT10_thi_tot_nghiep = 5
             Assert.True(New DiemHocVu(data.ID_he, "test").XetDieuKienKhoaLuanThiTotNghiep(MarkCoreData.Nam_hoc, 1, 1, MarkCoreData.Nam_hoc, DiemTongHopTest.ClassOf(data), thesis, exam, "test"))
             Assert.Equal(data.ID_sv(0), CInt(MarkCoreData.Value("SELECT GROUP_CONCAT(ID_sv) FROM svDanhSachLuanVan WHERE ID_sv IN (" & sv & ")")))
             Assert.Null(MarkCoreData.Value("SELECT ID_sv FROM svDanhSachThiTotNghiep WHERE ID_sv IN (" & sv & ")"))
-            ' The failed course is the debt of the second student; the third has no grade in the required course.
-            Assert.StartsWith(data.Code & "=3", MarkCoreData.Value("SELECT Ly_do FROM svDanhSachNoTotNghiep WHERE ID_sv = " & data.ID_sv(1)).ToString())
+            ' The failed course is the debt of the second student, listed once, then the course minimum he misses;
+            ' the third has no grade in the required course.
+            Dim lyDo As String = MarkCoreData.Value("SELECT Ly_do FROM svDanhSachNoTotNghiep WHERE ID_sv = " & data.ID_sv(1)).ToString()
+            Assert.StartsWith(data.Code & "=3", lyDo)
+            Assert.Equal(lyDo.IndexOf("=3"), lyDo.LastIndexOf("=3"))
+            Assert.EndsWith("; Không đạt điểm tất cả các học phần từ điểm 5", lyDo)
             Assert.Contains("Chưa có điểm học phần bắt buộc", MarkCoreData.Value("SELECT Ly_do FROM svDanhSachNoTotNghiep WHERE ID_sv = " & data.ID_sv(2)).ToString())
         Finally
             For Each t As String In {"svDanhSachLuanVan", "svDanhSachThiTotNghiep", "svDanhSachNoTotNghiep"}
                 UDB.Execute("DELETE FROM " & t & " WHERE ID_sv IN (" & sv & ")")
             Next
+            Cleanup(data)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SecondMajorContinuation_KeepsTheSuspendedStudentOfAnEarlierYear_NotOneOfAnEarlierTermOfTheYear()
+        Dim data As New MarkCoreData()
+        Dim dt2 As Integer = MarkCoreData.NewId("INSERT INTO svChuongTrinhDaoTao (ID_he, Khoa_hoc, Ten_chuong_trinh) VALUES (" & data.ID_he & ", 2026, '" & data.Code & "-2')")
+        Try
+            UDB.Execute("INSERT INTO svChuongTrinhDaoTaoChiTiet (ID_dt, ID_mon, Ky_thu, So_hoc_trinh) VALUES (" & dt2 & ", " & data.ID_mon & ", 1, 3)")
+            ' Both suspended second-major students pass term 2 in both programmes; the first entered the second
+            ' major in 2025-2026, the second in term 1 of the year reviewed.
+            For i As Integer = 0 To 1
+                DiemTongHopTest.Grade(data, i, data.ID_mon, 2, 8.0, "B", 3)
+                Dim id As Integer = MarkCoreData.NewId("INSERT INTO svDiem (ID_dv, ID_sv, ID_mon, ID_dt, Hoc_ky, Nam_hoc) VALUES ('P1', " & data.ID_sv(i) & ", " & data.ID_mon & ", " & dt2 & ", 2, '" & MarkCoreData.Nam_hoc & "')")
+                UDB.Execute("INSERT INTO svDiemHocPhan (ID_diem, Lan_thi_hp, Lan_hoc_hp, Hoc_ky_hp, Nam_hoc_hp, TBCHP, Diem_chu, Diem_so) VALUES (" & id & ", 1, 1, 2, '" & MarkCoreData.Nam_hoc & "', 8, 'B', 3)")
+                UDB.Execute("INSERT INTO svDanhSachNganh2 (ID_sv, ID_dt, Hoc_ky, Nam_hoc, Ngung_hoc) VALUES (" & data.ID_sv(i) & ", " & dt2 & ", 1, '" & If(i = 0, "2025-2026", MarkCoreData.Nam_hoc) & "', 1)")
+            Next
+            Dim nganh2 As New Lop()
+            nganh2.ID_he = data.ID_he : nganh2.dsID_dt = dt2.ToString()
+            Dim dv As DataView = New DiemHocVu(data.ID_he, "test").XetHocTiepSinhVienNganh2(2, MarkCoreData.Nam_hoc, nganh2)
+            Assert.Equal(New Integer() {data.ID_sv(0)}, dv.Cast(Of DataRowView)().Select(Function(r) CInt(r("ID_sv"))).ToArray())
+        Finally
+            UDB.Execute("DELETE FROM svDanhSachNganh2 WHERE ID_dt = " & dt2)
+            UDB.Execute("DELETE FROM svChuongTrinhDaoTaoChiTiet WHERE ID_dt = " & dt2)
+            UDB.Execute("DELETE FROM svChuongTrinhDaoTao WHERE ID_dt = " & dt2)
             Cleanup(data)
         End Try
     End Sub

@@ -142,6 +142,23 @@ Public Class DiemMonHocTest
     End Sub
 
     <Fact>
+    Public Sub AFractionalComponentWeight_SavedWithTheMarks_IsTheWeightTheClassReloads()
+        Dim data As New MarkCoreData()
+        Try
+            Dim dm As DiemMonHoc = ClassMarks(data)
+            Dim d As Diem = data.NewDiem(0)
+            Dim kt As DiemThanhPhan = data.Component(data.KT, 8)
+            kt.Ty_le = 0.4
+            dm.Push_DiemThanhPhan(-1, d, kt)
+            Assert.True(dm.Save_DiemThanhPhanVaDiemDanh(1))
+            Dim components As ThanhPhanDiem = ClassMarks(data).ThanhPhanDiem
+            Assert.Equal(0.4, components(components.Tim_idx(data.KT)).Ty_le)
+        Finally
+            data.Remove()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AParentCourse_GetsTheAverageOfItsParts_AndIsLocked()
         Dim data As New MarkCoreData()
         Try

@@ -62,4 +62,22 @@ Public Class DiemRenLuyenTongHopTest
             DiemHocVuTest.Cleanup(data)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub CourseConduct_AYearWithOneTerm_KeepsThatTermsScore_UnderAFractionalYearWeight()
+        Dim data As New MarkCoreData()
+        Try
+            DiemHocVuTest.RuleSet(data, "He_so_nam_1", "1.5")
+            ConductMarks(data, 25, 60)
+            Dim students As DataTable = New DiemMonHoc().DanhSachSinhVienLopNienChe_Load_List(data.ID_lop)
+            Dim tinhTheoKy As Boolean
+            Dim dtNam As DataTable = Nothing
+            Assert.True(New DiemRenLuyenTongHop(data.ID_he, "test").TongHopDiemRenLuyenToanKhoa(students, DiemTongHopTest.ClassOf(data), tinhTheoKy, dtNam))
+            ' One term of 85 is the year's score (not halved); 85 * 1.5 / 1.5 = 85.
+            Assert.Equal(85.0, CDbl(MarkCoreData.Value("SELECT Tong_diem_RL FROM svDiemRenLuyenToanKhoa WHERE ID_sv = " & data.ID_sv(0))))
+        Finally
+            RemoveConduct(data)
+            DiemHocVuTest.Cleanup(data)
+        End Try
+    End Sub
 End Class

@@ -32,6 +32,8 @@ Public Class LichGiangDayTest
             Assert.Equal("07:00", first.Tu_gio)
             Assert.True(resp.Events(1).dtSchedule(0).Nghi_hoc)
             Assert.Equal(#9/14/2026#, resp.Events(1).dtSchedule(0).Ngay_giang_day)
+            ' The room moved on 9/7 only; the next week keeps its own room.
+            Assert.Equal(data.Code & "-A101", resp.Events(1).dtSchedule(0).Phong_hoc)
             Assert.True(resp.Events(2).dtSchedule(0).Hoc_bu)
             Assert.Equal("2026-09-16 00:00:00", resp.Events(2).start)
 

@@ -30,6 +30,8 @@ Public Class QuyCheDaoTaoCoreTest
     Public Sub Averages_AreCutDownOrRoundedHalfUp_AndHalfMarksGoToTheNearestHalf()
         Dim qc As New QuyCheDaoTaoCore()
         Assert.Equal(6.78, qc.DiemTBCHT_lay_den(6.789))
+        ' 1.15 * 100 is 114.999... in binary; the cut keeps 1.15.
+        Assert.Equal(1.15, qc.DiemTBCHT_lay_den(1.15))
         Assert.Equal(6.79, qc.DiemTBCHT_lam_tron(6.785))
         Assert.Equal(7.0, qc.LamTron_25(7.24))
         Assert.Equal(7.5, qc.LamTron_25(7.74))

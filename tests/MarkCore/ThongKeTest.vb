@@ -119,6 +119,9 @@ Public Class ThongKeTest
             Assert.Equal(2, CInt(dv(0)("Tong_so_sv")))
             Assert.Equal(2, CInt(dv(0)("Tong_so_sv_XL" & Index(tk.DMHanhVi, "ID_hanh_vi", act))))
             Assert.Equal(100.0, CDbl(dv(0)("Tong_pt_sv_XL" & Index(tk.DMHanhVi, "ID_hanh_vi", act))))
+            ' A second run on the same report leaves one chart label per row.
+            dv = tk.ThongKeXepLoaiHocTap(0, 1, MarkCoreData.Nam_hoc, ClassFilter(data), 0)
+            Assert.Equal(dv.Count, CInt(tk.xNameChart.Count))
         Finally
             UDB.Execute("DELETE FROM svKyLuat WHERE ID_hanh_vi = " & act)
             UDB.Execute("DELETE FROM svHanhVi WHERE ID_hanh_vi = " & act)

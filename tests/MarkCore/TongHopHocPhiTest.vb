@@ -29,6 +29,8 @@ Public Class TongHopHocPhiTest
 
             Dim dt As DataTable = New TongHopHocPhi_BLL().TongHop_No_HocPhi_KinhPhiDT_TrongKy(data.ID_he, data.ID_lop.ToString(), 2, MarkCoreData.Nam_hoc, 0, 1, 0, #1/1/2027#, #6/30/2027#)
             Assert.Equal(3, dt.Rows.Count)
+            ' The returned view is not left filtered to the last student looked up.
+            Assert.Equal(3, dt.DefaultView.Count)
             dt.DefaultView.RowFilter = "ID_sv = " & data.ID_sv(0)
             Assert.Equal(500000.0, CDbl(dt.DefaultView(0)("Thieu_thua")))
             Assert.Equal(700000.0, CDbl(dt.DefaultView(0)("Thieu_thua_cuoi_cung")))
