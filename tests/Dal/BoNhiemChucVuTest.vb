@@ -33,11 +33,11 @@ Public Class BoNhiemChucVuTest
         ended.Den_ngay_bo_nhiem = New Date(2021, 12, 31)
         Assert.Equal(1, dal.Update_BoNhiemChucVu_Theo_SoQuyetDinh(ended))
         ' The Oracle branch updates the same appointment.
-        GarviLin.DAL.gDBType = 1
+        GarviLin.DAL.gDBType = GarviLin.DAL.DatabaseType.Oracle9i
         Try
             Assert.Equal(1, dal.Update_BoNhiemChucVu_Theo_SoQuyetDinh(ended))
         Finally
-            GarviLin.DAL.gDBType = 0
+            GarviLin.DAL.gDBType = GarviLin.DAL.DatabaseType.SQLServer
         End Try
         Assert.Equal(1, dal.Load_BoNhiemChucVu_HienTai_List(canBo).Rows.Count)
         ended.Ghi_chu_chuc_vu = "Hết nhiệm kỳ"
