@@ -63,8 +63,8 @@ Partial Public Class DiemMonHoc
                             If objDiem.So_tiet_ly_thuyet > 0 Then
                                 So_tiet_nghi_lt = RoundUp(objDiem.dsDiemDanh(0).So_tiet_nghi / objDiem.So_tiet_ly_thuyet * 100, 2)
                             Else
-                                ' Without theory periods the absence is measured against all periods.
-                                So_tiet_nghi_lt = RoundUp(objDiem.dsDiemDanh(0).So_tiet_nghi / (objDiem.So_tiet_ly_thuyet + objDiem.So_tiet_thuc_hanh) * 100, 2)
+                                ' Without theory periods the absence is measured against the practice periods.
+                                So_tiet_nghi_lt = RoundUp(objDiem.dsDiemDanh(0).So_tiet_nghi / objDiem.So_tiet_thuc_hanh * 100, 2)
                             End If
                         Case "CDDTWHD", "CDCDKT"
                             So_tiet_nghi_lt = RoundUp(objDiem.dsDiemDanh(0).So_tiet_nghi / objDiem.So_tiet * 100, 2)
