@@ -16,7 +16,7 @@ Public Class DangKyDichVuOnline_DAL
     ''' </summary>
     Public Function Load_DangKyDichVuOnline_List() As DataTable
         Try
-            Return UDB.SelectTableSP("sp_DangKyDichVuOnline_Load_List")
+            Return UDB.SelectTableSP("sp_svDangKyDichVuOnline_Load_List")
         Catch ex As Exception
             Throw ex
         End Try

@@ -110,6 +110,53 @@ Public Class LuongDaXet_DAL
                 ' slot for it.
                 oParam(23) = New SqlParameter("@Phan_tram_vuot_khung_moi", obj.Phan_tram_vuot_khung_moi)
                 Return ExecuteSP("sp_hrLuongDaXet_Insert", oParam)
+            Else
+                Dim oParam(23) As OracleParameter
+                oParam(0) = New OracleParameter(":ID_ngach_luong", obj.ID_ngach_luong)
+                oParam(1) = New OracleParameter(":Bac_luong_cu", obj.Bac_luong_cu)
+                oParam(2) = New OracleParameter(":He_so_luong_cu", obj.He_so_luong_cu)
+                oParam(3) = New OracleParameter(":Phan_tram_huong_luong_cu", obj.Phan_tram_huong_luong_cu)
+                oParam(4) = New OracleParameter(":So_tien_luong_cu", obj.So_tien_luong_cu)
+                If obj.Ngay_huong_luong_cu = Nothing Then
+                    oParam(5) = New OracleParameter(":Ngay_huong_luong_cu", DBNull.Value)
+                Else
+                    oParam(5) = New OracleParameter(":Ngay_huong_luong_cu", obj.Ngay_huong_luong_cu)
+                End If
+                oParam(6) = New OracleParameter(":Bac_luong_moi", obj.Bac_luong_moi)
+                oParam(7) = New OracleParameter(":He_so_luong_moi", obj.He_so_luong_moi)
+                oParam(8) = New OracleParameter(":Phan_tram_huong_luong_moi", obj.Phan_tram_huong_luong_moi)
+                oParam(9) = New OracleParameter(":So_tien_luong_moi", obj.So_tien_luong_moi)
+                If obj.Ngay_huong_luong_moi = Nothing Then
+                    oParam(10) = New OracleParameter(":Ngay_huong_luong_moi", DBNull.Value)
+                Else
+                    oParam(10) = New OracleParameter(":Ngay_huong_luong_moi", obj.Ngay_huong_luong_moi)
+                End If
+                oParam(11) = New OracleParameter(":Ly_do_len_luong", obj.Ly_do_len_luong)
+                oParam(12) = New OracleParameter(":Nam_xet", obj.Nam_xet)
+                oParam(13) = New OracleParameter(":Thang_xet", obj.Thang_xet)
+                oParam(14) = New OracleParameter(":Dot_xet", obj.Dot_xet)
+                oParam(15) = New OracleParameter(":CreateUserName", obj.CreateUserName)
+                oParam(16) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
+                If obj.CreateDate = Nothing Then
+                    oParam(17) = New OracleParameter(":CreateDate", DBNull.Value)
+                Else
+                    oParam(17) = New OracleParameter(":CreateDate", obj.CreateDate)
+                End If
+                If obj.ModifyDate = Nothing Then
+                    oParam(18) = New OracleParameter(":ModifyDate", DBNull.Value)
+                Else
+                    oParam(18) = New OracleParameter(":ModifyDate", obj.ModifyDate)
+                End If
+                oParam(19) = New OracleParameter(":Ghi_chu_len_luong", obj.Ghi_chu_len_luong)
+                oParam(20) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
+                If obj.Ngay_xet_len_luong_moi = Nothing Then
+                    oParam(21) = New OracleParameter(":Ngay_xet_len_luong_moi", DBNull.Value)
+                Else
+                    oParam(21) = New OracleParameter(":Ngay_xet_len_luong_moi", obj.Ngay_xet_len_luong_moi)
+                End If
+                oParam(22) = New OracleParameter(":ID_quyet_dinh", obj.ID_quyet_dinh)
+                oParam(23) = New OracleParameter(":Phan_tram_vuot_khung_moi", obj.Phan_tram_vuot_khung_moi)
+                Return ExecuteSP("sp_hrLuongDaXet_Insert", oParam)
             End If
         Catch ex As Exception
             Throw ex
@@ -172,6 +219,52 @@ Public Class LuongDaXet_DAL
                     oParam(21) = New SqlParameter("@Ngay_xet_len_luong_moi", obj.Ngay_xet_len_luong_moi)
                 End If
                 oParam(22) = New SqlParameter("@ID_quyet_dinh", obj.ID_quyet_dinh)
+                Return ExecuteSP("sp_hrLuongDaXet_Update", oParam)
+            Else
+                Dim oParam(22) As OracleParameter
+                oParam(0) = New OracleParameter(":ID_can_bo", obj.ID_can_bo)
+                oParam(1) = New OracleParameter(":ID_ngach_luong", obj.ID_ngach_luong)
+                oParam(2) = New OracleParameter(":Bac_luong_cu", obj.Bac_luong_cu)
+                oParam(3) = New OracleParameter(":He_so_luong_cu", obj.He_so_luong_cu)
+                oParam(4) = New OracleParameter(":Phan_tram_huong_luong_cu", obj.Phan_tram_huong_luong_cu)
+                oParam(5) = New OracleParameter(":So_tien_luong_cu", obj.So_tien_luong_cu)
+                If obj.Ngay_huong_luong_cu = Nothing Then
+                    oParam(6) = New OracleParameter(":Ngay_huong_luong_cu", DBNull.Value)
+                Else
+                    oParam(6) = New OracleParameter(":Ngay_huong_luong_cu", obj.Ngay_huong_luong_cu)
+                End If
+                oParam(7) = New OracleParameter(":Bac_luong_moi", obj.Bac_luong_moi)
+                oParam(8) = New OracleParameter(":He_so_luong_moi", obj.He_so_luong_moi)
+                oParam(9) = New OracleParameter(":Phan_tram_huong_luong_moi", obj.Phan_tram_huong_luong_moi)
+                oParam(10) = New OracleParameter(":So_tien_luong_moi", obj.So_tien_luong_moi)
+                If obj.Ngay_huong_luong_moi = Nothing Then
+                    oParam(11) = New OracleParameter(":Ngay_huong_luong_moi", DBNull.Value)
+                Else
+                    oParam(11) = New OracleParameter(":Ngay_huong_luong_moi", obj.Ngay_huong_luong_moi)
+                End If
+                oParam(12) = New OracleParameter(":Ly_do_len_luong", obj.Ly_do_len_luong)
+                oParam(13) = New OracleParameter(":Nam_xet", obj.Nam_xet)
+                oParam(14) = New OracleParameter(":Thang_xet", obj.Thang_xet)
+                oParam(15) = New OracleParameter(":Dot_xet", obj.Dot_xet)
+                oParam(16) = New OracleParameter(":CreateUserName", obj.CreateUserName)
+                oParam(17) = New OracleParameter(":ModifyUserName", obj.ModifyUserName)
+                If obj.CreateDate = Nothing Then
+                    oParam(18) = New OracleParameter(":CreateDate", DBNull.Value)
+                Else
+                    oParam(18) = New OracleParameter(":CreateDate", obj.CreateDate)
+                End If
+                If obj.ModifyDate = Nothing Then
+                    oParam(19) = New OracleParameter(":ModifyDate", DBNull.Value)
+                Else
+                    oParam(19) = New OracleParameter(":ModifyDate", obj.ModifyDate)
+                End If
+                oParam(20) = New OracleParameter(":Ghi_chu_len_luong", obj.Ghi_chu_len_luong)
+                If obj.Ngay_xet_len_luong_moi = Nothing Then
+                    oParam(21) = New OracleParameter(":Ngay_xet_len_luong_moi", DBNull.Value)
+                Else
+                    oParam(21) = New OracleParameter(":Ngay_xet_len_luong_moi", obj.Ngay_xet_len_luong_moi)
+                End If
+                oParam(22) = New OracleParameter(":ID_quyet_dinh", obj.ID_quyet_dinh)
                 Return ExecuteSP("sp_hrLuongDaXet_Update", oParam)
             End If
         Catch ex As Exception

@@ -168,17 +168,18 @@ Public Class QuanLyDeTaiTotNghiepCaoHoc_DAL
     End Function
 
     ''' <summary>
-    ''' Sets Hoan_thanh_sua_chua with a plain UPDATE rather than a stored procedure. The WHERE
-    ''' filters only on ID_sv, so every row of that student is changed whatever its Lan_xet or
-    ''' Nam_hoc. Both values are Integers written as their ToString text.
+    ''' Sets Hoan_thanh_sua_chua with a plain UPDATE rather than a stored procedure, on the thesis
+    ''' picked by ID_sv, Lan_xet and Nam_hoc. The Integers are written as their ToString text.
     ''' </summary>
     Public Function DanhSachLuanVan_CapNhatSuaChuaLuanVan( _
             ByVal ID_sv As Integer, _
+            ByVal Lan_xet As Integer, _
+            ByVal Nam_hoc As String, _
             ByVal Hoan_thanh_sua_chua As Integer _
         ) As Integer
         Try
-            Dim strSQL As String = "UPDATE svDanhSachLuanVan SET Hoan_thanh_sua_chua=" & Hoan_thanh_sua_chua.ToString & " WHERE ID_sv=" & ID_sv.ToString
-            Return Execute(strSQL)
+            Dim strSQL As String = "UPDATE svDanhSachLuanVan SET Hoan_thanh_sua_chua=" & Hoan_thanh_sua_chua.ToString & " WHERE ID_sv=" & ID_sv.ToString & " AND Lan_xet=" & Lan_xet.ToString & " AND Nam_hoc=@Nam_hoc"
+            Return Execute(strSQL, New SqlParameter("@Nam_hoc", Nam_hoc))
         Catch ex As Exception
             Throw ex
         End Try

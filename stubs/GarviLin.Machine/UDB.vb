@@ -73,8 +73,12 @@ Public Class UDB
         End Using
     End Function
 
-    Public Shared Function Execute(ByVal sql As String) As Integer
+    ''' <summary>SQL text; given parameters are bound by their names (@name).</summary>
+    Public Shared Function Execute(ByVal sql As String, ByVal ParamArray p() As Object) As Integer
         Using conn As MySqlConnection = Open(), cmd As New MySqlCommand(sql, conn)
+            For Each prm As DbParameter In Flatten(p)
+                cmd.Parameters.AddWithValue(prm.ParameterName, If(prm.Value, DBNull.Value))
+            Next
             Return cmd.ExecuteNonQuery()
         End Using
     End Function

@@ -1,11 +1,11 @@
 -- MariaDB stand-in for the product's SQL Server database (not part of the product): DangKyDichVuOnline_DAL's
 -- procedures (students' online service requests).
-DROP PROCEDURE IF EXISTS sp_DangKyDichVuOnline_Load_List;
+DROP PROCEDURE IF EXISTS sp_svDangKyDichVuOnline_Load_List;
 DROP PROCEDURE IF EXISTS sp_svDangKyDichVuOnline_Insert;
 DROP PROCEDURE IF EXISTS sp_svDangKyDichVuOnline_Update;
 DROP PROCEDURE IF EXISTS sp_svDangKyDichVuOnline_Delete;
 DELIMITER $$
-CREATE PROCEDURE sp_DangKyDichVuOnline_Load_List()
+CREATE PROCEDURE sp_svDangKyDichVuOnline_Load_List()
 BEGIN
     SELECT d.*, hs.Ma_sv, hs.Ho_ten, hs.Ngay_sinh, l.Ten_lop
     FROM svDangKyDichVuOnline d

@@ -933,13 +933,14 @@ END$$
 CREATE PROCEDURE sp_svDiemDanhChiChiet_Load_TongHop(IN pHoc_ky INT, IN pNam_hoc VARCHAR(10), IN pdsID_lop VARCHAR(4000))
 BEGIN
     SELECT dd.ID_sv, dd.ID_mon, v.ID_dt, IFNULL(ct.Ly_thuyet, 0) AS So_tiet_ly_thuyet, IFNULL(ct.Thuc_hanh, 0) AS So_tiet_thuc_hanh,
+           IFNULL(ct.Mon_thuc_hanh, 0) AS Mon_thuc_hanh,
            SUM(CASE WHEN dd.Thuc_hanh = 0 THEN dd.So_tiet_nghi ELSE 0 END) AS So_tiet_nghi,
            SUM(CASE WHEN dd.Thuc_hanh = 1 THEN dd.So_tiet_nghi ELSE 0 END) AS So_tiet_nghi_TH
     FROM svDiemDanhChiTiet dd
     INNER JOIN vsvSinhVienLop v ON v.ID_sv = dd.ID_sv
     LEFT JOIN svChuongTrinhDaoTaoChiTiet ct ON ct.ID_dt = v.ID_dt AND ct.ID_mon = dd.ID_mon
     WHERE dd.Hoc_ky = pHoc_ky AND dd.Nam_hoc = pNam_hoc AND FIND_IN_SET(v.ID_lop, REPLACE(pdsID_lop, ' ', '')) > 0
-    GROUP BY dd.ID_sv, dd.ID_mon, v.ID_dt, ct.Ly_thuyet, ct.Thuc_hanh;
+    GROUP BY dd.ID_sv, dd.ID_mon, v.ID_dt, ct.Ly_thuyet, ct.Thuc_hanh, ct.Mon_thuc_hanh;
 END$$
 DELIMITER ;
 

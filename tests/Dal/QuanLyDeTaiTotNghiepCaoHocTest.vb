@@ -37,7 +37,10 @@ Public Class QuanLyDeTaiTotNghiepCaoHocTest
             Dim row As DataRow = dal.Load_HoiDongBaoVeLuanVanTotNghiep(idHoiDong).Rows(0)
             Assert.Equal("Phòng 101", row("Dia_diem_bao_ve"))
             Assert.Equal("GS. B", row("Ho_ten_thanh_vien1"))
-            Assert.Equal(1, dal.DanhSachLuanVan_CapNhatSuaChuaLuanVan(d.ID_sv(0), 1))
+            ' The student's second review, a year later, keeps its own flag.
+            UDB.Execute("INSERT INTO svDanhSachLuanVan (ID_sv, Lan_xet, Nam_hoc) VALUES (" & d.ID_sv(0) & ", 2, '2024-2025')")
+            Assert.Equal(1, dal.DanhSachLuanVan_CapNhatSuaChuaLuanVan(d.ID_sv(0), 1, "2023-2024", 1))
+            Assert.Equal("1,0", UDB.SelectTable("SELECT GROUP_CONCAT(Hoan_thanh_sua_chua ORDER BY Lan_xet) FROM svDanhSachLuanVan WHERE ID_sv = " & d.ID_sv(0)).Rows(0)(0))
             Assert.Equal(1, dal.DanhSachLuanVan_CapNhatHoiDong(d.ID_sv(0), 1, "2023-2024", 0))
             Assert.False(dal.CheckUsed_svHoiDongBaoVeLuanVanTotNghiep(idHoiDong))
         Finally

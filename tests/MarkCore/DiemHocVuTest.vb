@@ -111,6 +111,26 @@ Public Class DiemHocVuTest
     End Sub
 
     <Fact>
+    Public Sub YearEnd_Rule22_SuspendsTheStudentWhoseAccumulatedAverageIsInTheSuspensionRange()
+        Dim data As New MarkCoreData()
+        Try
+            YearRuleSet(data, 22, 25, "Ngung_hoc_TBCHT_Tich_luy_Tu", "5.5", "Ngung_hoc_TBCHT_Tich_luy_Den", "6.5")
+            DiemTongHopTest.Grade(data, 0, data.ID_mon, 1, 6.0, "C", 2)
+            DiemTongHopTest.Grade(data, 1, data.ID_mon, 1, 8.0, "B", 3)
+            Dim lop As Lop = DiemTongHopTest.ClassOf(data)
+            Dim hv As New DiemHocVu(data.ID_he, "test")
+            hv.XetNgungHocThoiHocNienChe(MarkCoreData.Nam_hoc, lop, "test")
+            Dim suspended As DataView = hv.Load_DanhSachSinhVien_NgungHoc_NienChe(MarkCoreData.Nam_hoc, lop)
+            Assert.Equal(1, suspended.Count)
+            Assert.Equal(data.ID_sv(0), CInt(suspended(0)("ID_sv")))
+            Assert.Equal("Có điểm trung bình chung tích lũy 6 trong quy chế ngừng học từ 5.5 đến dưới 6.5 điểm", suspended(0)("Ly_do"))
+        Finally
+            UDB.Execute("DELETE FROM svThamSoQuyChe WHERE Quy_che = 22")
+            Cleanup(data)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ThesisReview_SendsTheStrongStudentToTheThesis_AndTheOthersToTheNotEligibleList()
         Dim data As New MarkCoreData()
         Dim sv As String = String.Join(",", data.ID_sv)

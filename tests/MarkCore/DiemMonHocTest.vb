@@ -107,6 +107,27 @@ Public Class DiemMonHocTest
     End Sub
 
     <Fact>
+    Public Sub AttendanceSummary_BarsEachCourseByItsOwnLimit_TheoryAndPractice()
+        Dim data As New MarkCoreData()
+        Try
+            DiemHocVuTest.RuleSet(data, "Phan_tram_so_tiet_nghi_thuc_hanh", "50")
+            Dim practice As Integer = data.NewCourse("TH")
+            GarviLin.Machine.UDB.Execute("UPDATE svChuongTrinhDaoTaoChiTiet SET Mon_thuc_hanh = 1, Ly_thuyet = 0, Thuc_hanh = 30 WHERE ID_mon = " & practice)
+            ' 9 of 30 periods missed in each course: over the theory limit of 20%, under the practice limit of 50%.
+            For Each mon As Integer In {data.ID_mon, practice}
+                GarviLin.Machine.UDB.Execute("INSERT INTO svDiemDanhChiTiet (ID_sv, ID_mon, Hoc_ky, Nam_hoc, So_tiet_nghi) VALUES (" & data.ID_sv(0) & ", " & mon & ", 1, '" & MarkCoreData.Nam_hoc & "', 9)")
+            Next
+            ClassMarks(data).TongHop_DuLieu_DiemDanhChiTiet(1, MarkCoreData.Nam_hoc, data.ID_lop.ToString(), "test")
+            Dim q As String = "SELECT Ly_do_kt FROM svDiemKhongThi kt JOIN svDiem d ON d.ID_diem = kt.ID_diem WHERE d.ID_sv = " & data.ID_sv(0) & " AND d.ID_mon = "
+            Assert.Equal("Nghỉ quá 20% số tiết", MarkCoreData.Value(q & data.ID_mon))
+            Assert.Null(MarkCoreData.Value(q & practice))
+        Finally
+            GarviLin.Machine.UDB.Execute("DELETE FROM svDiemDanhChiTiet WHERE ID_sv = " & data.ID_sv(0))
+            DiemHocVuTest.Cleanup(data)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CourseGrades_AreRoundedHalfUp_AndConvertedByTheSystemsScale()
         Dim data As New MarkCoreData()
         Try
@@ -136,6 +157,20 @@ Public Class DiemMonHocTest
             Dim resit As Diem = Marks(data, 10, 9, data.Exam(1, 3), data.Exam(2, 9))
             Assert.Equal(5.5, dm.DiemTBCHP(1, 1, 1, MarkCoreData.Nam_hoc, resit, dm.ThanhPhanDiem, "", False, False).TBCHP)
             Assert.Equal(7.0, dm.DiemTBCHP(2, 1, 1, MarkCoreData.Nam_hoc, resit, dm.ThanhPhanDiem, "", False, False).TBCHP)
+        Finally
+            data.Remove()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ACombinedCourse_AtDHKTYTHD_HasNoGradeWhileItsPracticalExamIsUnmarked()
+        Dim data As New MarkCoreData()
+        Try
+            Dim dm As DiemMonHoc = ClassMarks(data)
+            dm.Don_vi_su_dung = "DHKTYTHD"
+            Dim d As Diem = Marks(data, 8, 7, data.Exam(1, 6))
+            d.Mon_ly_thuyet_thuc_hanh = True : d.So_hoc_trinh = 3 : d.So_hoc_trinh_thuc_hanh = 1
+            Assert.Equal(-1.0, dm.DiemTBCHP(1, 1, 1, MarkCoreData.Nam_hoc, d, dm.ThanhPhanDiem, "", False, False).TBCHP)
         Finally
             data.Remove()
         End Try

@@ -63,6 +63,13 @@ Public Class DiemTongHopTest
             pivot.DefaultView.RowFilter = "ID_sv = " & data.ID_sv(0)
             Assert.Equal("8.6", pivot.DefaultView(0)("M" & mon2 & "_3").ToString())
             Assert.Equal(8.05, CDbl(pivot.DefaultView(0)("TBCHT10")))
+            ' With component columns: the test score shows, the attendance score not yet entered stays blank.
+            Dim idDiem As Object = MarkCoreData.Value("SELECT ID_diem FROM svDiem WHERE ID_sv = " & data.ID_sv(0) & " AND ID_mon = " & mon2)
+            UDB.Execute("INSERT INTO svDiemThanhPhan (ID_diem, ID_thanh_phan, Hoc_ky_TP, Nam_hoc_TP, Diem) VALUES (" & idDiem & ", " & data.KT & ", 1, '" & MarkCoreData.Nam_hoc & "', 7), (" & idDiem & ", " & data.CC & ", 1, '" & MarkCoreData.Nam_hoc & "', NULL)")
+            pivot = th.Load_DiemTongHopHocKy(1, MarkCoreData.Nam_hoc, ClassOf(data), 0, False, Hien_thi_diem_TP:=True)
+            pivot.DefaultView.RowFilter = "ID_sv = " & data.ID_sv(0)
+            Assert.Equal("7.0", pivot.DefaultView(0)("M" & mon2 & "_3_" & data.KT).ToString())
+            Assert.Equal("", pivot.DefaultView(0)("M" & mon2 & "_3_" & data.CC).ToString())
         Finally
             RemoveSummaries(data)
             data.Remove()

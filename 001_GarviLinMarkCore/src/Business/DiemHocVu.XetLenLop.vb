@@ -247,7 +247,7 @@ Namespace Business
 
 
             Dim TBCHT_Nam = objDiemNamTHSV.TBCHT10
-            Dim TBCHT_tich_luy As Double
+            Dim TBCHT_tich_luy As Double = objDiemKhoaTHSV.TBCHT10_tich_luy
             Dim TBCHT_toan_khoa = objDiemKhoaTHSV.TBCHT10
             Dim Tong_so_hoc_trinh_no = objDiemKhoaTHSV.Tong_so_hoc_trinh_thi_lai + objDiemKhoaTHSV.Tong_so_hoc_trinh_hoc_lai
 

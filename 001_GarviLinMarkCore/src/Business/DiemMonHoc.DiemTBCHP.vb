@@ -346,7 +346,7 @@ Partial Public Class DiemMonHoc
         Select Case mDon_vi_su_dung
             Case "DHKTYTHD"
                 If objDiem.Mon_ly_thuyet_thuc_hanh Then
-                    If DiemThiLT >= 0 Or DiemThiTH >= 0 Then
+                    If DiemThiLT >= 0 And DiemThiTH >= 0 Then
                         TBCHP = (DiemThiLT * (objDiem.So_hoc_trinh - objDiem.So_hoc_trinh_thuc_hanh) + DiemThiTH * objDiem.So_hoc_trinh_thuc_hanh) / objDiem.So_hoc_trinh
                         TBCHP = (TBCHP * (100 - TongtyleThanhPhan) + TongDiemNhom) / 100
                         Cong_thuc_tinh_diem_mac_dinh = "((DiemThiLT * So_hoc_trinh_LT + DiemThiTH * So_hoc_trinh_TH) / objDiem.So_hoc_trinh) * (100 - TongTyleTP)) + TongDiemTP) / 100"

@@ -149,9 +149,9 @@ Namespace Business
                 If objDiemDanh.So_tiet_nghi > 0 And objDiem.So_tiet_thuc_hanh > 0 Then
                     Phan_tram_so_tiet_nghi_thuc_hanh_thuc_te = RoundUp(objDiemDanh.So_tiet_nghi / objDiem.So_tiet_thuc_hanh * 100, 2)
                 End If
-                ' Mon_thuc_hanh is not read from dr, so every row takes the same branch. When the
-                ' practice limit is 0, practice modules fall through to the theory rule.
-                If Mon_thuc_hanh AndAlso QC.Phan_tram_so_tiet_nghi_thuc_hanh > 0 Then
+                ' Each row's own module decides the branch. When the practice limit is 0,
+                ' practice modules fall through to the theory rule.
+                If CBool(dr("Mon_thuc_hanh")) AndAlso QC.Phan_tram_so_tiet_nghi_thuc_hanh > 0 Then
                     If Phan_tram_so_tiet_nghi_thuc_hanh_thuc_te > QC.Phan_tram_so_tiet_nghi_thuc_hanh And QC.Phan_tram_so_tiet_nghi_thuc_hanh > 0 Then
                         lydo_khong_thi = "Nghỉ quá " & QC.Phan_tram_so_tiet_nghi_thuc_hanh.ToString & "% số tiết đối với học phần thực hành"
                     End If

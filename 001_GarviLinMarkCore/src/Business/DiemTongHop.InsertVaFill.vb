@@ -393,9 +393,8 @@ Namespace Business
                     ' Component columns end with the component ID. Subject 12, 2.5 credits and
                     ' component 3 give "M12_2_5_3".
                     ma_muc_diem_con = "M" & ID_mon.ToString() & "_" & So_hoc_trinh.ToString.Replace(",", "_").Replace(".", "_") & "_" & dvDiemThanhPhan.Item(i)("ID_thanh_phan").ToString()
-                    If row.Table.Columns.Contains(ma_muc_diem_con) Then
-                        ' Unlike the exam fills, Diem has no empty check. A DBNull value in a
-                        ' filtered row makes CDbl throw.
+                    ' As in the exam fills, a score not yet entered leaves the cell empty.
+                    If row.Table.Columns.Contains(ma_muc_diem_con) AndAlso dvDiemThanhPhan.Item(i)("Diem").ToString() <> "" Then
                         row.Item(ma_muc_diem_con) = FormatSoThapPhan(CDbl(dvDiemThanhPhan.Item(i)("Diem")), QC.ThanhPhan_lam_tron)
                     End If
                 Next
