@@ -301,7 +301,7 @@ Partial Class frmGiaoVien
         '
         Me.txtEmail.BackColor = System.Drawing.SystemColors.ControlLightLight
         Me.txtEmail.Location = New System.Drawing.Point(111, 183)
-        Me.txtEmail.MaxLength = 20
+        Me.txtEmail.MaxLength = 100
         Me.txtEmail.Name = "txtEmail"
         Me.txtEmail.Size = New System.Drawing.Size(169, 23)
         Me.txtEmail.TabIndex = 85

@@ -6,7 +6,8 @@ Imports System.Windows.Forms
 Public Class frmGiaoVien
     Private mThoat As Boolean
     ''' <summary>
-    ''' True when the user left through cmdClose, False after the entries passed ValidForm.
+    ''' False only when the user left through cmdAdd after the entries passed ValidForm; any other
+    ''' way out (cmdClose, the title-bar close) leaves it True.
     ''' </summary>
     Public Property Thoat() As Boolean
         Get
@@ -27,6 +28,10 @@ Public Class frmGiaoVien
 
         Me.Thoat = False
         Me.Close()
+    End Sub
+
+    Private Sub frmGiaoVien_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+        If Me.Visible Then Me.Thoat = True
     End Sub
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click

@@ -182,11 +182,13 @@ Public Class frmGiaoVienImportExcel
                ' a positive ID updates an existing lecturer.
                If dt.DefaultView(i).Item("ID_cb") > 0 Then
                   clsGiangVien.Update_GiangVien(mGiangVien)
+                  clsGiangVien.Update_GiangVien_BoMon(mGiangVien.ID_cb, dt.DefaultView(i).Item("ID_bm"))
                   mEditID = mEditID + 1
                Else
                   ' An exception partway through leaves earlier rows saved. The catch shows only
                   ' the message, without the counts.
                   clsGiangVien.Insert_GiangVien(mGiangVien)
+                  clsGiangVien.Update_GiangVien_BoMon(clsGiangVien.GetMaxID_GiangVien, dt.DefaultView(i).Item("ID_bm"))
 
                   mNewID = mNewID + 1
                End If

@@ -19,6 +19,9 @@ Namespace Business
         Public Function Update_GiangVien(ByVal obj As GiangVien) As Integer
             Return mGiangVien_DAL.Update_GiangVien(obj)
         End Function
+        Public Function Update_GiangVien_BoMon(ByVal ID_cb As String, ByVal ID_bm As Integer) As Integer
+            Return mGiangVien_DAL.Update_GiangVien_BoMon(ID_cb, ID_bm)
+        End Function
         Public Function Delete_GiangVien(ByVal ID_cb As Integer) As Integer
             Return mGiangVien_DAL.Delete_GiangVien(ID_cb)
         End Function
