@@ -12,8 +12,8 @@ Namespace Business
                 ' The credit-class loader catches its own errors and reports them in resp, so
                 ' fixed-class sessions are loaded only when it succeeded with an empty list.
                 If lstEvent.Count = 0 AndAlso resp.Status = ResponseBase.StatusID.Success Then Load_LichHoc_Tuan_LopNienChe(resp, lstEvent, Ma_cb, Tu_ngay, Den_ngay)
-                ' This keeps any error status the loaders wrote into resp.
-                If resp.Status = ResponseBase.StatusID.Success Then resp.Status = ResponseBase.StatusID.Success : resp.Message = "Truy vấn lịch giảng viên thành công !"
+                ' The success message replaces the loaders' message only when neither reported an error.
+                If resp.Status = ResponseBase.StatusID.Success Then resp.Message = "Truy vấn lịch giảng viên thành công !"
                 resp.Events = lstEvent
             Catch ex As Exception
                 resp.Status = ResponseBase.StatusID.InternalServer : resp.Message = "Có lỗi truy vấn lịch giảng viên như sau: " + ex.Message
